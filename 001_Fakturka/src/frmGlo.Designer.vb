@@ -1,0 +1,51 @@
+Partial Class frmGlo
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents MenuItem13 As System.Windows.Forms.MenuItem
+    Friend WithEvents btDokumenty As System.Windows.Forms.Button
+    Friend WithEvents btTowary As System.Windows.Forms.Button
+    Friend WithEvents btKontrahenci As System.Windows.Forms.Button
+    Friend WithEvents btPrzelewy As System.Windows.Forms.Button
+    Friend WithEvents btZakupy As System.Windows.Forms.Button
+    Friend WithEvents MenuItem15 As System.Windows.Forms.MenuItem
+    Friend WithEvents menuGw As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuKilometrowka As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuHandlowcy As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem17 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuListaFinanse As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuKasa As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuSynchronizacja As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuPasek1 As System.Windows.Forms.MenuItem
+    Friend WithEvents openMDB As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents mnuSyncht As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuSynchd As System.Windows.Forms.MenuItem
+    Friend WithEvents menuZakup As System.Windows.Forms.MenuItem
+    Friend WithEvents Timer2 As System.Windows.Forms.Timer
+    Friend WithEvents mnuProforma As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem28 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem4 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuStawkiVat As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuFormyPlatnosci As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem23 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem29 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem30 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuZamowienia As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuZamowienieObce As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem33 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuListaZamowien As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem32 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuAktywacja As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem31 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuPomoc As System.Windows.Forms.MenuItem
+    Friend WithEvents HelpPro As System.Windows.Forms.HelpProvider
+    Friend WithEvents mnuFaktwwalucie As System.Windows.Forms.MenuItem
+    Friend WithEvents menuFakturaMP As System.Windows.Forms.MenuItem
+    Friend WithEvents menuParagon As System.Windows.Forms.MenuItem
+    Friend WithEvents menuRachunekUproszczony As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem34 As System.Windows.Forms.MenuItem
+    Friend WithEvents menuRachunek As System.Windows.Forms.MenuItem
+    Friend WithEvents menuKlSamochody As System.Windows.Forms.MenuItem
+    Friend WithEvents menuKlKoszty As System.Windows.Forms.MenuItem
+    Friend WithEvents menuKlKilometrowka As System.Windows.Forms.MenuItem
+    Friend WithEvents menuKlTrasy As System.Windows.Forms.MenuItem
+End Class

@@ -1,0 +1,327 @@
+Partial Class frmListaDokZak
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+    Friend WithEvents btDrukuj As System.Windows.Forms.Button
+    Friend WithEvents btEdycja As System.Windows.Forms.Button
+    Friend WithEvents btDodaj As System.Windows.Forms.Button
+    Friend WithEvents Tabelka As System.Windows.Forms.DataGrid
+    Friend WithEvents btUsun As System.Windows.Forms.Button
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmListaDokZak))
+        Me.btDrukuj = New System.Windows.Forms.Button
+        Me.btEdycja = New System.Windows.Forms.Button
+        Me.btDodaj = New System.Windows.Forms.Button
+        Me.Tabelka = New System.Windows.Forms.DataGrid
+        Me.btUsun = New System.Windows.Forms.Button
+        Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
+        Me.btKorekta = New System.Windows.Forms.Button
+        Me.Button1 = New System.Windows.Forms.Button
+        Me.ContextMenu3 = New System.Windows.Forms.ContextMenu
+        Me.MenuItem15 = New System.Windows.Forms.MenuItem
+        Me.ContextMenu1 = New System.Windows.Forms.ContextMenu
+        Me.MenuItem1 = New System.Windows.Forms.MenuItem
+        Me.MenuItem7 = New System.Windows.Forms.MenuItem
+        Me.MenuItem10 = New System.Windows.Forms.MenuItem
+        Me.MenuItem8 = New System.Windows.Forms.MenuItem
+        Me.MenuItem9 = New System.Windows.Forms.MenuItem
+        Me.MenuItem14 = New System.Windows.Forms.MenuItem
+        Me.MenuItem18 = New System.Windows.Forms.MenuItem
+        Me.MenuItem11 = New System.Windows.Forms.MenuItem
+        Me.MenuItem13 = New System.Windows.Forms.MenuItem
+        Me.MenuItem2 = New System.Windows.Forms.MenuItem
+        Me.MenuItem3 = New System.Windows.Forms.MenuItem
+        Me.MenuItem4 = New System.Windows.Forms.MenuItem
+        Me.MenuItem5 = New System.Windows.Forms.MenuItem
+        Me.MenuItem6 = New System.Windows.Forms.MenuItem
+        Me.mnuRejestry = New System.Windows.Forms.MenuItem
+        Me.czas = New System.Windows.Forms.Timer(Me.components)
+        Me.Label1 = New System.Windows.Forms.Label
+        Me.lbSzukaj = New System.Windows.Forms.TextBox
+        Me.ContextMenu2 = New System.Windows.Forms.ContextMenu
+        Me.mnuOplac = New System.Windows.Forms.MenuItem
+        CType(Me.Tabelka, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'btDrukuj
+        '
+        Me.btDrukuj.Image = My.Resources.icon_drukuj
+        Me.btDrukuj.ImageAlign = System.Drawing.ContentAlignment.TopCenter
+        Me.btDrukuj.Location = New System.Drawing.Point(352, 6)
+        Me.btDrukuj.Name = "btDrukuj"
+        Me.btDrukuj.Size = New System.Drawing.Size(80, 58)
+        Me.btDrukuj.TabIndex = 16
+        Me.btDrukuj.Text = "Wydruk (F12)"
+        Me.btDrukuj.TextAlign = System.Drawing.ContentAlignment.BottomCenter
+        Me.ToolTip1.SetToolTip(Me.btDrukuj, "Wyduki zestawień")
+        '
+        'btEdycja
+        '
+        Me.btEdycja.Image = My.Resources.icon_edytuj
+        Me.btEdycja.ImageAlign = System.Drawing.ContentAlignment.TopCenter
+        Me.btEdycja.Location = New System.Drawing.Point(94, 6)
+        Me.btEdycja.Name = "btEdycja"
+        Me.btEdycja.Size = New System.Drawing.Size(80, 58)
+        Me.btEdycja.TabIndex = 13
+        Me.btEdycja.Text = "Edytuj (F4)"
+        Me.btEdycja.TextAlign = System.Drawing.ContentAlignment.BottomCenter
+        Me.ToolTip1.SetToolTip(Me.btEdycja, "Edyduj dokument")
+        '
+        'btDodaj
+        '
+        Me.btDodaj.Image = My.Resources.icon_dodajf
+        Me.btDodaj.ImageAlign = System.Drawing.ContentAlignment.TopCenter
+        Me.btDodaj.Location = New System.Drawing.Point(8, 6)
+        Me.btDodaj.Name = "btDodaj"
+        Me.btDodaj.Size = New System.Drawing.Size(80, 58)
+        Me.btDodaj.TabIndex = 12
+        Me.btDodaj.Text = "Dodaj (F2)"
+        Me.btDodaj.TextAlign = System.Drawing.ContentAlignment.BottomCenter
+        Me.ToolTip1.SetToolTip(Me.btDodaj, "Dodaj nowy dokument")
+        '
+        'Tabelka
+        '
+        Me.Tabelka.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+                    Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
+        Me.Tabelka.BackgroundColor = System.Drawing.SystemColors.Control
+        Me.Tabelka.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.Tabelka.CaptionBackColor = System.Drawing.SystemColors.ActiveBorder
+        Me.Tabelka.CaptionVisible = False
+        Me.Tabelka.DataMember = ""
+        Me.Tabelka.HeaderForeColor = System.Drawing.SystemColors.ControlText
+        Me.Tabelka.Location = New System.Drawing.Point(6, 96)
+        Me.Tabelka.Name = "Tabelka"
+        Me.Tabelka.ReadOnly = True
+        Me.Tabelka.RowHeaderWidth = 15
+        Me.Tabelka.SelectionBackColor = System.Drawing.SystemColors.ActiveBorder
+        Me.Tabelka.Size = New System.Drawing.Size(578, 359)
+        Me.Tabelka.TabIndex = 11
+        '
+        'btUsun
+        '
+        Me.btUsun.Image = My.Resources.icon_usun
+        Me.btUsun.ImageAlign = System.Drawing.ContentAlignment.TopCenter
+        Me.btUsun.Location = New System.Drawing.Point(266, 6)
+        Me.btUsun.Name = "btUsun"
+        Me.btUsun.Size = New System.Drawing.Size(80, 58)
+        Me.btUsun.TabIndex = 15
+        Me.btUsun.Text = "Usuń (F8)"
+        Me.btUsun.TextAlign = System.Drawing.ContentAlignment.BottomCenter
+        Me.ToolTip1.SetToolTip(Me.btUsun, "Usuń wybrany dokument")
+        '
+        'btKorekta
+        '
+        Me.btKorekta.Image = My.Resources.icon_korekta
+        Me.btKorekta.ImageAlign = System.Drawing.ContentAlignment.TopCenter
+        Me.btKorekta.Location = New System.Drawing.Point(180, 6)
+        Me.btKorekta.Name = "btKorekta"
+        Me.btKorekta.Size = New System.Drawing.Size(80, 58)
+        Me.btKorekta.TabIndex = 14
+        Me.btKorekta.Text = "Korekta (F5)"
+        Me.btKorekta.TextAlign = System.Drawing.ContentAlignment.BottomCenter
+        Me.ToolTip1.SetToolTip(Me.btKorekta, "Usuń wybrany dokument")
+        '
+        'Button1
+        '
+        Me.Button1.ContextMenu = Me.ContextMenu3
+        Me.Button1.Location = New System.Drawing.Point(88, 6)
+        Me.Button1.Name = "Button1"
+        Me.Button1.Size = New System.Drawing.Size(16, 42)
+        Me.Button1.TabIndex = 18
+        Me.Button1.Text = ">"
+        Me.ToolTip1.SetToolTip(Me.Button1, "Dodaj nowy dokument")
+        Me.Button1.Visible = False
+        '
+        'ContextMenu3
+        '
+        Me.ContextMenu3.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem15})
+        '
+        'MenuItem15
+        '
+        Me.MenuItem15.Index = 0
+        Me.MenuItem15.Text = "Faktura VAT zakupu"
+        '
+        'ContextMenu1
+        '
+        Me.ContextMenu1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem1, Me.MenuItem7, Me.MenuItem10, Me.MenuItem8, Me.MenuItem9, Me.MenuItem14, Me.MenuItem18, Me.MenuItem11, Me.MenuItem13, Me.MenuItem2, Me.MenuItem3, Me.MenuItem4, Me.MenuItem5, Me.MenuItem6, Me.mnuRejestry})
+        '
+        'MenuItem1
+        '
+        Me.MenuItem1.Index = 0
+        Me.MenuItem1.Text = "Podgląd dokument"
+        Me.MenuItem1.Visible = False
+        '
+        'MenuItem7
+        '
+        Me.MenuItem7.Index = 1
+        Me.MenuItem7.Text = "Drukuj dokument (Oryginał + Kopia)"
+        Me.MenuItem7.Visible = False
+        '
+        'MenuItem10
+        '
+        Me.MenuItem10.Index = 2
+        Me.MenuItem10.Text = "Drukuj dokument (Orginał/Kopia)"
+        Me.MenuItem10.Visible = False
+        '
+        'MenuItem8
+        '
+        Me.MenuItem8.Index = 3
+        Me.MenuItem8.Text = "Drukuj dokument (Kopia)"
+        Me.MenuItem8.Visible = False
+        '
+        'MenuItem9
+        '
+        Me.MenuItem9.Index = 4
+        Me.MenuItem9.Text = "Drukuj dokument (Duplikat)"
+        Me.MenuItem9.Visible = False
+        '
+        'MenuItem14
+        '
+        Me.MenuItem14.Index = 5
+        Me.MenuItem14.Text = "Zapisz dokument (html)"
+        Me.MenuItem14.Visible = False
+        '
+        'MenuItem18
+        '
+        Me.MenuItem18.Index = 6
+        Me.MenuItem18.Text = "Wyślij dokument przez email"
+        Me.MenuItem18.Visible = False
+        '
+        'MenuItem11
+        '
+        Me.MenuItem11.Index = 7
+        Me.MenuItem11.Text = "-"
+        Me.MenuItem11.Visible = False
+        '
+        'MenuItem13
+        '
+        Me.MenuItem13.Index = 8
+        Me.MenuItem13.Text = "Wydruki dla paczki"
+        Me.MenuItem13.Visible = False
+        '
+        'MenuItem2
+        '
+        Me.MenuItem2.Index = 9
+        Me.MenuItem2.Text = "-"
+        Me.MenuItem2.Visible = False
+        '
+        'MenuItem3
+        '
+        Me.MenuItem3.Index = 10
+        Me.MenuItem3.Text = "Zakupy za okres"
+        '
+        'MenuItem4
+        '
+        Me.MenuItem4.Index = 11
+        Me.MenuItem4.Text = "-"
+        '
+        'MenuItem5
+        '
+        Me.MenuItem5.Index = 12
+        Me.MenuItem5.Text = "Nierozliczone dokumenty"
+        '
+        'MenuItem6
+        '
+        Me.MenuItem6.Index = 13
+        Me.MenuItem6.Text = "-"
+        '
+        'mnuRejestry
+        '
+        Me.mnuRejestry.Index = 14
+        Me.mnuRejestry.Text = "Rejestry zakupów"
+        '
+        'czas
+        '
+        Me.czas.Interval = 10000
+        '
+        'Label1
+        '
+        Me.Label1.Location = New System.Drawing.Point(8, 73)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(44, 16)
+        Me.Label1.TabIndex = 24
+        Me.Label1.Text = "Szukaj"
+        '
+        'lbSzukaj
+        '
+        Me.lbSzukaj.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.lbSzukaj.Location = New System.Drawing.Point(58, 70)
+        Me.lbSzukaj.Name = "lbSzukaj"
+        Me.lbSzukaj.Size = New System.Drawing.Size(520, 20)
+        Me.lbSzukaj.TabIndex = 23
+        '
+        'ContextMenu2
+        '
+        Me.ContextMenu2.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuOplac})
+        '
+        'mnuOplac
+        '
+        Me.mnuOplac.Index = 0
+        Me.mnuOplac.Text = "Opłać"
+        '
+        'frmListaDokZak
+        '
+        Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
+        Me.ClientSize = New System.Drawing.Size(590, 461)
+        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.lbSzukaj)
+        Me.Controls.Add(Me.Button1)
+        Me.Controls.Add(Me.btKorekta)
+        Me.Controls.Add(Me.btDrukuj)
+        Me.Controls.Add(Me.btEdycja)
+        Me.Controls.Add(Me.btDodaj)
+        Me.Controls.Add(Me.Tabelka)
+        Me.Controls.Add(Me.btUsun)
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.Name = "frmListaDokZak"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
+        Me.Text = "Lista dokumentów zakupowych"
+        CType(Me.Tabelka, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents btKorekta As System.Windows.Forms.Button
+    Friend WithEvents MenuItem10 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem11 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem13 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem14 As System.Windows.Forms.MenuItem
+    Friend WithEvents czas As System.Windows.Forms.Timer
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents ContextMenu3 As System.Windows.Forms.ContextMenu
+    Friend WithEvents MenuItem15 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem18 As System.Windows.Forms.MenuItem
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents lbSzukaj As System.Windows.Forms.TextBox
+    Friend WithEvents MenuItem5 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem4 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem3 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem2 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem1 As System.Windows.Forms.MenuItem
+    Friend WithEvents ContextMenu1 As System.Windows.Forms.ContextMenu
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents ContextMenu2 As System.Windows.Forms.ContextMenu
+    Friend WithEvents mnuOplac As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem6 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuRejestry As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem7 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem8 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem9 As System.Windows.Forms.MenuItem
+End Class
