@@ -5,8 +5,6 @@ Partial Public Class frmDokument
     Inherits System.Windows.Forms.Form
 
 
-    Public Property Zapisane As Boolean
-    Public Property Typ As Long
 
     ''' <summary>
     ''' Edits the selected grid row in the item dialog that matches the document kind. Does nothing
