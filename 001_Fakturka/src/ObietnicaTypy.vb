@@ -809,7 +809,7 @@ Public Class cFinanse
     ''' Date and type are read before anything is removed, because the report recalculation at the
     ''' end needs them once the document is gone. Positions are deleted before the document itself.
     ''' </summary>
-    Public Function Usun(ByVal Id As Long) As Boolean
+    Public Overloads Function Usun(ByVal Id As Long) As Boolean
         Dim poz As New cFinansePoz(mBaza)
         Dim mData As Date
         Dim mTyp As Integer

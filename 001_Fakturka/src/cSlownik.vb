@@ -189,3 +189,11 @@ Public Class cSlownik
     End Sub
 
 End Class
+
+''' <summary>
+''' SubTyp of the slownik entries: 0 holds the VAT rates, 2 the payment forms.
+''' </summary>
+Public Enum Slownik
+    vat = 0
+    plat = 2
+End Enum

@@ -52,7 +52,7 @@ Public Class cSzablon
             CzyJest = Me.Tresc
         End If
     End Function
-    Public Sub Usun(ByVal Id As Long)
+    Public Overloads Sub Usun(ByVal Id As Long)
         Usun(Id, "szablon")
     End Sub
     Public Sub Zapisz()

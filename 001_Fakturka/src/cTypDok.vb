@@ -132,7 +132,7 @@ Public Class cTypDok
         End If
         Return czy
     End Function
-    Public Sub Usun(ByVal Id As Long)
+    Public Overloads Sub Usun(ByVal Id As Long)
         Usun(Id, "typdok")
     End Sub
     Public Sub Nowy()
@@ -187,3 +187,10 @@ Public Class cTypDok
         mBaza.wykonajSQL(sql)
     End Sub
 End Class
+
+''' <summary>
+''' Rodzaj of a document type: 1 marks the purchase documents.
+''' </summary>
+Public Enum TypFaktury
+    Zakup = 1
+End Enum

@@ -177,7 +177,7 @@ Public Class cUzytkownik
         Dim sql As String = "select * from uzytkownik where id=" & id
         rs.otworzRs(sql)
     End Function
-    Public Function Usun(ByVal Id As Long) As Boolean
+    Public Overloads Function Usun(ByVal Id As Long) As Boolean
         Dim sql As String = "select * from uzytkownik where id=" & Id
         rs.otworzRs(sql)
         If CzyUsunac > 0 Then

@@ -91,6 +91,152 @@ Partial Public Class frmListaDok
     End Sub
 
     ''' <summary>
+    ''' Opens the shared document window on the selected row's document, as the "na podstawie"
+    ''' menus above do before turning it into another kind. A window that already has a nonzero ID
+    ''' keeps it.
+    ''' </summary>
+    Private Sub OtworzNaPodstawie()
+        Try
+            If Glo.mDokument.IsDisposed = True Then
+                Glo.mDokument = Nothing
+                Glo.mDokument = New frmDokument(mBaza, Glo)
+                Glo.mDokument.Wywolanie = Me
+            End If
+            Glo.mDokument.Wywolanie = Me
+            Glo.mDokument.MdiParent = _MDI
+            If Glo.mDokument.ID = 0 Then Glo.mDokument.ID = Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))
+            Glo.mDokument.Show()
+            Glo.mDokument.Odpal()
+        Catch
+            Glo.mDokument = New frmDokument(mBaza, Glo)
+            Glo.mDokument.MdiParent = _MDI
+            Glo.mDokument.Wywolanie = Me
+            Glo.mDokument.ID = Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))
+            Glo.mDokument.Show()
+            Glo.mDokument.Odpal()
+        End Try
+    End Sub
+
+    Private Sub menuFVWnaPodstawie_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuFVWnaPodstawie.Click
+        If Tabelka.CurrentRowIndex < 0 Then Exit Sub
+        If Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0)) = 0 Then Exit Sub
+
+        Dim typD As New cDok(mBaza)
+        typD.CzyJest(Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0)))
+
+        ' Only the currency VAT documents (FVW, PFW, WDT) can be the source of a currency invoice.
+        If typD.Typ = JakiTyp("FVW") Or typD.Typ = JakiTyp("PFW") Or typD.Typ = JakiTyp("WDT") Then
+            OtworzNaPodstawie()
+            Glo.mDokument.Dok_na_FVW()
+            Glo.mDokument.Focus()
+        Else
+            MsgBox("Nieodpowiedni typ dokumentu. Wybierz fakturę w walucie, proformę w walucie lub WDT.")
+        End If
+    End Sub
+
+    Private Sub menuWDTnaPodstawie_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuWDTnaPodstawie.Click
+        If Tabelka.CurrentRowIndex < 0 Then Exit Sub
+        If Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0)) = 0 Then Exit Sub
+
+        Dim typD As New cDok(mBaza)
+        typD.CzyJest(Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0)))
+
+        If typD.Typ = JakiTyp("FVW") Or typD.Typ = JakiTyp("PFW") Or typD.Typ = JakiTyp("WDT") Then
+            OtworzNaPodstawie()
+            Glo.mDokument.Dok_na_WDT()
+            Glo.mDokument.Focus()
+        Else
+            MsgBox("Nieodpowiedni typ dokumentu. Wybierz fakturę w walucie, proformę w walucie lub WDT.")
+        End If
+    End Sub
+
+    Private Sub menuRachuneknapodstawie_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuRachuneknapodstawie.Click
+        If Tabelka.CurrentRowIndex < 0 Then Exit Sub
+        If Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0)) = 0 Then Exit Sub
+
+        Dim typD As New cDok(mBaza)
+        typD.CzyJest(Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0)))
+
+        ' Only the documents without VAT in zloty (RAC, PRR) can be the source of a bill.
+        If typD.Typ = JakiTyp("RAC") Or typD.Typ = JakiTyp("PRR") Then
+            OtworzNaPodstawie()
+            Glo.mDokument.Dok_na_RAC()
+            Glo.mDokument.Focus()
+        Else
+            MsgBox("Nieodpowiedni typ dokumentu. Wybierz rachunek lub proformę rachunku.")
+        End If
+    End Sub
+
+    Private Sub mnuZamowienienaPostawie_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuZamowienienaPostawie.Click
+        If Tabelka.CurrentRowIndex < 0 Then Exit Sub
+        If Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0)) = 0 Then Exit Sub
+
+        Dim typD As New cDok(mBaza)
+        typD.CzyJest(Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0)))
+
+        ' The same sources as the VAT invoice made on the basis of a document.
+        If typD.Typ = JakiTyp("FPV") Or typD.Typ = JakiTyp("FV") Or typD.Typ = JakiTyp("PAR") Or typD.Typ = JakiTyp("RUP") Or typD.Typ = JakiTyp("ZAM") Then
+            OtworzNaPodstawie()
+            Glo.mDokument.Dok_na_ZAM()
+            Glo.mDokument.Focus()
+            ' A receipt carries no buyer data, so the contractor picker is opened.
+            If typD.Typ = JakiTyp("PAR") Then Glo.mDokument.WybierzKontrahenta()
+        Else
+            MsgBox("Nieodpowiedni typ dokumentu. Wybierz fakturę, proformę lub paragon.")
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Final invoice of an order: a VAT invoice made from the selected order and linked to it, so
+    ''' saving it marks the order as paid and final.
+    ''' </summary>
+    Private Sub mnuFakturaKoncowa_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFakturaKoncowa.Click
+        If Tabelka.CurrentRowIndex < 0 Then Exit Sub
+        If Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0)) = 0 Then Exit Sub
+
+        Dim typD As New cDok(mBaza)
+        typD.CzyJest(Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0)))
+
+        If typD.Typ = JakiTyp("ZAM") Then
+            OtworzNaPodstawie()
+            Glo.mDokument.Dok_na_FV(CInt(Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))))
+            Glo.mDokument.Focus()
+        Else
+            MsgBox("Nieodpowiedni typ dokumentu. Wybierz zamówienie.")
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Advance invoice of the selected order, issued in frmZaliczka as the payment menu does for
+    ''' orders.
+    ''' </summary>
+    Private Sub mnuFakturaZaliczkowa_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFakturaZaliczkowa.Click
+        If Tabelka.CurrentRowIndex < 0 Then Exit Sub
+        If Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0)) = 0 Then Exit Sub
+
+        Dim typD As New cDok(mBaza)
+        typD.CzyJest(Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0)))
+
+        If typD.Typ = JakiTyp("ZAM") Then
+            Dim zaliczka As New frmZaliczka(mBaza, Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0)), 0)
+            zaliczka.ShowDialog()
+            Odswierz()
+        Else
+            MsgBox("Nieodpowiedni typ dokumentu. Wybierz zamówienie.")
+        End If
+    End Sub
+
+    Private Sub menuMarza_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuMarza.Click
+        DodajFM()
+    End Sub
+
+    Private Sub menuZestawieniProform_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuZestawieniProform.Click
+        Dim frmZestawienie As New frmZestawienieProform(mBaza, Glo)
+        frmZestawienie.MdiParent = mDanePodstawowe._MDI
+        frmZestawienie.Show()
+    End Sub
+
+    ''' <summary>
     ''' While the button is held down it shows its pressed image, and MouseUp restores the normal
     ''' one. The same applies to the other buttons below.
     ''' </summary>

@@ -34,6 +34,87 @@ Partial Public Class frmListaDok
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Opens the shared document form for a new document of the type whose Skrot is given, the
+    ''' same way DodajParagon does for "PAR".
+    ''' </summary>
+    Private Sub DodajTyp(ByVal Skrot As String)
+        Dim mTyp As New cTypDok(mBaza)
+        Dim TypId As Long
+        mTyp.Skrot = Skrot
+        mTyp.CzyJest()
+        TypId = mTyp.Id
+        Try
+            If Glo.mDokument.IsDisposed = True Then
+                Glo.mDokument = Nothing
+                Glo.mDokument = New Fakturka.frmDokument(mBaza, Glo)
+                Glo.mDokument.Wywolanie = Me
+                Glo.mDokument.MdiParent = Glo
+            End If
+            Glo.mDokument.Wywolanie = Me
+            Glo.mDokument.MdiParent = Glo
+            Glo.mDokument.Typ = TypId
+            Glo.mDokument.Show()
+            Glo.mDokument.Focus()
+            Glo.mdokument.odpal()
+        Catch
+            Glo.mDokument = New Fakturka.frmDokument(mBaza, Glo)
+            Glo.mDokument.Wywolanie = Me
+            Glo.mDokument.Typ = TypId
+            Glo.mDokument.MdiParent = Glo
+            Glo.mDokument.Show()
+            Glo.mdokument.odpal()
+        End Try
+    End Sub
+
+    Private Sub DodajC()
+        DodajTyp("FV")
+    End Sub
+
+    Private Sub DodajP()
+        DodajTyp("FPV")
+    End Sub
+
+    Private Sub DodajMP()
+        DodajTyp("FVMP")
+    End Sub
+
+    Private Sub DodajFM()
+        DodajTyp("FM")
+    End Sub
+
+    Private Sub DodajRachunekUproszczony()
+        DodajTyp("RUP")
+    End Sub
+
+    Private Sub DodajFVW()
+        DodajTyp("FVW")
+    End Sub
+
+    Private Sub DodajProformawWalucie()
+        DodajTyp("PFW")
+    End Sub
+
+    Private Sub DodajWDT()
+        DodajTyp("WDT")
+    End Sub
+
+    Private Sub DodajRachunek()
+        DodajTyp("RAC")
+    End Sub
+
+    Private Sub DodajRachunekwWalucie()
+        DodajTyp("RAW")
+    End Sub
+
+    Private Sub DodajProformaRachunek()
+        DodajTyp("PRR")
+    End Sub
+
+    Private Sub DodajZamowienie()
+        DodajTyp("ZAM")
+    End Sub
+
 #Region " Generatory /Pobierania"
 
     Private Sub btUsun_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btUsun.Click
@@ -93,6 +174,16 @@ Partial Public Class frmListaDok
 #End Region
 
 #Region " Funkcje"
+
+    ''' <summary>
+    ''' Returns the Id of the document type whose Skrot equals typ.
+    ''' </summary>
+    Private Function JakiTyp(ByVal typ As String) As Long
+        Dim TD As New cTypDok(mBaza)
+        TD.Skrot = typ
+        TD.CzyJest()
+        Return TD.Id
+    End Function
 
     Private Sub EdytujZAL()
         Dim zaliczka As New frmZaliczka(mBaza, Tabelka.Item(Tabelka.CurrentRowIndex, 0), 1)

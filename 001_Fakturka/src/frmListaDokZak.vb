@@ -273,7 +273,7 @@ Public Class frmListaDokZak
     Private Sub MenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem1.Click
         If Tabelka.CurrentRowIndex < 0 Then Exit Sub
         If Val(Tabelka(Tabelka.CurrentRowIndex, 0)) = 0 Then Exit Sub
-        Dim drk As New cDrukuj(mBaza, Val(Tabelka(Tabelka.CurrentRowIndex, 0)), Glo)
+        Dim drk As New cDrukuj(mBaza, CLng(Val(Tabelka(Tabelka.CurrentRowIndex, 0))), Glo)
         ' An "orginal" setting of 0 gives a plain preview and 1 gives original plus copy. Any
         ' other value shows nothing.
         Dim ret As Object = mDanePodstawowe.mParametry.CzyJest("orginal", 0)
@@ -307,7 +307,7 @@ Public Class frmListaDokZak
     Private Sub MenuItem7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem7.Click
         If Tabelka.CurrentRowIndex < 0 Then Exit Sub
         If Val(Tabelka(Tabelka.CurrentRowIndex, 0)) = 0 Then Exit Sub
-        Dim drk As New cDrukuj(mBaza, Val(Tabelka(Tabelka.CurrentRowIndex, 0)), Glo)
+        Dim drk As New cDrukuj(mBaza, CLng(Val(Tabelka(Tabelka.CurrentRowIndex, 0))), Glo)
         drk.Drukuj()
     End Sub
     Private Sub Tabelka_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Tabelka.KeyUp
@@ -405,13 +405,13 @@ Public Class frmListaDokZak
     Private Sub MenuItem8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem8.Click
         If Tabelka.CurrentRowIndex < 0 Then Exit Sub
         If Val(Tabelka(Tabelka.CurrentRowIndex, 0)) = 0 Then Exit Sub
-        Dim drk As New cDrukuj(mBaza, Val(Tabelka(Tabelka.CurrentRowIndex, 0)), Glo)
+        Dim drk As New cDrukuj(mBaza, CLng(Val(Tabelka(Tabelka.CurrentRowIndex, 0))), Glo)
         drk.DrukujKopie()
     End Sub
     Private Sub MenuItem9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem9.Click
         If Tabelka.CurrentRowIndex < 0 Then Exit Sub
         If Val(Tabelka(Tabelka.CurrentRowIndex, 0)) = 0 Then Exit Sub
-        Dim drk As New cDrukuj(mBaza, Val(Tabelka(Tabelka.CurrentRowIndex, 0)), Glo)
+        Dim drk As New cDrukuj(mBaza, CLng(Val(Tabelka(Tabelka.CurrentRowIndex, 0))), Glo)
         drk.DrukujDuplikat()
     End Sub
     Private Sub btKorekta_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btKorekta.Click
@@ -508,7 +508,7 @@ Public Class frmListaDokZak
     Private Sub MenuItem10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem10.Click
         If Tabelka.CurrentRowIndex < 0 Then Exit Sub
         If Val(Tabelka(Tabelka.CurrentRowIndex, 0)) = 0 Then Exit Sub
-        Dim drk As New cDrukuj(mBaza, Val(Tabelka(Tabelka.CurrentRowIndex, 0)), Glo)
+        Dim drk As New cDrukuj(mBaza, CLng(Val(Tabelka(Tabelka.CurrentRowIndex, 0))), Glo)
         drk.DrukujOryginalKopie()
 
     End Sub

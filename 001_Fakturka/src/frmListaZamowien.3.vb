@@ -39,6 +39,58 @@ Partial Public Class frmListaZamowien
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Opens the shared document form for a new document of the type whose Skrot is given, the
+    ''' same way DodajParagon does for "PAR".
+    ''' </summary>
+    Private Sub DodajTyp(ByVal Skrot As String)
+        Dim typ As Long
+        Dim Tdok As cTypDok
+        Tdok = New cTypDok(mBaza)
+        Tdok.Skrot = Skrot
+        Tdok.CzyJest()
+        typ = Tdok.Id
+
+        Try
+            If Glo.mDokument.IsDisposed = True Then
+                Glo.mDokument = Nothing
+                Glo.mDokument = New frmDokument(mBaza, Glo)
+                Glo.mDokument.Wywolanie = Me
+                Glo.mDokument.MdiParent = Glo
+            End If
+            Glo.mDokument.Wywolanie = Me
+            Glo.mDokument.MdiParent = Glo
+            Glo.mDokument.Typ = typ
+            Glo.mDokument.Show()
+            Glo.mDokument.Focus()
+
+            Glo.mdokument.odpal()
+        Catch
+            Glo.mDokument = New frmDokument(mBaza, Glo)
+            Glo.mDokument.Wywolanie = Me
+            Glo.mDokument.Typ = typ
+            Glo.mDokument.MdiParent = Glo
+            Glo.mDokument.Show()
+            Glo.mdokument.odpal()
+        End Try
+    End Sub
+
+    Private Sub DodajP()
+        DodajTyp("FPV")
+    End Sub
+
+    Private Sub DodajMP()
+        DodajTyp("FVMP")
+    End Sub
+
+    Private Sub DodajFVW()
+        DodajTyp("FVW")
+    End Sub
+
+    Private Sub DodajWDT()
+        DodajTyp("WDT")
+    End Sub
+
     Private Sub btUsun_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btUsun.Click
         UsunC()
     End Sub
@@ -174,7 +226,7 @@ Partial Public Class frmListaZamowien
     Private Sub MenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem1.Click
         If Tabelka.CurrentRowIndex < 0 Then Exit Sub
         If Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0)) = 0 Then Exit Sub
-        Dim drukuj As New cDrukuj(mBaza, Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0)), Glo)
+        Dim drukuj As New cDrukuj(mBaza, CLng(Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))), Glo)
         ' The parameter "orginal" defaults to 0. A value of 0 gives a plain preview and 1 an
         ' original/copy preview. Any other value shows nothing.
         Dim czy As Object = mDanePodstawowe.mParametry.CzyJest("orginal", 0)
@@ -215,13 +267,13 @@ Partial Public Class frmListaZamowien
 
 
             If html.Wydruk() = 0 Then
-                Dim wyd As New cDrukuj(mBaza, Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0)), Glo)
+                Dim wyd As New cDrukuj(mBaza, CLng(Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))), Glo)
                 wyd.Drukuj()
             End If
 
 
         Else
-            Dim wyd As New cDrukuj(mBaza, Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0)), Glo)
+            Dim wyd As New cDrukuj(mBaza, CLng(Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))), Glo)
             wyd.Drukuj()
 
         End If

@@ -86,14 +86,14 @@ Partial Public Class frmListaZamowien
     Private Sub MenuItem8_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem8.Click
         If Tabelka.CurrentRowIndex < 0 Then Exit Sub
         If Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0)) = 0 Then Exit Sub
-        Dim cDrukuj As New cDrukuj(mBaza, Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0)), Glo)
+        Dim cDrukuj As New cDrukuj(mBaza, CLng(Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))), Glo)
         cDrukuj.DrukujKopie()
     End Sub
 
     Private Sub MenuItem9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem9.Click
         If Tabelka.CurrentRowIndex < 0 Then Exit Sub
         If Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0)) = 0 Then Exit Sub
-        Dim cDrukuj As New cDrukuj(mBaza, Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0)), Glo)
+        Dim cDrukuj As New cDrukuj(mBaza, CLng(Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))), Glo)
         cDrukuj.DrukujDuplikat()
     End Sub
 
@@ -223,7 +223,7 @@ Partial Public Class frmListaZamowien
     Private Sub MenuItem10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem10.Click
         If Tabelka.CurrentRowIndex < 0 Then Exit Sub
         If Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0)) = 0 Then Exit Sub
-        Dim cDrukuj As New cDrukuj(mBaza, Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0)), Glo)
+        Dim cDrukuj As New cDrukuj(mBaza, CLng(Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))), Glo)
         cDrukuj.DrukujOryginalKopie()
     End Sub
 

@@ -57,6 +57,21 @@ Module mDanePodstawowe
     Public Zakupy As Integer = 0
     Public Magazyn As Integer = 0
 
+    ''' <summary>
+    ''' Licence levels held in Licencja: 0 is the unlicensed (demo) program, the activation sets 1.
+    ''' </summary>
+    Public Enum TypeLicencji
+        Demo = 0
+    End Enum
+
+    ''' <summary>
+    ''' Values of Zakupy: the activation sets 1 for the purchases module, whose payments are kept
+    ''' as finance documents.
+    ''' </summary>
+    Public Enum enum_Zakupy
+        Ksiegowosc = 1
+    End Enum
+
 
     'VERSIA DO WERBOWANIE
     Public Demo2 As Integer = 0

@@ -1,42 +1,435 @@
 ' Stand-in for the FastReport reporting library, which no package registry here serves.
+' It keeps only what the program calls: a report loads its template (the pages named in it),
+' takes parameter values and the DataSet the form filled, and Prepare lays them out plainly as
+' text lines paged to Page1's paper size and margins. The prepared pages are drawn by the
+' preview control, printed through PrintDocument and written by the HTML, PDF, XLSX and DOCX
+' exports.
+Imports System.Drawing
+Imports System.Drawing.Printing
+Imports System.Windows.Forms
+
 Namespace FastReport
-    Public Class Report
-    End Class
+
+    ''' <summary>A page of the report template. Sizes and margins are in millimetres.</summary>
     Public Class ReportPage
+        Public Name As String
+        Private _landscape As Boolean
+
+        Public Property PaperWidth As Single = 210
+        Public Property PaperHeight As Single = 297
+        Public Property LeftMargin As Single = 10
+        Public Property RightMargin As Single = 10
+        Public Property TopMargin As Single = 10
+        Public Property BottomMargin As Single = 10
+
+        ''' <summary>Turning the page swaps its width and height.</summary>
+        Public Property Landscape As Boolean
+            Get
+                Return _landscape
+            End Get
+            Set(ByVal value As Boolean)
+                If value <> _landscape Then
+                    Dim w As Single = PaperWidth
+                    PaperWidth = PaperHeight
+                    PaperHeight = w
+                    _landscape = value
+                End If
+            End Set
+        End Property
+    End Class
+
+    ''' <summary>How Print sends the report: which printer (the default one when empty), whether
+    ''' the print dialog is shown first, and how many copies.</summary>
+    Public Class PrintSettings
+        Public Property Printer As String = ""
+        Public Property ShowDialog As Boolean = True
+        Public Property Copies As Integer = 1
+    End Class
+
+    Public Class Report
+        Inherits System.ComponentModel.Component
+        Implements System.ComponentModel.ISupportInitialize
+
+        Private ReadOnly _pages As New List(Of ReportPage)
+        Private ReadOnly _parameters As New List(Of KeyValuePair(Of String, Object))
+        Private ReadOnly _data As New List(Of System.Data.DataTable)
+        Private _preview As FastReport.Preview.PreviewControl
+        Private _resource As String
+
+        ''' <summary>The pages Prepare made; Nothing until then.</summary>
+        Friend PreparedPages As List(Of FastReport.Preview.PreparedPage)
+
+        Public ReadOnly Property PrintSettings As New PrintSettings
+        Public Property FileName As String = ""
+
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+        End Sub
+
+        ''' <summary>The template as the designer stores it; setting it loads it.</summary>
+        Public Property ReportResourceString As String
+            Get
+                Return _resource
+            End Get
+            Set(ByVal value As String)
+                LoadFromString(value)
+            End Set
+        End Property
+
+        ''' <summary>Loads a template: an XML Report element holding ReportPage elements.</summary>
+        Public Sub LoadFromString(ByVal s As String)
+            Dim doc As New System.Xml.XmlDocument
+            doc.LoadXml(s)
+            _pages.Clear()
+            For Each el As System.Xml.XmlElement In doc.DocumentElement.GetElementsByTagName("ReportPage")
+                _pages.Add(New ReportPage With {.Name = el.GetAttribute("Name")})
+            Next
+            _resource = s
+            PreparedPages = Nothing
+        End Sub
+
+        Public Function FindObject(ByVal name As String) As Object
+            For Each p As ReportPage In _pages
+                If p.Name = name Then Return p
+            Next
+            Return Nothing
+        End Function
+
+        ''' <summary>Sets a parameter, replacing a value set before under the same name.</summary>
+        Public Sub SetParameterValue(ByVal name As String, ByVal value As Object)
+            For i As Integer = 0 To _parameters.Count - 1
+                If _parameters(i).Key = name Then
+                    _parameters(i) = New KeyValuePair(Of String, Object)(name, value)
+                    Return
+                End If
+            Next
+            _parameters.Add(New KeyValuePair(Of String, Object)(name, value))
+        End Sub
+
+        ''' <summary>Registers every table of the DataSet; a table replaces one registered before
+        ''' under the same name.</summary>
+        Public Sub RegisterData(ByVal data As System.Data.DataSet)
+            For Each t As System.Data.DataTable In data.Tables
+                _data.RemoveAll(Function(d) d.TableName = t.TableName)
+                _data.Add(t)
+            Next
+        End Sub
+
+        ''' <summary>The control ShowPrepared shows the pages in.</summary>
+        Public Property Preview As FastReport.Preview.PreviewControl
+            Get
+                Return _preview
+            End Get
+            Set(ByVal value As FastReport.Preview.PreviewControl)
+                _preview = value
+                If value IsNot Nothing Then value.Report = Me
+            End Set
+        End Property
+
+        ''' <summary>Lays out the parameters (name: value) and then each registered table, its
+        ''' column names and its rows, in pages of the first template page's size.</summary>
+        Public Function Prepare() As Boolean
+            Dim page As ReportPage = If(_pages.Count > 0, _pages(0), New ReportPage)
+            Dim lines As New List(Of FastReport.Preview.PreparedLine)
+            For Each p As KeyValuePair(Of String, Object) In _parameters
+                Dim text As String = If(p.Value Is Nothing, "", p.Value.ToString())
+                Dim parts() As String = text.Replace(vbCr, "").Split(ChrW(10))
+                lines.Add(New FastReport.Preview.PreparedLine(False, p.Key & ": " & parts(0)))
+                For i As Integer = 1 To parts.Length - 1
+                    lines.Add(New FastReport.Preview.PreparedLine(False, "    " & parts(i)))
+                Next
+            Next
+            For Each t As System.Data.DataTable In _data
+                lines.Add(New FastReport.Preview.PreparedLine(False, ""))
+                lines.Add(New FastReport.Preview.PreparedLine(True, t.TableName))
+                Dim names(t.Columns.Count - 1) As String
+                For c As Integer = 0 To names.Length - 1
+                    names(c) = t.Columns(c).ColumnName
+                Next
+                lines.Add(New FastReport.Preview.PreparedLine(True, names))
+                For Each r As System.Data.DataRow In t.Rows
+                    If r.RowState = System.Data.DataRowState.Deleted Then Continue For
+                    Dim cells(names.Length - 1) As String
+                    For c As Integer = 0 To cells.Length - 1
+                        cells(c) = Convert.ToString(r(c))
+                    Next
+                    lines.Add(New FastReport.Preview.PreparedLine(False, cells))
+                Next
+            Next
+
+            Dim perPage As Integer = Math.Max(1, CInt(Math.Floor((page.PaperHeight - page.TopMargin - page.BottomMargin) / FastReport.Preview.PreparedPage.LineHeight)))
+            PreparedPages = New List(Of FastReport.Preview.PreparedPage)
+            Dim current As FastReport.Preview.PreparedPage = Nothing
+            For Each l As FastReport.Preview.PreparedLine In lines
+                If current Is Nothing OrElse current.Lines.Count >= perPage Then
+                    current = New FastReport.Preview.PreparedPage(page)
+                    PreparedPages.Add(current)
+                End If
+                current.Lines.Add(l)
+            Next
+            If current Is Nothing Then PreparedPages.Add(New FastReport.Preview.PreparedPage(page))
+            Return True
+        End Function
+
+        ''' <summary>Shows the prepared pages in Preview, or in a window of its own when no
+        ''' preview control was set.</summary>
+        Public Sub ShowPrepared()
+            If PreparedPages Is Nothing Then Prepare()
+            If _preview IsNot Nothing Then
+                _preview.Report = Me
+                Return
+            End If
+            Using f As New Form
+                Dim pc As New FastReport.Preview.PreviewControl With {.Dock = DockStyle.Fill}
+                f.Text = FileName
+                f.Size = New Size(900, 700)
+                f.Controls.Add(pc)
+                pc.Report = Me
+                f.ShowDialog()
+            End Using
+        End Sub
+
+        ''' <summary>Prints the prepared pages (preparing them first if needed) with
+        ''' PrintSettings.</summary>
+        Public Sub Print()
+            If PreparedPages Is Nothing Then Prepare()
+            Dim pages As List(Of FastReport.Preview.PreparedPage) = PreparedPages
+            Dim index As Integer = 0
+            Using doc As New PrintDocument
+                doc.DocumentName = If(FileName = "", "Report", FileName)
+                If PrintSettings.Printer <> "" Then doc.PrinterSettings.PrinterName = PrintSettings.Printer
+                doc.PrinterSettings.Copies = CShort(Math.Max(1, PrintSettings.Copies))
+                Dim first As FastReport.Preview.PreparedPage = pages(0)
+                doc.DefaultPageSettings.Landscape = False
+                doc.DefaultPageSettings.PaperSize = New PaperSize("Custom", CInt(first.Width / 0.254), CInt(first.Height / 0.254))
+                doc.DefaultPageSettings.Margins = New Margins(0, 0, 0, 0)
+                AddHandler doc.PrintPage,
+                    Sub(sender As Object, e As PrintPageEventArgs)
+                        e.Graphics.PageUnit = GraphicsUnit.Millimeter
+                        pages(index).Draw(e.Graphics)
+                        index += 1
+                        e.HasMorePages = index < pages.Count
+                    End Sub
+                AddHandler doc.BeginPrint, Sub(sender As Object, e As PrintEventArgs) index = 0
+                If PrintSettings.ShowDialog Then
+                    Using dlg As New PrintDialog
+                        dlg.Document = doc
+                        dlg.UseEXDialog = True
+                        If dlg.ShowDialog() <> DialogResult.OK Then Return
+                    End Using
+                End If
+                doc.Print()
+            End Using
+        End Sub
+
+        ''' <summary>Writes the prepared pages to a file in the exporter's format.</summary>
+        Public Sub Export(ByVal export As FastReport.Export.ExportBase, ByVal fileName As String)
+            If PreparedPages Is Nothing Then Prepare()
+            export.Write(PreparedPages, fileName, Me.FileName)
+        End Sub
     End Class
 End Namespace
+
+' The program imports FastReport.Data; no type of it is called.
 Namespace FastReport.Data
 End Namespace
+
 Namespace FastReport.Preview
+
+    ''' <summary>One line of a prepared page: its cells side by side; a bold line is a title or
+    ''' the column names of a table.</summary>
+    Public Class PreparedLine
+        Public ReadOnly Bold As Boolean
+        Public ReadOnly Cells() As String
+        Public Sub New(ByVal bold As Boolean, ByVal ParamArray cells() As String)
+            Me.Bold = bold
+            Me.Cells = cells
+        End Sub
+    End Class
+
+    ''' <summary>A prepared page: paper size and margins in millimetres and its lines.</summary>
+    Public Class PreparedPage
+        Public Const LineHeight As Single = 5
+        Public Const FontSize As Single = 3 ' millimetres, about 8.5 points
+        Public ReadOnly Width, Height, LeftMargin, RightMargin, TopMargin, BottomMargin As Single
+        Public ReadOnly Lines As New List(Of PreparedLine)
+
+        Public Sub New(ByVal page As ReportPage)
+            Width = page.PaperWidth : Height = page.PaperHeight
+            LeftMargin = page.LeftMargin : RightMargin = page.RightMargin
+            TopMargin = page.TopMargin : BottomMargin = page.BottomMargin
+        End Sub
+
+        ''' <summary>The left edge of each cell of a line, and at the end the right margin, in
+        ''' millimetres. A single cell takes the whole width.</summary>
+        Public Function CellEdges(ByVal line As PreparedLine) As Single()
+            Dim n As Integer = Math.Max(1, line.Cells.Length)
+            Dim w As Single = (Width - LeftMargin - RightMargin) / n
+            Dim edges(n) As Single
+            For i As Integer = 0 To n
+                edges(i) = LeftMargin + i * w
+            Next
+            Return edges
+        End Function
+
+        ''' <summary>Draws the page on a Graphics whose world unit is one millimetre, each cell
+        ''' clipped to its width.</summary>
+        Public Sub Draw(ByVal g As Graphics)
+            Using regular As New Font("Arial", FontSize, FontStyle.Regular, GraphicsUnit.World),
+                  bold As New Font("Arial", FontSize, FontStyle.Bold, GraphicsUnit.World),
+                  format As New StringFormat(StringFormatFlags.NoWrap)
+                format.Trimming = StringTrimming.Character
+                Dim y As Single = TopMargin
+                For Each l As PreparedLine In Lines
+                    Dim edges() As Single = CellEdges(l)
+                    For c As Integer = 0 To l.Cells.Length - 1
+                        Dim r As New RectangleF(edges(c), y, edges(c + 1) - edges(c) - 1, LineHeight)
+                        g.DrawString(l.Cells(c), If(l.Bold, bold, regular), Brushes.Black, r, format)
+                    Next
+                    y += LineHeight
+                Next
+            End Using
+        End Sub
+    End Class
+
+    ''' <summary>Shows the prepared pages of Report one at a time, with paging, zoom and
+    ''' printing.</summary>
     Public Class PreviewControl
         Inherits System.Windows.Forms.UserControl
+
+        Private _report As Report
+        Private _pageNo As Integer = 1
+        Private _zoom As Single = 1
+        Private _pageOffset As New Point(10, 10)
+
         Public Event PageChanged As System.EventHandler
+
+        Public Property ToolbarVisible As Boolean = True
+        Public Property StatusbarVisible As Boolean = True
+        Public Property UIStyle As FastReport.Utils.UIStyle
+
+        Public Sub New()
+            DoubleBuffered = True
+            AutoScroll = True
+            BackColor = SystemColors.AppWorkspace
+        End Sub
+
+        ''' <summary>The report whose prepared pages are shown; setting it goes to page 1.</summary>
+        Public Property Report As Report
+            Get
+                Return _report
+            End Get
+            Set(ByVal value As Report)
+                _report = value
+                _pageNo = 1
+                UpdateView()
+                RaiseEvent PageChanged(Me, EventArgs.Empty)
+            End Set
+        End Property
+
+        ''' <summary>Where the page's top left corner sits in the control, in pixels.</summary>
+        Public Property PageOffset As Point
+            Get
+                Return _pageOffset
+            End Get
+            Set(ByVal value As Point)
+                _pageOffset = value
+                UpdateView()
+            End Set
+        End Property
+
+        Private ReadOnly Property PageCount As Integer
+            Get
+                If _report Is Nothing OrElse _report.PreparedPages Is Nothing Then Return 0
+                Return _report.PreparedPages.Count
+            End Get
+        End Property
+
+        ''' <summary>The page shown, from 1; out-of-range numbers are brought into range.</summary>
+        Public Property PageNo As Integer
+            Get
+                Return _pageNo
+            End Get
+            Set(ByVal value As Integer)
+                value = Math.Max(1, Math.Min(value, Math.Max(1, PageCount)))
+                If value = _pageNo Then Return
+                _pageNo = value
+                UpdateView()
+                RaiseEvent PageChanged(Me, EventArgs.Empty)
+            End Set
+        End Property
+
+        Public Sub First()
+            PageNo = 1
+        End Sub
+        Public Sub Prior()
+            PageNo = _pageNo - 1
+        End Sub
+        Public Sub [Next]()
+            PageNo = _pageNo + 1
+        End Sub
+        Public Sub Last()
+            PageNo = PageCount
+        End Sub
+
+        Public Sub ZoomIn()
+            _zoom = Math.Min(_zoom * 1.25F, 8)
+            UpdateView()
+        End Sub
+        Public Sub ZoomOut()
+            _zoom = Math.Max(_zoom / 1.25F, 0.1F)
+            UpdateView()
+        End Sub
+
+        ''' <summary>Prints the report's prepared pages with its PrintSettings.</summary>
+        Public Sub Print()
+            If PageCount > 0 Then _report.Print()
+        End Sub
+
+        ''' <summary>Pixels per millimetre at the current zoom.</summary>
+        Private ReadOnly Property PixelsPerMm As Single
+            Get
+                Return _zoom * 96.0F / 25.4F
+            End Get
+        End Property
+
+        Private Sub UpdateView()
+            If PageCount > 0 Then
+                Dim p As PreparedPage = _report.PreparedPages(_pageNo - 1)
+                AutoScrollMinSize = New Size(CInt(p.Width * PixelsPerMm) + 2 * _pageOffset.X, CInt(p.Height * PixelsPerMm) + 2 * _pageOffset.Y)
+            End If
+            Invalidate()
+        End Sub
+
+        Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+            MyBase.OnPaint(e)
+            If PageCount = 0 Then Return
+            Dim p As PreparedPage = _report.PreparedPages(_pageNo - 1)
+            Dim g As Graphics = e.Graphics
+            Dim state As Drawing2D.GraphicsState = g.Save()
+            g.TranslateTransform(AutoScrollPosition.X + _pageOffset.X, AutoScrollPosition.Y + _pageOffset.Y)
+            g.ScaleTransform(PixelsPerMm, PixelsPerMm)
+            g.FillRectangle(Brushes.White, 0, 0, p.Width, p.Height)
+            Using pen As New Pen(Color.Gray, 0)
+                g.DrawRectangle(pen, 0, 0, p.Width, p.Height)
+            End Using
+            p.Draw(g)
+            g.Restore(state)
+        End Sub
     End Class
 End Namespace
+
 Namespace FastReport.Utils
     Public Enum UIStyle
         VisualStudio
+        VisualStudio2005
     End Enum
 End Namespace
+
 Namespace FastReport.Export
-    Public Class ExportBase
-    End Class
-End Namespace
-Namespace FastReport.Export.Pdf
-    Public Class PDFExport
-        Inherits FastReport.Export.ExportBase
-    End Class
-End Namespace
-Namespace FastReport.Export.Html
-    Public Class HTMLExport
-        Inherits FastReport.Export.ExportBase
-    End Class
-End Namespace
-Namespace FastReport.Export.OoXML
-    Public Class Excel2007Export
-        Inherits FastReport.Export.ExportBase
-    End Class
-    Public Class Word2007Export
-        Inherits FastReport.Export.ExportBase
+    ''' <summary>Writes prepared pages to a file in one format.</summary>
+    Public MustInherit Class ExportBase
+        Friend MustOverride Sub Write(ByVal pages As List(Of FastReport.Preview.PreparedPage), ByVal fileName As String, ByVal title As String)
     End Class
 End Namespace
