@@ -784,6 +784,19 @@ Public Class frmPrzelewUrzad
     End Sub
 
     ''' <summary>
+    ''' Attached by AddHandler to each new document. A sheet holds two slips, the second 148 layout
+    ''' units (half an A4 page) below the first. The four-part form takes two sheets: page 1 the bank
+    ''' and payer parts, page 2 the parts for the two banks.
+    ''' </summary>
+    Private Sub _PDoc_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
+        ee = e
+        _currentPage = _currentPage + 1
+        WydrukKarty(0)
+        WydrukKarty(148)
+        e.HasMorePages = (_currentPage < 2)
+    End Sub
+
+    ''' <summary>
     ''' Layout coordinates are multiplied by 3.9 into page units, e.g. x 37 becomes 144 after CLng.
     ''' The RectangleF literals in WydrukKarty are written already scaled, e.g. 148.2 = 38 * 3.9, so
     ''' moving a box means changing its scaled literal too.

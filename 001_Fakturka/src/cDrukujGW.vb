@@ -788,6 +788,101 @@ Partial Public Class cDrukujGW
     End Sub
 
     ''' <summary>
+    ''' Attached by AddHandler in Drukuj and Podglad. Page 1 carries the logo, title, sale date,
+    ''' seller and buyer; every page carries the header, the table heading, as many items and lines
+    ''' of the warranty terms as fit, and the footer. When printing (not previewing), the whole
+    ''' card is repeated iloscKopii times as copies.
+    ''' </summary>
+    Private Sub _PDoc_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs)
+        ee = e
+        _currentPage = _currentPage + 1
+        ' Each print or preview pass starts again with a new card.
+        If _currentPage = 1 Then _currentPageK = 0
+        _currentPageK = _currentPageK + 1
+
+        leftMargin = e.MarginBounds.Left
+        rightMargin = e.MarginBounds.Right
+        topMargin = e.MarginBounds.Top
+        bottomMargin = e.MarginBounds.Bottom
+        pageWidth = e.MarginBounds.Width
+        pageHeight = e.MarginBounds.Height
+        bodyFontHeight = _bodyFont.GetHeight(e.Graphics)
+        headerHeight = _headerFont.GetHeight(e.Graphics)
+        footerHeight = _SmallFont.GetHeight(e.Graphics)
+        ReportheaderR = New RectangleF(leftMargin, topMargin, pageWidth, headerHeight)
+        bodyR = New RectangleF(leftMargin, topMargin + headerHeight, pageWidth, pageHeight - headerHeight - footerHeight)
+        ReportFooterR = New RectangleF(leftMargin, bottomMargin - footerHeight, pageWidth, footerHeight)
+        ' The last body line leaves room for the footer.
+        linesPerPage = CLng(Math.Floor((bottomMargin - footerHeight - topMargin) / bodyFontHeight)) - 1
+
+        currentLine = 2
+        Naglowek()
+
+        Dim x2 As Long = CLng((pageWidth - 3) / 2)
+        Dim y2 As Long = CLng(bodyFontHeight * 3)
+
+        If _currentPageK = 1 Then
+            ' A new pass over the items, so preview and print each start from the first one.
+            Poz.Poczatek()
+            Lp = 0
+            pozycjaOpisu = 0
+            logo(x2, y2 * 3)
+            Faktura2(x2, y2, currentLine)
+            Oryginal2(x2, y2, currentLine + 3)
+            DataSp2(x2, y2, currentLine + 6)
+            currentLine = currentLine + 10
+            Dim wys As Long = Sprzedawca(x2, y2)
+            Nabywca(x2, y2)
+            currentLine = currentLine + wys + 1
+        End If
+
+        Tabelka()
+        currentLine = currentLine + 2
+
+        Do While Not Poz.CzyKoniec
+            If currentLine >= linesPerPage Then
+                e.HasMorePages = True
+                Stopka()
+                Exit Sub
+            End If
+            Lp = Lp + 1
+            Pozycje(Lp)
+            currentLine = currentLine + 1
+            Poz.Nastepny()
+        Loop
+
+        currentLine = currentLine + 1
+        Do While pozycjaOpisu <= UBound(daneOpisu)
+            If currentLine >= linesPerPage Then
+                e.HasMorePages = True
+                Stopka()
+                Exit Sub
+            End If
+            Opis(pozycjaOpisu)
+            pozycjaOpisu = pozycjaOpisu + 1
+        Loop
+
+        ' The signature block needs six lines.
+        If currentLine + 6 >= linesPerPage Then
+            e.HasMorePages = True
+            Stopka()
+            Exit Sub
+        End If
+        Podpis()
+
+        ' The copies follow the original only on paper; the preview shows the original.
+        If _podglad = 0 And _iloscKopii < iloscKopii Then
+            _iloscKopii = _iloscKopii + 1
+            _Oryginal = 2
+            _currentPageK = 0
+            e.HasMorePages = True
+        Else
+            e.HasMorePages = False
+        End If
+        Stopka()
+    End Sub
+
+    ''' <summary>
     ''' Runs before every print or preview pass. Resetting _currentPage and pozycjaOpisu here means
     ''' a print started from the preview begins again at page 1 and at the first line of the terms.
     ''' </summary>

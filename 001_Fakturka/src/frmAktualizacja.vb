@@ -26,6 +26,19 @@ Public Class frmAktualizacja
         End If
         Me.Close()
     End Sub
+    ''' <summary>
+    ''' Runs WatekZip.Wczytaj (download, backup of the old version) on its own thread, so the form
+    ''' stays responsive and the Zatrzymaj button can stop it. WatekZip re-enables the buttons
+    ''' itself when it finishes.
+    ''' </summary>
+    Private Sub btStart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        oWatekZip = New WatekZip
+        oWatekZip.Obj = Me
+        otter = New System.Threading.ThreadStart(AddressOf oWatekZip.Wczytaj)
+        oThread = New System.Threading.Thread(otter)
+        btZatrzymaj.Visible = True
+        oThread.Start()
+    End Sub
     Private Sub btZatrzymaj_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btZatrzymaj.Click
         Try
             oThread.Suspend()

@@ -747,6 +747,18 @@ Public Class frmPrzelewZus
 
     End Sub
     ''' <summary>
+    ''' One sheet with two slips: the payer's part on top and the bank's part 148 layout units (half
+    ''' an A4 page) below it.
+    ''' </summary>
+    Private Sub _PDoc_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles _PDoc.PrintPage
+        ee = e
+        _currentPage = _currentPage + 1
+        WydrukKarty(0)
+        WydrukKarty(148)
+        e.HasMorePages = False
+    End Sub
+
+    ''' <summary>
     ''' x and y give the start point and szer and wys the offset to the end, all in layout units.
     ''' Negative offsets draw left or up, as the corner marks use. CLng rounds each scaled value to
     ''' the nearest whole unit, ties to even.

@@ -173,7 +173,7 @@ Namespace FastReport.Export.OoXML
             zip.Add("_rels/.rels", "<?xml version=""1.0"" encoding=""UTF-8"" standalone=""yes""?><Relationships xmlns=""http://schemas.openxmlformats.org/package/2006/relationships""><Relationship Id=""rId1"" Type=""http://schemas.openxmlformats.org/officeDocument/2006/relationships/officeDocument"" Target=""xl/workbook.xml""/></Relationships>")
             zip.Add("xl/workbook.xml", "<?xml version=""1.0"" encoding=""UTF-8"" standalone=""yes""?><workbook xmlns=""http://schemas.openxmlformats.org/spreadsheetml/2006/main"" xmlns:r=""http://schemas.openxmlformats.org/officeDocument/2006/relationships""><sheets><sheet name=""Page1"" sheetId=""1"" r:id=""rId1""/></sheets></workbook>")
             zip.Add("xl/_rels/workbook.xml.rels", "<?xml version=""1.0"" encoding=""UTF-8"" standalone=""yes""?><Relationships xmlns=""http://schemas.openxmlformats.org/package/2006/relationships""><Relationship Id=""rId1"" Type=""http://schemas.openxmlformats.org/officeDocument/2006/relationships/worksheet"" Target=""worksheets/sheet1.xml""/><Relationship Id=""rId2"" Type=""http://schemas.openxmlformats.org/officeDocument/2006/relationships/styles"" Target=""styles.xml""/></Relationships>")
-            zip.Add("xl/styles.xml", "<?xml version=""1.0"" encoding=""UTF-8"" standalone=""yes""?><styleSheet xmlns=""http://schemas.openxmlformats.org/spreadsheetml/2006/main""><fonts count=""2""><font><sz val=""10""/><name val=""Arial""/></font><font><b/><sz val=""10""/><name val=""Arial""/></font></fonts><fills count=""2""><fill><patternFill patternType=""none""/></fill><fill><patternFill patternType=""gray125""/></fill></fills><borders count=""1""><border><left/><right/><top/><bottom/><diagonal/></border></borders><cellStyleXfs count=""1""><xf numFmtId=""0"" fontId=""0"" fillId=""0"" borderId=""0""/></cellStyleXfs><cellXfs count=""2""><xf numFmtId=""0"" fontId=""0"" fillId=""0"" borderId=""0"" xfId=""0""/><xf numFmtId=""0"" fontId=""1"" fillId=""0"" borderId=""0"" xfId=""0"" applyFont=""1""/></cellXfs></styleSheet>")
+            zip.Add("xl/styles.xml", "<?xml version=""1.0"" encoding=""UTF-8"" standalone=""yes""?><styleSheet xmlns=""http://schemas.openxmlformats.org/spreadsheetml/2006/main""><fonts count=""2""><font><sz val=""10""/><name val=""Arial""/></font><font><b/><sz val=""10""/><name val=""Arial""/></font></fonts><fills count=""2""><fill><patternFill patternType=""none""/></fill><fill><patternFill patternType=""gray125""/></fill></fills><borders count=""1""><border><left/><right/><top/><bottom/><diagonal/></border></borders><cellStyleXfs count=""1""><xf numFmtId=""0"" fontId=""0"" fillId=""0"" borderId=""0""/></cellStyleXfs><cellXfs count=""2""><xf numFmtId=""0"" fontId=""0"" fillId=""0"" borderId=""0"" xfId=""0""/><xf numFmtId=""0"" fontId=""1"" fillId=""0"" borderId=""0"" xfId=""0"" applyFont=""1""/></cellXfs><cellStyles count=""1""><cellStyle name=""Normal"" xfId=""0"" builtinId=""0""/></cellStyles></styleSheet>")
             zip.Add("xl/worksheets/sheet1.xml", "<?xml version=""1.0"" encoding=""UTF-8"" standalone=""yes""?><worksheet xmlns=""http://schemas.openxmlformats.org/spreadsheetml/2006/main""><sheetData>" & rows.ToString() & "</sheetData></worksheet>")
             zip.Save(fileName)
         End Sub
@@ -200,16 +200,33 @@ Namespace FastReport.Export.OoXML
             Dim body As New StringBuilder
             For i As Integer = 0 To pages.Count - 1
                 Dim p As PreparedPage = pages(i)
-                body.Append("<w:tbl><w:tblPr><w:tblW w:w=""0"" w:type=""auto""/></w:tblPr>")
-                For Each l As PreparedLine In p.Lines
-                    body.Append("<w:tr>")
-                    Dim edges() As Single = p.CellEdges(l)
-                    For c As Integer = 0 To l.Cells.Length - 1
-                        body.Append("<w:tc><w:tcPr><w:tcW w:w=""" & CInt((edges(c + 1) - edges(c)) * twip) & """ w:type=""dxa""/></w:tcPr><w:p><w:r>" & If(l.Bold, "<w:rPr><w:b/></w:rPr>", "") & "<w:t xml:space=""preserve"">" & Xml(l.Cells(c)) & "</w:t></w:r></w:p></w:tc>")
+                ' A line of one cell becomes a paragraph; a run of lines with the same number of
+                ' cells becomes a table with that many equal columns.
+                Dim k As Integer = 0
+                While k < p.Lines.Count
+                    Dim l As PreparedLine = p.Lines(k)
+                    If l.Cells.Length <= 1 Then
+                        body.Append("<w:p>" & Run(If(l.Cells.Length = 1, l.Cells(0), ""), l.Bold) & "</w:p>")
+                        k += 1
+                        Continue While
+                    End If
+                    Dim n As Integer = l.Cells.Length
+                    Dim colWidth As Integer = CInt((p.Width - p.LeftMargin - p.RightMargin) / n * twip)
+                    body.Append("<w:tbl><w:tblPr><w:tblW w:w=""0"" w:type=""auto""/><w:tblBorders><w:top w:val=""single"" w:sz=""4""/><w:left w:val=""single"" w:sz=""4""/><w:bottom w:val=""single"" w:sz=""4""/><w:right w:val=""single"" w:sz=""4""/><w:insideH w:val=""single"" w:sz=""4""/><w:insideV w:val=""single"" w:sz=""4""/></w:tblBorders></w:tblPr><w:tblGrid>")
+                    For c As Integer = 1 To n
+                        body.Append("<w:gridCol w:w=""" & colWidth & """/>")
                     Next
-                    body.Append("</w:tr>")
-                Next
-                body.Append("</w:tbl>")
+                    body.Append("</w:tblGrid>")
+                    While k < p.Lines.Count AndAlso p.Lines(k).Cells.Length = n
+                        body.Append("<w:tr>")
+                        For Each cell As String In p.Lines(k).Cells
+                            body.Append("<w:tc><w:tcPr><w:tcW w:w=""" & colWidth & """ w:type=""dxa""/></w:tcPr><w:p>" & Run(cell, p.Lines(k).Bold) & "</w:p></w:tc>")
+                        Next
+                        body.Append("</w:tr>")
+                        k += 1
+                    End While
+                    body.Append("</w:tbl>")
+                End While
                 Dim sect As String = "<w:sectPr><w:pgSz w:w=""" & CInt(p.Width * twip) & """ w:h=""" & CInt(p.Height * twip) & """" & If(p.Width > p.Height, " w:orient=""landscape""", "") & "/><w:pgMar w:top=""" & CInt(p.TopMargin * twip) & """ w:right=""" & CInt(p.RightMargin * twip) & """ w:bottom=""" & CInt(p.BottomMargin * twip) & """ w:left=""" & CInt(p.LeftMargin * twip) & """ w:header=""0"" w:footer=""0"" w:gutter=""0""/></w:sectPr>"
                 ' Every page but the last ends its section in a paragraph; the last section's
                 ' properties close the body.
@@ -221,6 +238,10 @@ Namespace FastReport.Export.OoXML
             zip.Add("word/document.xml", "<?xml version=""1.0"" encoding=""UTF-8"" standalone=""yes""?><w:document xmlns:w=""http://schemas.openxmlformats.org/wordprocessingml/2006/main""><w:body>" & body.ToString() & "</w:body></w:document>")
             zip.Save(fileName)
         End Sub
+
+        Private Shared Function Run(ByVal text As String, ByVal bold As Boolean) As String
+            Return "<w:r>" & If(bold, "<w:rPr><w:b/></w:rPr>", "") & "<w:t xml:space=""preserve"">" & Xml(text) & "</w:t></w:r>"
+        End Function
     End Class
 
     Module XmlText

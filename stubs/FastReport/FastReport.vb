@@ -206,8 +206,8 @@ Namespace FastReport
                 doc.DefaultPageSettings.Margins = New Margins(0, 0, 0, 0)
                 AddHandler doc.PrintPage,
                     Sub(sender As Object, e As PrintPageEventArgs)
-                        e.Graphics.PageUnit = GraphicsUnit.Millimeter
-                        pages(index).Draw(e.Graphics)
+                        ' The printer's page unit is a hundredth of an inch.
+                        pages(index).Draw(e.Graphics, 0, 0, 100.0F / 25.4F, 1)
                         index += 1
                         e.HasMorePages = index < pages.Count
                     End Sub
@@ -273,19 +273,30 @@ Namespace FastReport.Preview
             Return edges
         End Function
 
-        ''' <summary>Draws the page on a Graphics whose world unit is one millimetre, each cell
-        ''' clipped to its width.</summary>
-        Public Sub Draw(ByVal g As Graphics)
-            Using regular As New Font("Arial", FontSize, FontStyle.Regular, GraphicsUnit.World),
-                  bold As New Font("Arial", FontSize, FontStyle.Bold, GraphicsUnit.World),
-                  format As New StringFormat(StringFormatFlags.NoWrap)
-                format.Trimming = StringTrimming.Character
+        ''' <summary>Draws the page's lines with the page's top left corner at (left, top),
+        ''' unitsPerMm device units to a millimetre and the font scaled by zoom. Each cell's text
+        ''' is cut to the cell's width (Mono's printing drops text drawn into a clip or a too
+        ''' small rectangle, so it is drawn at a point).</summary>
+        Public Sub Draw(ByVal g As Graphics, ByVal left As Single, ByVal top As Single, ByVal unitsPerMm As Single, ByVal zoom As Single)
+            Dim points As Single = FontSize * 72.0F / 25.4F * zoom
+            Using regular As New Font("Arial", points, FontStyle.Regular, GraphicsUnit.Point),
+                  bold As New Font("Arial", points, FontStyle.Bold, GraphicsUnit.Point)
                 Dim y As Single = TopMargin
                 For Each l As PreparedLine In Lines
                     Dim edges() As Single = CellEdges(l)
+                    Dim font As Font = If(l.Bold, bold, regular)
                     For c As Integer = 0 To l.Cells.Length - 1
-                        Dim r As New RectangleF(edges(c), y, edges(c + 1) - edges(c) - 1, LineHeight)
-                        g.DrawString(l.Cells(c), If(l.Bold, bold, regular), Brushes.Black, r, format)
+                        Dim text As String = l.Cells(c)
+                        If text = "" Then Continue For
+                        Dim width As Single = (edges(c + 1) - edges(c) - 1) * unitsPerMm
+                        Dim measured As Single = g.MeasureString(text, font).Width
+                        If measured > width Then
+                            text = text.Substring(0, Math.Max(0, CInt(Math.Floor(text.Length * width / measured))))
+                            While text.Length > 0 AndAlso g.MeasureString(text, font).Width > width
+                                text = text.Substring(0, text.Length - 1)
+                            End While
+                        End If
+                        g.DrawString(text, font, Brushes.Black, left + edges(c) * unitsPerMm, top + y * unitsPerMm)
                     Next
                     y += LineHeight
                 Next
@@ -407,15 +418,10 @@ Namespace FastReport.Preview
             If PageCount = 0 Then Return
             Dim p As PreparedPage = _report.PreparedPages(_pageNo - 1)
             Dim g As Graphics = e.Graphics
-            Dim state As Drawing2D.GraphicsState = g.Save()
-            g.TranslateTransform(AutoScrollPosition.X + _pageOffset.X, AutoScrollPosition.Y + _pageOffset.Y)
-            g.ScaleTransform(PixelsPerMm, PixelsPerMm)
-            g.FillRectangle(Brushes.White, 0, 0, p.Width, p.Height)
-            Using pen As New Pen(Color.Gray, 0)
-                g.DrawRectangle(pen, 0, 0, p.Width, p.Height)
-            End Using
-            p.Draw(g)
-            g.Restore(state)
+            Dim page As New RectangleF(AutoScrollPosition.X + _pageOffset.X, AutoScrollPosition.Y + _pageOffset.Y, p.Width * PixelsPerMm, p.Height * PixelsPerMm)
+            g.FillRectangle(Brushes.White, page)
+            g.DrawRectangle(Pens.Gray, page.X, page.Y, page.Width, page.Height)
+            p.Draw(g, page.X, page.Y, PixelsPerMm, _zoom)
         End Sub
     End Class
 End Namespace
