@@ -477,6 +477,232 @@ Partial Public Class cDrukuj
 
     End Sub
 
+    ''' <summary>
+    ''' Which item list the next page continues: 0 the positions before correction (corrections
+    ''' only), 1 the document's own positions, 2 the totals and signatures.
+    ''' </summary>
+    Private _etap As Long
+
+    ''' <summary>
+    ''' Lays out the invoice. The first page of each pass carries the logo, title, copy mark, dates,
+    ''' payment, currency, seller and buyer, and for a correction the corrected document and reason.
+    ''' Every page carries the header, the table heading, as many rows as fit, and the footer. The
+    ''' VAT summary, totals, remarks and signatures follow the last row. On paper an original (or a
+    ''' duplicate) is followed by iloscKopii copies.
+    ''' </summary>
+    Private Sub _PDoc_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles _PDoc.PrintPage
+        ee = e
+        _currentPage += 1
+        ' Each print or preview pass starts with the first page of the document.
+        If _currentPage = 1 Then _currentPageK = 0
+        _currentPageK += 1
+
+        leftMargin = e.MarginBounds.Left
+        rightMargin = e.MarginBounds.Right
+        topMargin = e.MarginBounds.Top
+        bottomMargin = e.MarginBounds.Bottom
+        pageWidth = e.MarginBounds.Width
+        pageHeight = e.MarginBounds.Height
+        bodyFontHeight = _bodyFont.GetHeight(e.Graphics)
+        headerHeight = _headerFont.GetHeight(e.Graphics)
+        footerHeight = _SmallFont.GetHeight(e.Graphics)
+        ReportheaderR = New RectangleF(leftMargin, topMargin, pageWidth, headerHeight)
+        bodyR = New RectangleF(leftMargin, topMargin + headerHeight, pageWidth, pageHeight - headerHeight - footerHeight)
+        ReportFooterR = New RectangleF(leftMargin, bottomMargin - footerHeight, pageWidth, footerHeight)
+        ' The last body line leaves room for the footer.
+        linesPerPage = CLng(Math.Floor((bottomMargin - footerHeight - topMargin) / bodyFontHeight)) - 1
+
+        ' A correction is printed with the corrected document's positions first.
+        Dim korekta As Boolean = (Dokk IsNot Nothing AndAlso Dok.Skorygowany <> 0 AndAlso Dokk.Id = Dok.Skorygowany)
+
+        currentLine = 2
+        Naglowek()
+
+        Dim x2 As Long = CLng((pageWidth - 3) / 2)
+        Dim y2 As Long = CLng(bodyFontHeight * 3)
+
+        If _currentPageK = 1 Then
+            Typy()
+            ' Rate 1 means złoty amounts; any other rate prints the foreign-currency amounts.
+            Kurs = Dok.Kurs
+            If Kurs = 0 Then Kurs = 1
+            If Kurs <> 1 Then
+                mWaluta = Dok.Waluta
+            Else
+                mWaluta = ""
+            End If
+            ReDim suma(1)
+            ReDim sumab(1)
+            ReDim sumavat(1)
+            ReDim stawkavat(1)
+            ReDim nazwavat(1)
+            Poz.Poczatek()
+            Lp = 0
+            Lpk = 0
+            If korekta Then
+                Pozk.Poczatek()
+                _etap = 0
+            Else
+                _etap = 1
+            End If
+
+            ' Logo on the left beside the title, copy mark and issue date on the right.
+            logo(x2, y2 * 3)
+            Faktura2(x2, y2, currentLine)
+            Oryginal2(x2, y2, currentLine + 3)
+            DataWy2(x2, y2, currentLine + 6)
+            currentLine += 9
+
+            ' Payment on the left beside the sale date on the right.
+            DataSp2(x2, y2, currentLine)
+            Dim wysPlatnosc As Long = Platnosc(x2, y2)
+            currentLine += Math.Max(wysPlatnosc + 1, 3)
+
+            If Kurs <> 1 Then
+                Waluta(x2, y2)
+                currentLine += 3
+            End If
+
+            ' Seller and buyer side by side, framed to the taller of the two.
+            Dim wysS As Long = Sprzedawca(x2)
+            Dim wysN As Long = Nabywca(x2)
+            Dim wys As Long = Math.Max(wysS, wysN) + 1
+            currentY = getCurrentY(currentLine, topMargin, bodyFontHeight)
+            drawRect(ee.Graphics, _defaultPen, bodyR.Left, currentY + 6, x2, getCurrentY(wys, 0, bodyFontHeight) - 3)
+            drawRect(ee.Graphics, _defaultPen, bodyR.Left + x2 + 3, currentY + 6, x2, getCurrentY(wys, 0, bodyFontHeight) - 3)
+            currentLine += wys + 1
+
+            If korekta Then
+                DokKor(pageWidth, y2)
+                currentLine += 3
+                Powod(pageWidth, y2)
+                currentLine += 3
+            End If
+        End If
+
+        If _etap = 0 Then
+            If Lpk = 0 Then
+                Kor1(x2, y2)
+                currentLine += 2
+            End If
+            Tabelka()
+            currentLine += 2
+            Do While Not Pozk.CzyKoniec
+                If currentLine >= linesPerPage Then
+                    e.HasMorePages = True
+                    Stopka()
+                    Exit Sub
+                End If
+                Lpk += 1
+                Pozycjek(Lpk)
+                currentLine += 1
+                Pozk.Nastepny()
+            Loop
+            _etap = 1
+            currentLine += 1
+            If currentLine + 4 >= linesPerPage Then
+                e.HasMorePages = True
+                Stopka()
+                Exit Sub
+            End If
+        End If
+
+        If _etap = 1 Then
+            If korekta And Lp = 0 Then
+                Kor2(x2, y2)
+                currentLine += 2
+            End If
+            Tabelka()
+            currentLine += 2
+            Do While Not Poz.CzyKoniec
+                If currentLine >= linesPerPage Then
+                    e.HasMorePages = True
+                    Stopka()
+                    Exit Sub
+                End If
+                Lp += 1
+                Pozycje(Lp)
+                currentLine += 1
+                Poz.Nastepny()
+            Loop
+            _etap = 2
+        End If
+
+        ' The VAT summary, totals, remarks and signatures need about twenty lines.
+        If currentLine + 20 >= linesPerPage Then
+            e.HasMorePages = True
+            Stopka()
+            Exit Sub
+        End If
+        WtymVat()
+        Razem()
+        Opis()
+        Podpis()
+        If mDanePodstawowe.VatBezPodpisu Then BezPodpisu()
+
+        ' Copies follow the original (or the duplicate) only on paper.
+        If Not _podglad And (_Oryginal = 1 Or _Oryginal = 4 Or _iloscKopii > 0) And _iloscKopii < iloscKopii Then
+            _iloscKopii += 1
+            If _Oryginal = 4 Or _Oryginal = 5 Then
+                _Oryginal = 5
+            Else
+                _Oryginal = 2
+            End If
+            _currentPageK = 0
+            e.HasMorePages = True
+        Else
+            e.HasMorePages = False
+        End If
+        Stopka()
+    End Sub
+
+    ''' <summary>
+    ''' Looks up the ids of the document types whose layout differs, by their short codes, so the
+    ''' checks do not depend on fixed ids in the database.
+    ''' </summary>
+    Private Sub Typy()
+        Dim t As New cTypDok(mBaza)
+        t.Skrot = "WDT"
+        t.CzyJest()
+        Typ4 = t.Id
+        t.Skrot = "KWDT"
+        t.CzyJest()
+        Typ5 = t.Id
+        t.Skrot = "KPA"
+        t.CzyJest()
+        TypKPA = t.Id
+        t.Skrot = "PAR"
+        t.CzyJest()
+        TypPAR = t.Id
+        t.Skrot = "FVW"
+        t.CzyJest()
+        TypFVW = t.Id
+        t.Skrot = "KFVW"
+        t.CzyJest()
+        TypKFVW = t.Id
+        t.Skrot = "FPV"
+        t.CzyJest()
+        TypFPV = t.Id
+        t.Skrot = "FM"
+        t.CzyJest()
+        TypFM = t.Id
+        t.Skrot = "KFM"
+        t.CzyJest()
+        TypKFM = t.Id
+        t.Skrot = "RAC"
+        t.CzyJest()
+        TypRAC = t.Id
+        t.Skrot = "KRA"
+        t.CzyJest()
+        TypKRA = t.Id
+        t.Skrot = "RUP"
+        t.CzyJest()
+        TypRUP = t.Id
+        t.Skrot = "KRU"
+        t.CzyJest()
+        TypKRU = t.Id
+    End Sub
+
 #End Region
 
 End Class

@@ -832,7 +832,7 @@ Partial Public Class cDrukujGW
             DataSp2(x2, y2, currentLine + 6)
             currentLine = currentLine + 10
             Dim wys As Long = Sprzedawca(x2, y2)
-            Nabywca(x2, y2)
+            Nabywca(x2, CLng(getCurrentY(wys, 0, bodyFontHeight)))
             currentLine = currentLine + wys + 1
         End If
 

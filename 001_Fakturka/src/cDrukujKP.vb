@@ -1668,6 +1668,92 @@ Pantalyki:
 
 
     ' MOJE PROCEDURY OGÓLNE------------------------------------------------
+    ''' <summary>
+    ''' Lays out the cash document. The first page of each pass carries the logo, title, copy mark,
+    ''' sale date, seller and buyer; every page carries the header, the table heading, as many
+    ''' payment rows as fit, and the footer. The total, the amount in words and the signatures
+    ''' follow the last row. On paper an original is followed by iloscKopii copies marked KOPIA.
+    ''' </summary>
+    Private Sub _PDoc_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles _PDoc.PrintPage
+        ee = e
+        _currentPage += 1
+        ' Each print or preview pass starts with the first page of the document.
+        If _currentPage = 1 Then _currentPageK = 0
+        _currentPageK += 1
+
+        leftMargin = e.MarginBounds.Left
+        rightMargin = e.MarginBounds.Right
+        topMargin = e.MarginBounds.Top
+        bottomMargin = e.MarginBounds.Bottom
+        pageWidth = e.MarginBounds.Width
+        pageHeight = e.MarginBounds.Height
+        bodyFontHeight = _bodyFont.GetHeight(e.Graphics)
+        headerHeight = _headerFont.GetHeight(e.Graphics)
+        footerHeight = _SmallFont.GetHeight(e.Graphics)
+        ReportheaderR = New RectangleF(leftMargin, topMargin, pageWidth, headerHeight)
+        bodyR = New RectangleF(leftMargin, topMargin + headerHeight, pageWidth, pageHeight - headerHeight - footerHeight)
+        ReportFooterR = New RectangleF(leftMargin, bottomMargin - footerHeight, pageWidth, footerHeight)
+        ' The last body line leaves room for the footer.
+        linesPerPage = CLng(Math.Floor((bottomMargin - footerHeight - topMargin) / bodyFontHeight)) - 1
+
+        currentLine = 2
+        Naglowek()
+
+        Dim x2 As Long = CLng((pageWidth - 3) / 2)
+        Dim y2 As Long = CLng(bodyFontHeight * 3)
+
+        If _currentPageK = 1 Then
+            Poz.Poczatek()
+            Lp = 0
+            logo(x2, y2 * 3)
+            Faktura2(x2, y2, currentLine)
+            Oryginal2(x2, y2, currentLine + 3)
+            DataSp2(x2, y2, currentLine + 6)
+            currentLine += 10
+            Dim wys As Long = Sprzedawca(x2, y2)
+            Nabywca(x2, CLng(getCurrentY(wys, 0, bodyFontHeight)))
+            currentLine += wys + 1
+        End If
+
+        Tabelka()
+        currentLine += 2
+
+        Do While Not Poz.CzyKoniec
+            If currentLine >= linesPerPage Then
+                e.HasMorePages = True
+                Stopka()
+                Exit Sub
+            End If
+            Lp += 1
+            Pozycje(Lp)
+            currentLine += 1
+            Poz.Nastepny()
+        Loop
+
+        ' The total, the amount in words and the signatures take about ten lines.
+        If currentLine + 10 >= linesPerPage Then
+            e.HasMorePages = True
+            Stopka()
+            Exit Sub
+        End If
+        WtymVat()
+        currentLine += 1
+        Razem()
+        Podpis()
+        If mDanePodstawowe.VatBezPodpisu Then BezPodpisu()
+
+        ' Copies follow the original only on paper.
+        If Not _podglad And (_Oryginal = 1 Or _iloscKopii > 0) And _iloscKopii < iloscKopii Then
+            _iloscKopii += 1
+            _Oryginal = 2
+            _currentPageK = 0
+            e.HasMorePages = True
+        Else
+            e.HasMorePages = False
+        End If
+        Stopka()
+    End Sub
+
     Private Sub _PDoc_BeginPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles _PDoc.BeginPrint
         ' Fonts are created per print job in world units and released in EndPrint, so drawing code
         ' may only use them between these two events. Each preview render is a job of its own, so

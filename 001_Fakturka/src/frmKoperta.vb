@@ -433,6 +433,39 @@ Public Class frmKoperta
         End Try
     End Sub
     ''' <summary>
+    ''' Attached by AddHandler in Drukuj and Podglad. One envelope per page: the sender (the
+    ''' company) in the top left corner inside the margins, the recipient from the text boxes in
+    ''' the lower right quarter in the larger font.
+    ''' </summary>
+    Private Sub _PDoc_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs)
+        ee = e
+        leftMargin = e.MarginBounds.Left
+        rightMargin = e.MarginBounds.Right
+        topMargin = e.MarginBounds.Top
+        bottomMargin = e.MarginBounds.Bottom
+        pageWidth = e.MarginBounds.Width
+        pageHeight = e.MarginBounds.Height
+        bodyFontHeight = _bodySmallFont.GetHeight(e.Graphics)
+
+        Firma = New cFirma(mBaza)
+        Firma.Odswierz()
+
+        ' Sender block.
+        ReportheaderR = New RectangleF(leftMargin, topMargin, pageWidth / 2, bodyFontHeight * 5)
+        LeftText(e.Graphics, Firma.Nazwa & vbLf & _
+            Firma.Ulica & vbLf & _
+            Firma.KodPoczt & " " & Firma.Miejscowosc, _bodySmallFont, _defaultBrush, ReportheaderR)
+
+        ' Recipient block, in the lower right quarter of the printable area.
+        bodyR = New RectangleF(leftMargin + pageWidth / 2, topMargin + pageHeight / 2, pageWidth / 2, pageHeight / 2)
+        LeftText(e.Graphics, txtOdbiorca.Text & vbLf & txtOdbiorca2.Text & vbLf & _
+            txtUlO.Text & vbLf & _
+            txtKodPocztowyO.Text & " " & txtMiastoO.Text, _bigFont, _defaultBrush, bodyR)
+
+        e.HasMorePages = False
+    End Sub
+
+    ''' <summary>
     ''' Fonts are made afresh for each print run and freed in EndPrint. Sizes are in the page's
     ''' world units, not points. If creating Arial throws, the second font name is used instead.
     ''' </summary>

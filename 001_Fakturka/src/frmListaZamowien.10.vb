@@ -10,6 +10,37 @@ Partial Public Class frmListaZamowien
     'paramtry wyglądu
 
     ''' <summary>
+    ''' One envelope per Print call, for the document whose recipient the loop has just put in
+    ''' Odbiorca1, Odbiorca2, Ulica, Kod and Miasto: the company as sender in the top left corner, the
+    ''' customer in the lower right quarter of the printable area in the larger font.
+    ''' </summary>
+    Private Sub _PDoc_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles _PDoc.PrintPage
+        ee = e
+        leftMargin = e.MarginBounds.Left
+        rightMargin = e.MarginBounds.Right
+        topMargin = e.MarginBounds.Top
+        bottomMargin = e.MarginBounds.Bottom
+        pageWidth = e.MarginBounds.Width
+        pageHeight = e.MarginBounds.Height
+        bodyFontHeight = _bodySmallFont.GetHeight(e.Graphics)
+
+        Dim mFirma As New cFirma(mBaza)
+        mFirma.Odswierz()
+
+        ReportheaderR = New RectangleF(leftMargin, topMargin, pageWidth / 2, bodyFontHeight * 5)
+        LeftText(e.Graphics, mFirma.Nazwa & vbLf & _
+            mFirma.Ulica & vbLf & _
+            mFirma.KodPoczt & " " & mFirma.Miejscowosc, _bodySmallFont, _defaultBrush, ReportheaderR)
+
+        bodyR = New RectangleF(leftMargin + pageWidth / 2, topMargin + pageHeight / 2, pageWidth / 2, pageHeight / 2)
+        LeftText(e.Graphics, Odbiorca1 & vbLf & Odbiorca2 & vbLf & _
+            Ulica & vbLf & _
+            Kod & " " & Miasto, _bigFont, _defaultBrush, bodyR)
+
+        e.HasMorePages = False
+    End Sub
+
+    ''' <summary>
     ''' Fonts are created fresh for every print job and released in EndPrint. Sizes are in World
     ''' units, so the printed size follows the page transform of the Graphics.
     ''' </summary>

@@ -548,6 +548,58 @@ Public Class frmNota
         g.DrawRectangle(_defaultPen, Convert.ToInt64(left), Convert.ToInt64(top), Convert.ToInt64(width), Convert.ToInt64(height))
     End Sub
 
+    ''' <summary>
+    ''' Attached by AddHandler to each new document. The note fits one page, laid out in two
+    ''' columns of width x2 with a 3-unit gap: company and title, issuer and seller, the invoice
+    ''' data and dates, the corrected and the correct text, and the two signature boxes.
+    ''' </summary>
+    Private Sub _PDoc_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
+        ee = e
+        _currentPage = _currentPage + 1
+        leftMargin = e.MarginBounds.Left
+        rightMargin = e.MarginBounds.Right
+        topMargin = e.MarginBounds.Top
+        bottomMargin = e.MarginBounds.Bottom
+        pageWidth = e.MarginBounds.Width
+        pageHeight = e.MarginBounds.Height
+        bodyFontHeight = _bodyFont.GetHeight(e.Graphics)
+        bodyR = New RectangleF(leftMargin, topMargin, pageWidth, pageHeight)
+
+        Dim x2 As Long = CLng((pageWidth - 3) / 2)
+        Dim y2 As Long = CLng(bodyFontHeight * 3)
+
+        currentLine = 0
+        ' Company (8 lines) beside the title, the original/copy box and the issue date.
+        logo(x2, y2)
+        Faktura2(x2, y2, currentLine)
+        Oryginal2(x2, y2, currentLine + 3)
+        DataWy2(x2, y2, currentLine + 6)
+        currentLine = currentLine + 9
+
+        ' Issuer beside the seller; the issuer box sets the height of the row.
+        Dim wys As Long = Sprzedawca(x2, y2)
+        Nabywca(x2, getCurrentY(wys, 0, bodyFontHeight))
+        currentLine = currentLine + wys + 1
+
+        Dane(x2, y2)
+        Wystawienie(x2, y2)
+        currentLine = currentLine + 3
+        Sprzedaz(x2, y2)
+        currentLine = currentLine + 3
+
+        Tresc1(x2, y2)
+        Tresc2(x2, y2)
+        currentLine = currentLine + 3
+        Tresc_k(x2, getCurrentY(6, 0, bodyFontHeight))
+        Tresc_p(x2, getCurrentY(6, 0, bodyFontHeight))
+        currentLine = currentLine + 7
+
+        podpis1(x2, getCurrentY(6, 0, bodyFontHeight))
+        podpis2(x2, getCurrentY(6, 0, bodyFontHeight))
+
+        e.HasMorePages = False
+    End Sub
+
     Private mId_insert As Long
     Private Sub btDrukuj_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btDrukuj.Click
         mNota.Typ = 1
@@ -926,6 +978,20 @@ Public Class frmNota
             btOdbiorca.Focus()
         Else
             e.Handled = True
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The note number must be unique: a number already used by another note is reported and the
+    ''' field keeps the focus so it can be corrected before saving.
+    ''' </summary>
+    Private Sub txtNazwa_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtNazwa.Leave
+        Dim mSprawdz As New cNota(mBaza)
+        mSprawdz.Nazwa = Me.txtNazwa.Text
+        Dim idNoty As Long = mSprawdz.CzyJest()
+        If idNoty <> 0 And idNoty <> ID Then
+            MsgBox("Nota o numerze " & Me.txtNazwa.Text & " już istnieje.", MsgBoxStyle.Information)
+            Me.txtNazwa.Focus()
         End If
     End Sub
 

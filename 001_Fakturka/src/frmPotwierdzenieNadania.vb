@@ -470,6 +470,71 @@ Public Class frmPotwierdzenieNadania
         End Try
     End Sub
 
+    ''' <summary>
+    ''' One proof-of-posting slip for a registered letter: the title, the addressee from the text
+    ''' boxes, the sender (the company), and empty framed boxes for the post office entries (weight,
+    ''' fee, posting number, stamp), all in lines of bodyFontHeight below the top margin.
+    ''' </summary>
+    Private Sub _PDoc_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles _PDoc.PrintPage
+        ee = e
+        leftMargin = e.MarginBounds.Left
+        rightMargin = e.MarginBounds.Right
+        topMargin = e.MarginBounds.Top
+        bottomMargin = e.MarginBounds.Bottom
+        pageWidth = e.MarginBounds.Width
+        pageHeight = e.MarginBounds.Height
+        bodyFontHeight = _bodyFont.GetHeight(e.Graphics)
+
+        Firma = New cFirma(mBaza)
+        Firma.Odswierz()
+
+        Dim szer As Decimal = pageWidth / 2
+        Dim wiersz As Long = 0
+        Dim rect As RectangleF
+
+        ' Title.
+        rect = New RectangleF(leftMargin, getCurrentY(wiersz, topMargin, bodyFontHeight), szer, bodyFontHeight * 2)
+        drawRect(e.Graphics, _defaultPen, rect.Left, rect.Top, rect.Width, rect.Height)
+        centerText(e.Graphics, "POTWIERDZENIE NADANIA" & vbLf & "przesyłki poleconej", _bodyFont, _defaultBrush, rect)
+        wiersz += 2
+
+        ' Addressee.
+        rect = New RectangleF(leftMargin, getCurrentY(wiersz, topMargin, bodyFontHeight), szer, bodyFontHeight * 6)
+        drawRect(e.Graphics, _defaultPen, rect.Left, rect.Top, rect.Width, rect.Height)
+        LeftText(e.Graphics, "Adresat:", _SmallFont, _defaultBrush, rect)
+        rect = New RectangleF(leftMargin + 5, getCurrentY(wiersz + 1, topMargin, bodyFontHeight), szer - 10, bodyFontHeight * 5)
+        LeftText(e.Graphics, txtOdbiorca.Text & vbLf & txtOdbiorca2.Text & vbLf & _
+            txtUlO.Text & vbLf & _
+            txtKodPocztowyO.Text & " " & txtMiastoO.Text, _bodyFont, _defaultBrush, rect)
+        wiersz += 6
+
+        ' Sender.
+        rect = New RectangleF(leftMargin, getCurrentY(wiersz, topMargin, bodyFontHeight), szer, bodyFontHeight * 5)
+        drawRect(e.Graphics, _defaultPen, rect.Left, rect.Top, rect.Width, rect.Height)
+        LeftText(e.Graphics, "Nadawca:", _SmallFont, _defaultBrush, rect)
+        rect = New RectangleF(leftMargin + 5, getCurrentY(wiersz + 1, topMargin, bodyFontHeight), szer - 10, bodyFontHeight * 4)
+        LeftText(e.Graphics, Firma.Nazwa & vbLf & _
+            Firma.Ulica & vbLf & _
+            Firma.KodPoczt & " " & Firma.Miejscowosc, _bodySmallFont, _defaultBrush, rect)
+        wiersz += 5
+
+        ' Boxes the post office fills in.
+        Dim pola() As String = {"Masa", "Opłata", "Nr nadawczy"}
+        Dim x As Decimal = leftMargin
+        For Each pole As String In pola
+            rect = New RectangleF(x, getCurrentY(wiersz, topMargin, bodyFontHeight), szer / 3, bodyFontHeight * 2)
+            drawRect(e.Graphics, _defaultPen, rect.Left, rect.Top, rect.Width, rect.Height)
+            LeftText(e.Graphics, pole, _SmallFont, _defaultBrush, rect)
+            x += szer / 3
+        Next
+        wiersz += 2
+        rect = New RectangleF(leftMargin, getCurrentY(wiersz, topMargin, bodyFontHeight), szer, bodyFontHeight * 4)
+        drawRect(e.Graphics, _defaultPen, rect.Left, rect.Top, rect.Width, rect.Height)
+        LeftText(e.Graphics, "Stempel i podpis przyjmującego", _SmallFont, _defaultBrush, rect)
+
+        e.HasMorePages = False
+    End Sub
+
     Private Sub _PDoc_BeginPrint(ByVal sender As Object, _
                                     ByVal e As System.Drawing.Printing.PrintEventArgs) Handles _PDoc.BeginPrint
 

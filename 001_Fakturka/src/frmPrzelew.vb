@@ -210,6 +210,78 @@ Public Class frmPrzelew
         ee.Graphics.DrawLine(_pen, CSng(CLng(x * 3.9)), CSng(CLng(y * 3.9)), CSng(CLng((x + szer) * 3.9)), CSng(CLng((y + wys) * 3.9)))
     End Sub
 #End Region
+    ''' <summary>
+    ''' Attached by AddHandler to each new document. One sheet with two copies of the slip, the
+    ''' second 148 layout units (half an A4 page) below the first: the bank's part on top and the
+    ''' payer's part below.
+    ''' </summary>
+    Private Sub _PDoc_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs)
+        ee = e
+        _currentPage = _currentPage + 1
+        Karta(0, "odcinek dla banku")
+        Karta(148, "odcinek dla zleceniodawcy")
+        e.HasMorePages = False
+    End Sub
+
+    ''' <summary>
+    ''' Draws one slip shifted down by przes layout units, in the 3.9 scale of Prostokat and Linia:
+    ''' one framed, captioned row per field of the form, then the date and signature boxes.
+    ''' </summary>
+    Private Sub Karta(ByVal przes As Decimal, ByVal odcinek As String)
+        Dim _tabelkaPen As New Pen(Brushes.Black, 1)
+        Dim tx As Decimal = 37
+        Dim ty As Decimal = 44 + przes
+        Dim szer As Decimal = 136
+        Dim wys As Decimal = 7
+        Dim _r As RectangleF
+
+        ' Corner marks of the slip.
+        Linia(_tabelkaPen, 35, 42 + przes, 8, 0)
+        Linia(_tabelkaPen, 35, 42 + przes, 0, 8)
+        Linia(_tabelkaPen, 176, 42 + przes, -8, 0)
+        Linia(_tabelkaPen, 176, 42 + przes, 0, 8)
+        Linia(_tabelkaPen, 35, 120 + przes, 8, 0)
+        Linia(_tabelkaPen, 35, 120 + przes, 0, -8)
+
+        ' Form name and part, on the right edge.
+        _r = New RectangleF(CSng(tx * 3.9), CSng((ty - 2) * 3.9), CSng(szer * 3.9), CSng(2 * 3.9))
+        If cbRodzaj.SelectedIndex = 1 Then
+            LeftText(ee.Graphics, "Wpłata gotówkowa", _smallFont, _defaultBrush, _r)
+        Else
+            LeftText(ee.Graphics, "Polecenie przelewu", _smallFont, _defaultBrush, _r)
+        End If
+        RightText(ee.Graphics, odcinek, _smallFont, _defaultBrush, _r)
+
+        Pole("nazwa odbiorcy", txtOdbiorca.Text, tx, ty, szer, wys)
+        ty = ty + wys + 2
+        Pole("nr rachunku odbiorcy", txtNrOdbiorca.Text, tx, ty, szer, wys)
+        ty = ty + wys + 2
+        Pole("waluta", "PLN", tx, ty, 20, wys)
+        Pole("kwota", txtKwota.Text, tx + 22, ty, szer - 22, wys)
+        ty = ty + wys + 2
+        Pole("nr rachunku zleceniodawcy", txtNrZleceniodawca.Text, tx, ty, szer, wys)
+        ty = ty + wys + 2
+        Pole("nazwa zleceniodawcy", txtZleceniodawca.Text, tx, ty, szer, wys)
+        ty = ty + wys + 2
+        Pole("tytułem", txtTytulem.Text, tx, ty, szer, wys)
+        ty = ty + wys + 2
+        Pole("data", txtData.Text, tx, ty, 40, wys * 2)
+        Pole("podpis zleceniodawcy", "", tx + 42, ty, 50, wys * 2)
+        Pole("stempel banku", "", tx + 94, ty, szer - 94, wys * 2)
+    End Sub
+
+    ''' <summary>
+    ''' One field of the slip: a white box with its caption in small type at the top left and the
+    ''' value below it.
+    ''' </summary>
+    Private Sub Pole(ByVal opis As String, ByVal wartosc As String, ByVal x As Decimal, ByVal y As Decimal, ByVal szer As Decimal, ByVal wys As Decimal)
+        Prostokat(ee.Graphics, _defaultPen, x, y, szer, wys, True, Brushes.White)
+        Dim _r As New RectangleF(CSng((x + 0.5) * 3.9), CSng((y + 0.2) * 3.9), CSng((szer - 1) * 3.9), CSng(2.5 * 3.9))
+        LeftText(ee.Graphics, opis, _smallFont, _defaultBrush, _r)
+        _r = New RectangleF(CSng((x + 1) * 3.9), CSng((y + 2.5) * 3.9), CSng((szer - 2) * 3.9), CSng((wys - 2.5) * 3.9))
+        LeftText(ee.Graphics, wartosc, _Font, _defaultBrush, _r)
+    End Sub
+
     Private Sub btDrukuj_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btDrukuj.Click
 
         ' Callers read Zapisane after the form closes to tell saving from cancelling. The cancel

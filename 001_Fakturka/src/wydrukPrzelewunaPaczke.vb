@@ -462,6 +462,91 @@ Public Class wydrukPrzelewunaPaczke
     End Sub
 
     ''' <summary>
+    ''' Parcel address card (typdruku 1): sender and recipient blocks, the cash-on-delivery amount
+    ''' (the total of amount and fee) in figures and words with the sender's account and title, and
+    ''' the priority mark. Coordinates are in the millimetre scale of Prostokat.
+    ''' </summary>
+    Private Sub DrukujPaczke(ByVal e As System.Drawing.Printing.PrintPageEventArgs)
+        ee = e
+        _currentPage = _currentPage + 1
+        Dim razem As Decimal
+        Try
+            razem = CDec(lblRazem.Text)
+        Catch
+            razem = 0
+        End Try
+        Dim x As Decimal = 10
+        Dim y As Decimal = 10
+
+        centerText(ee.Graphics, "Adres dla paczki", _bigFont, _defaultBrush, New RectangleF(CSng(x * 3.9), CSng(y * 3.9), CSng(180 * 3.9), CSng(8 * 3.9)))
+        y = y + 10
+        Pole("Nadawca", txtNadawca.Text & vbLf & txtNadawca_ulica.Text & vbLf & txtNadawca_Kod.Text & " " & txtNadawca_Miasto.Text & vbLf & "tel. " & txtTelefon.Text, x, y, 88, 30)
+        Pole("Adresat", txtAdresat.Text & vbLf & txtAdresat2.Text & vbLf & txtAdresat_ul.Text & vbLf & txtAdresat_kod.Text & " " & txtAdresat_miasto.Text & vbLf & "tel. " & txtAdresat_telefon.Text, x + 92, y, 88, 30)
+        y = y + 34
+        Pole("Kwota pobrania zł", Format(razem, "0.00"), x, y, 40, 10)
+        Pole("słownie", Slownie(razem), x + 42, y, 138, 10)
+        y = y + 12
+        Pole("Nr rachunku", txtRachunek.Text, x, y, 180, 10)
+        y = y + 12
+        Pole("Tytułem", txtTytulem.Text, x, y, 180, 10)
+        y = y + 12
+        If cbPriorytet.Checked Then
+            Pole("", "PRIORYTET", x, y, 40, 10)
+        End If
+
+        e.HasMorePages = False
+    End Sub
+
+    ''' <summary>
+    ''' Transfer slip (typdruku 2) for the parcel's amount: two copies on the sheet, the second 148
+    ''' units (half an A4 page) lower. The sender receives the total of amount and fee on the
+    ''' account given; the recipient is the payer.
+    ''' </summary>
+    Private Sub DrukujPrzelew(ByVal e As System.Drawing.Printing.PrintPageEventArgs)
+        ee = e
+        _currentPage = _currentPage + 1
+        Dim razem As Decimal
+        Try
+            razem = CDec(lblRazem.Text)
+        Catch
+            razem = 0
+        End Try
+        For Each przes As Decimal In New Decimal() {0, 148}
+            Dim x As Decimal = 37
+            Dim y As Decimal = 44 + przes
+            Linia(_defaultPen, 35, 42 + przes, 8, 0)
+            Linia(_defaultPen, 35, 42 + przes, 0, 8)
+            Linia(_defaultPen, 176, 42 + przes, -8, 0)
+            Linia(_defaultPen, 176, 42 + przes, 0, 8)
+            LeftText(ee.Graphics, "Polecenie przelewu / wpłata gotówkowa", _smallFont, _defaultBrush, New RectangleF(CSng(x * 3.9), CSng((y - 2) * 3.9), CSng(136 * 3.9), CSng(2 * 3.9)))
+            Pole("nazwa odbiorcy", txtNadawca.Text, x, y, 136, 7)
+            y = y + 9
+            Pole("adres odbiorcy", txtNadawca_ulica.Text & " " & txtNadawca_Kod.Text & " " & txtNadawca_Miasto.Text, x, y, 136, 7)
+            y = y + 9
+            Pole("nr rachunku odbiorcy", txtRachunek.Text, x, y, 136, 7)
+            y = y + 9
+            Pole("waluta", "PLN", x, y, 20, 7)
+            Pole("kwota", Format(razem, "0.00"), x + 22, y, 114, 7)
+            y = y + 9
+            Pole("kwota słownie", Slownie(razem), x, y, 136, 7)
+            y = y + 9
+            Pole("nazwa zleceniodawcy", txtAdresat.Text & " " & txtAdresat_ul.Text & " " & txtAdresat_kod.Text & " " & txtAdresat_miasto.Text, x, y, 136, 7)
+            y = y + 9
+            Pole("tytułem", txtTytulem.Text, x, y, 136, 7)
+        Next
+        e.HasMorePages = False
+    End Sub
+
+    ''' <summary>
+    ''' One framed field: caption in small type at the top left, value below it.
+    ''' </summary>
+    Private Sub Pole(ByVal opis As String, ByVal wartosc As String, ByVal x As Decimal, ByVal y As Decimal, ByVal szer As Decimal, ByVal wys As Decimal)
+        Prostokat(ee.Graphics, _defaultPen, x, y, szer, wys, True, Brushes.White)
+        LeftText(ee.Graphics, opis, _smallFont, _defaultBrush, New RectangleF(CSng((x + 0.5) * 3.9), CSng((y + 0.2) * 3.9), CSng((szer - 1) * 3.9), CSng(2.5 * 3.9)))
+        LeftText(ee.Graphics, wartosc, _Font, _defaultBrush, New RectangleF(CSng((x + 1) * 3.9), CSng((y + 2.5) * 3.9), CSng((szer - 2) * 3.9), CSng((wys - 2.5) * 3.9)))
+    End Sub
+
+    ''' <summary>
     ''' Spells a złoty amount in Polish words, with the grosze as a fraction. Example: 1234.25
     ''' returns "jeden tysiąc dwieście trzydzieści cztery złote 25/100".
     ''' </summary>

@@ -44,6 +44,13 @@ Namespace ADODB
         adVarWChar = 202
         adVarBinary = 204
     End Enum
+    Public Enum ParameterDirectionEnum
+        adParamUnknown = 0
+        adParamInput = 1
+        adParamOutput = 2
+        adParamInputOutput = 3
+        adParamReturnValue = 4
+    End Enum
 
     Public Class Connection
         Private m_cn As SqliteConnection
@@ -107,10 +114,16 @@ Namespace ADODB
             Return rs
         End Function
 
-        Friend Sub Query(ByVal sql As String, ByVal rs As Recordset)
+        ' values fill the statement's ? marks in order.
+        Friend Sub Query(ByVal sql As String, ByVal rs As Recordset, Optional ByVal values As List(Of Object) = Nothing)
             If m_cn Is Nothing Then Throw New InvalidOperationException("Operation is not allowed when the object is closed.")
             Using cmd As SqliteCommand = m_cn.CreateCommand()
                 cmd.CommandText = JetSql.Translate(sql, m_cn)
+                If values IsNot Nothing Then
+                    For Each v As Object In values
+                        cmd.Parameters.Add(New SqliteParameter With {.Value = v})
+                    Next
+                End If
                 Using r As SqliteDataReader = cmd.ExecuteReader()
                     If r.FieldCount > 0 Then rs.Load(r)
                     ' Statements after the first result still run.
@@ -135,6 +148,49 @@ Namespace ADODB
 
     Public Class ConnectionClass
         Inherits Connection
+    End Class
+
+    ''' <summary>A statement whose ? marks take the appended parameters' values in order.</summary>
+    Public Class Command
+        Private m_parameters As New Parameters
+
+        Public Property ActiveConnection As Connection
+        Public Property CommandText As String
+
+        Public ReadOnly Property Parameters As Parameters
+            Get
+                Return m_parameters
+            End Get
+        End Property
+
+        Public Function CreateParameter(Optional ByVal Name As String = "", Optional ByVal Type As DataTypeEnum = 0,
+                                        Optional ByVal Direction As ParameterDirectionEnum = ParameterDirectionEnum.adParamInput,
+                                        Optional ByVal Size As Integer = 0, Optional ByVal Value As Object = Nothing) As Parameter
+            ' Only input parameters are called for; the value carries its own type.
+            Return New Parameter With {.Value = Value}
+        End Function
+
+        Public Function Execute() As Recordset
+            Dim values As New List(Of Object)
+            For Each p As Parameter In m_parameters.Items
+                values.Add(If(p.Value, DBNull.Value))
+            Next
+            Dim rs As New Recordset
+            ActiveConnection.Query(CommandText, rs, values)
+            Return rs
+        End Function
+    End Class
+
+    Public Class Parameters
+        Friend ReadOnly Items As New List(Of Parameter)
+
+        Public Sub Append(ByVal [Object] As Object)
+            Items.Add(CType([Object], Parameter))
+        End Sub
+    End Class
+
+    Public Class Parameter
+        Friend Value As Object
     End Class
 
     Public Class Recordset
@@ -303,13 +359,23 @@ Namespace ADODB
         End Function
 
         ' Text over numbers, fractions over whole numbers; whole numbers are Integer while they fit.
+        ' Text that is all dates in the stored form (as from MIN or MAX of a date) is Date.
         Private Function WidestType(ByVal i As Integer) As Type
             Dim t As Type = Nothing
             Dim big As Boolean
+            Dim d As DateTime
             For Each row As Object() In m_rows
                 Dim v As Object = row(i)
                 If TypeOf v Is DBNull Then Continue For
-                If TypeOf v Is String Then Return GetType(String)
+                If TypeOf v Is String Then
+                    If DateTime.TryParseExact(CStr(v), JetSql.DateFormat, CultureInfo.InvariantCulture, DateTimeStyles.None, d) AndAlso
+                       (t Is Nothing OrElse t Is GetType(DateTime)) Then
+                        t = GetType(DateTime)
+                        Continue For
+                    End If
+                    Return GetType(String)
+                End If
+                If t Is GetType(DateTime) Then Return GetType(String)
                 If TypeOf v Is Byte() Then Return GetType(Byte())
                 If TypeOf v Is Double OrElse TypeOf v Is Decimal Then
                     t = GetType(Double)

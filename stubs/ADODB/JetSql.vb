@@ -11,6 +11,8 @@
 '   - Text columns compare without regard to case (COLLATE NOCASE), as Jet text does.
 '   - Quoted numbers and 'True'/'False' given to numeric columns are stored as numbers, read in
 '     the current culture as the program wrote them.
+' The stand-in calls Translate(sql, connection) with its open SqliteConnection; Translate(sql)
+' alone cannot see column types and leaves quoted values as written.
 ' RegisterFunctions must run before a connection opens: the functions are bound at Open. It
 ' overrides like(), so every LIKE on such a connection takes Jet patterns (* ? # [..] [!..])
 ' and ignores case.
@@ -88,9 +90,7 @@ Namespace ADODB
             Dim second As Integer = NextSig(toks, first + 1)
             If toks(first).IsWord("create") AndAlso second >= 0 Then
                 If toks(second).IsWord("table") Then Return CreateTable(toks, second)
-                Dim idx As Integer = second
-                If toks(idx).IsWord("unique") Then idx = NextSig(toks, idx + 1)
-                If idx >= 0 AndAlso toks(idx).IsWord("index") Then Return CreateIndex(toks, idx)
+                If toks(second).IsWord("index") Then Return CreateIndex(toks, second)
             End If
             If toks(first).IsWord("alter") AndAlso second >= 0 AndAlso toks(second).IsWord("table") Then
                 Dim r As String = AlterTable(toks, second)
