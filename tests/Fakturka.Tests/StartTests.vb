@@ -11,6 +11,11 @@ Public Class StartTests
         Dim plik As String = Path.Combine(Application.StartupPath, "fakturka.mdb")
         If File.Exists(plik) Then File.Delete(plik)
 
+        ' The first start asks for the company's data; a name is the one field it requires.
+        Okna.Obsluz(Of Fakturka.frmDane)(Sub(f)
+                                             f.txtNazwa.Text = "Firma Testowa"
+                                             f.btZapisz.PerformClick()
+                                         End Sub)
         Dim glo As New Fakturka.frmGlo()
         glo.Show()
         Application.DoEvents()
