@@ -1,5 +1,3 @@
-Imports System.IO
-
 ''' <summary>
 ''' The program's start: frmGlo_Load on a missing fakturka.mdb builds the schema itself, and a
 ''' second start opens that file and passes the version check.
@@ -8,24 +6,11 @@ Public Class StartTests
 
     <Fact>
     Public Sub StartBuildsNewDatabaseAndOpensMainWindow()
-        Dim plik As String = Path.Combine(Application.StartupPath, "fakturka.mdb")
-        If File.Exists(plik) Then File.Delete(plik)
-
-        ' The first start asks for the company's data; a name is the one field it requires.
-        Okna.Obsluz(Of Fakturka.frmDane)(Sub(f)
-                                             f.txtNazwa.Text = "Firma Testowa"
-                                             f.btZapisz.PerformClick()
-                                         End Sub)
-        Dim glo As New Fakturka.frmGlo()
-        glo.Show()
-        Application.DoEvents()
+        Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
         ' The timers are switched on as the last step of frmGlo_Load.
         Assert.True(glo.Timer1.Enabled)
-        Assert.True(File.Exists(plik))
-        glo.Close()
 
-        Dim baza As New Fakturka.cBaza(plik, "admin", "")
-        Assert.True(baza.otworzBaze())
+        Dim baza As Fakturka.cBaza = Wspolne.Baza()
         Assert.Equal(Application.ProductVersion, CStr(baza.Wartosc("nazwa", "wer", "")))
         Assert.True(baza.Rozmiar("typdok") > 0)
         baza.zamknijBaze()

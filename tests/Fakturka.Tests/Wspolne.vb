@@ -1,0 +1,39 @@
+Imports System.IO
+
+''' <summary>
+''' One start of the program for all tests: the main window on a fakturka.mdb that the start built
+''' itself, after the company's data was given as the first start asks.
+''' </summary>
+Friend Module Wspolne
+
+    Private mGlo As Fakturka.frmGlo
+
+    Friend ReadOnly Property PlikBazy As String
+        Get
+            Return Path.Combine(Application.StartupPath, "fakturka.mdb")
+        End Get
+    End Property
+
+    Friend Function Glowne() As Fakturka.frmGlo
+        If mGlo Is Nothing Then
+            If File.Exists(PlikBazy) Then File.Delete(PlikBazy)
+            Okna.Obsluz(Of Fakturka.frmDane)(Sub(f)
+                                                 f.txtNazwa.Text = "Firma Testowa"
+                                                 f.btZapisz.PerformClick()
+                                             End Sub)
+            mGlo = New Fakturka.frmGlo()
+            mGlo.Show()
+            Application.DoEvents()
+        End If
+        Return mGlo
+    End Function
+
+    ''' <summary>A connection of the program's own kind to the database the start built.</summary>
+    Friend Function Baza() As Fakturka.cBaza
+        Glowne()
+        Dim b As New Fakturka.cBaza(PlikBazy, "admin", "")
+        b.otworzBaze()
+        Return b
+    End Function
+
+End Module
