@@ -820,10 +820,10 @@ Public Class cFinanse
         rs.otworzRs(poleczenie)
         mData = rs.WartoscD("data")
         mTyp = CInt(rs.WartoscI("typ"))
+        CzyJest(Id)
         poz.Usun(Id)
         Usun(Id, "finanse")
 
-        CzyJest(Id)
         Dim ktyp As New cTypDok(mBaza)
         ktyp.CzyJest(Typ)
         ktyp.CzyJest(Typ)

@@ -93,7 +93,7 @@ Public Class frmAktualizacja
         Label8.Text = Nowy
     End Sub
     Private Sub LinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
-        Process.Start("http://www.update-host.example/download,37.html")
+        Process.Start("xdg-open", "http://www.update-host.example/download,37.html")
     End Sub
 
     Private Sub frmAktualizacja_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

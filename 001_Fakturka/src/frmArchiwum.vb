@@ -253,8 +253,8 @@ Public Class frmArchiwum
             Else
                 mBaza.otworzBaze()
                 Try
+                    Glo.conect = New ConnectionClass
                     With Glo.conect
-                        Glo.conect = New ConnectionClass
                         .Provider = "microsoft.jet.oledb.4.0"
                         .Open(Application.StartupPath + "/fakturka.mdb")
                     End With

@@ -78,7 +78,8 @@ Public Class frmDodajKP
     End Sub
     Private Sub btDodaj_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btDodaj.Click
         Nazwa = txtNazwa.Text
-        Kwota = txtKwota.Text
+        ' An empty amount counts as 0, as in the finance document's own amount field.
+        Kwota = IIf(txtKwota.Text = "", 0, txtKwota.Text)
         mZapisane = True
         Me.Close()
 

@@ -660,6 +660,7 @@ Partial Class frmDokument
         '
         'txtZdnia
         '
+        Me.txtZdnia.CustomFormat = System.Globalization.CultureInfo.CurrentCulture.DateTimeFormat.ShortDatePattern
         Me.txtZdnia.Format = System.Windows.Forms.DateTimePickerFormat.Custom
         Me.txtZdnia.Location = New System.Drawing.Point(656, 32)
         Me.txtZdnia.Name = "txtZdnia"

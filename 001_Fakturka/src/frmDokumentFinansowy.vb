@@ -555,6 +555,8 @@ Public Class frmDokumentFinansowy
         Dim numeracja As New cNumeracja(mBaza)
         Dim firma As New cFirma(mBaza)
         firma.Odswierz()
+        ' The amount is read before a number is drawn, so an empty amount uses up no number.
+        f.Kwota = CDec(txtKwota.Text)
         ' Each pass calls ZapiszNumer before checking. The loop repeats while CzyJest reports a
         ' document with the same name, so it keeps drawing numbers until it finds one not in use.
         Do
@@ -584,7 +586,6 @@ Public Class frmDokumentFinansowy
         End If
 
         t.CzyJest(Me.Typ)
-        f.Kwota = CDec(txtKwota.Text)
         f.Rozliczono = CDec(txtRozliczone.Text)
         f.Dorozliczenia = CDec(txtDoRoliczenia.Text)
 

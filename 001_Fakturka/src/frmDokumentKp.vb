@@ -603,7 +603,7 @@ Public Class frmDokumentKp
         Druk.NazwaK = txtNazwa.Text
         Druk.Nip = txtNip.Text
         Druk.Regon = Kon.Regon
-        Druk.Brutto = txtBrutto.Text
+        Druk.Brutto = Replace(txtBrutto.Text, " zł", "")
         Druk.Osoba = txtOsoba.Text
         Druk.Sprz = txtDataSp.Text
         Druk.Aktualizacja = Now
@@ -648,7 +648,7 @@ Public Class frmDokumentKp
         Num.CzyJest(Typ)
         Druk.Miejsce = mFirmaMiejscowosc
         Druk.NazwaK = txtNazwa.Text
-        Druk.Brutto = txtBrutto.Text
+        Druk.Brutto = Replace(txtBrutto.Text, " zł", "")
         Druk.Nip = txtNip.Text
         Druk.Nip2 = mNIp2
         Druk.Pesel = mPesel

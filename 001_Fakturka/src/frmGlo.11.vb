@@ -35,6 +35,7 @@ Partial Public Class frmGlo
             Dim conn As New ADODB.Connection
             Dim rs, rs1 As ADODB.Recordset
             Dim lastNoteId As Long
+            alokacji = openMDB.FileName
             With conn
                 .Provider = "microsoft.jet.oledb.4.0"
                 .Open(alokacji)
@@ -43,7 +44,6 @@ Partial Public Class frmGlo
             rs = New ADODB.Recordset
             rs1 = New ADODB.Recordset
             Dim adp, adp2 As New OleDb.OleDbDataAdapter
-            alokacji = openMDB.FileName
             lastNoteId = 0
             b = New cBaza(alokacji, "admin", "")
             b.otworzBaze()
@@ -317,7 +317,7 @@ Partial Public Class frmGlo
 
                             ' Reloads d3 by name. The resulting d3.Id is used as NrDok for the
                             ' copied lines.
-                            d3.Nazwa = d2.Nazwa
+                            d3.Nazwa = pref & d2.Nazwa
                             d3.CzyJest()
                             ps2.NrDok = d2.Id
                             ps2.CzyJest()
@@ -385,7 +385,7 @@ Partial Public Class frmGlo
     Private Sub menuZakup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuZakup.Click
 
         Dim p As Process
-        p = Process.Start("http://www.invoice-shop.example/order.html")
+        p = Process.Start("xdg-open", "http://www.invoice-shop.example/order.html")
 
     End Sub
     ''' <summary>

@@ -597,7 +597,7 @@ Partial Public Class frmGlo
 
 
     Private Sub LinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
-        Dim link As System.Diagnostics.Process = System.Diagnostics.Process.Start("http://www.vendor-home.example")
+        Dim link As System.Diagnostics.Process = System.Diagnostics.Process.Start("xdg-open", "http://www.vendor-home.example")
     End Sub
 
 End Class

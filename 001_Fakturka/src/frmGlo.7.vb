@@ -397,6 +397,30 @@ Partial Public Class frmGlo
             mTDok.Nr = 0
             mTDok.Nowy()
         End If
+        If mTDok.CzyJest("FVMP") = False Then
+            mTDok.Skrot = "FVMP"
+            mTDok.Nazwa = "Faktura VAT MP"
+            mTDok.Format = "FVMP/#n/#r"
+            mTDok.Rodzaj = 0
+            mTDok.Typ_Dok = 0
+            mTDok.Rejestr = 1
+            mTDok.Finanse = 1
+            mTDok.Stan = 1
+            mTDok.Nr = 0
+            mTDok.Nowy()
+        End If
+        If mTDok.CzyJest("FKMP") = False Then
+            mTDok.Skrot = "FKMP"
+            mTDok.Nazwa = "Faktura korygująca"
+            mTDok.Format = "FKMP/#n/#r"
+            mTDok.Rodzaj = 0
+            mTDok.Typ_Dok = 1
+            mTDok.Rejestr = 1
+            mTDok.Finanse = 1
+            mTDok.Stan = 1
+            mTDok.Nr = 0
+            mTDok.Nowy()
+        End If
         progr.Step()
 
         If mTDok.CzyJest("FM") = False Then

@@ -534,7 +534,7 @@ Public Class frmKontrahent
     Private Sub txtEmail_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtEmail.DoubleClick
         If Me.txtEmail.Text <> "" Then
             ' Hands a mailto address to the shell, which opens the default mail client.
-            Dim retorno = System.Diagnostics.Process.Start("mailto:" & Me.txtEmail.Text)
+            Dim retorno = System.Diagnostics.Process.Start("xdg-open", "mailto:" & Me.txtEmail.Text)
         End If
     End Sub
 
@@ -548,7 +548,7 @@ Public Class frmKontrahent
 
     Private Sub sendE_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles sendE.LinkClicked
         If Me.txtEmail.Text <> "" Then
-            Dim retorno = System.Diagnostics.Process.Start("mailto:" & Me.txtEmail.Text & "?Subject=")
+            Dim retorno = System.Diagnostics.Process.Start("xdg-open", "mailto:" & Me.txtEmail.Text & "?Subject=")
         End If
     End Sub
 

@@ -33,13 +33,13 @@ Public Class frmKup
 
         If DZIS_MINUS40 = Data_wyst Or DZIS_MINUS50 = (Data_wyst) Then
             Dim pro As Process
-            pro = Process.Start("http://www.invoice-shop.example/?id_str=7&kluczrabatowy=m2dmf3")
+            pro = Process.Start("xdg-open", "http://www.invoice-shop.example/?id_str=7&kluczrabatowy=m2dmf3")
         ElseIf (Data_wyst < DZIS_MINUS30) And Not DZIS_MINUS40 = Data_wyst And Not DZIS_MINUS50 = (Data_wyst) Then '30 dniowy okres minął
             Dim pro As Process
-            pro = Process.Start("http://www.invoice-shop.example/?id_str=7&kluczrabatowy=mfjnhy83ks")
+            pro = Process.Start("xdg-open", "http://www.invoice-shop.example/?id_str=7&kluczrabatowy=mfjnhy83ks")
         Else
             Dim pro As Process
-            pro = Process.Start("http://www.invoice-shop.example/kup_program,7.html")
+            pro = Process.Start("xdg-open", "http://www.invoice-shop.example/kup_program,7.html")
         End If
         Me.Close()
 

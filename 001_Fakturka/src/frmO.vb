@@ -46,13 +46,13 @@ Public Class frmO
     Private Sub LinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
         Dim ie As Process
         ' Starting a URL through the shell opens it in the default browser.
-        ie = Process.Start("http://www.invoice-app.example")
+        ie = Process.Start("xdg-open", "http://www.invoice-app.example")
     End Sub
 
     Private Sub lblEmail_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblEmail.LinkClicked
         Dim ie As Process
         ' A mailto address opens the default mail client with the subject filled in.
-        ie = Process.Start("mailto:pomoc@invoice-app.example?Subject=Program Mega Fakturka")
+        ie = Process.Start("xdg-open", """mailto:pomoc@invoice-app.example?Subject=Program Mega Fakturka""")
     End Sub
 
     Private Sub Label3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label3.Click

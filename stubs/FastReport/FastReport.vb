@@ -206,8 +206,10 @@ Namespace FastReport
                 doc.DefaultPageSettings.Margins = New Margins(0, 0, 0, 0)
                 AddHandler doc.PrintPage,
                     Sub(sender As Object, e As PrintPageEventArgs)
-                        ' The printer's page unit is a hundredth of an inch.
-                        pages(index).Draw(e.Graphics, 0, 0, 100.0F / 25.4F, 1)
+                        ' The printer's page unit is a hundredth of an inch on .NET; Mono's printer
+                        ' graphics draws and measures in points whatever its PageUnit says.
+                        Dim unitsPerMm As Single = If(Type.GetType("Mono.Runtime") Is Nothing, 100.0F, 72.0F) / 25.4F
+                        pages(index).Draw(e.Graphics, 0, 0, unitsPerMm, 1)
                         index += 1
                         e.HasMorePages = index < pages.Count
                     End Sub
@@ -291,7 +293,7 @@ Namespace FastReport.Preview
                         Dim width As Single = (edges(c + 1) - edges(c) - 1) * unitsPerMm
                         Dim measured As Single = g.MeasureString(text, font).Width
                         If measured > width Then
-                            text = text.Substring(0, Math.Max(0, CInt(Math.Floor(text.Length * width / measured))))
+                            text = If(width <= 0, "", text.Substring(0, Math.Max(0, CInt(Math.Floor(text.Length * width / measured)))))
                             While text.Length > 0 AndAlso g.MeasureString(text, font).Width > width
                                 text = text.Substring(0, text.Length - 1)
                             End While

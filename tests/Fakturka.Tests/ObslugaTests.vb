@@ -1,0 +1,178 @@
+Imports System.Linq
+Imports System.Drawing
+Imports System.Drawing.Printing
+Imports System.Reflection
+
+''' <summary>
+''' The document list's "na podstawie" menus and the print pages: each menu opens the shared
+''' document window as the kind it names, filled from the selected document, and refuses a source
+''' of the wrong kind; each class's PrintPage lays out a page that is not blank.
+''' </summary>
+Public Class ObslugaTests
+
+    Private Shared Function Typ(ByVal baza As Fakturka.cBaza, ByVal skrot As String) As Long
+        Dim t As New Fakturka.cTypDok(baza)
+        t.Skrot = skrot
+        t.CzyJest()
+        Return t.Id
+    End Function
+
+    ''' <summary>A document of the given kind for the given contractor, issued today.</summary>
+    Private Shared Function Dokument(ByVal baza As Fakturka.cBaza, ByVal skrot As String, ByVal idK As Long) As Long
+        Dim d As New Fakturka.cDok(baza)
+        d.Nazwa = "OT/" & skrot & "/" & idK
+        d.Typ = Typ(baza, skrot)
+        d.IdK = idK
+        d.NazwaK = "Odbiorca testów obsługi"
+        d.Wyst = Now.Date
+        d.Sprz = Now.Date
+        d.Termin = Now.Date
+        d.Zdnia = Now.Date
+        d.Otrzymano = Now.Date
+        d.Kurs = 1
+        d.Nowy()
+        Return CLng(baza.Wartosc("max(id)", "dok", ""))
+    End Function
+
+    ''' <summary>Selects the row of the document in the list; False when the list does not show it.</summary>
+    Private Shared Function Zaznacz(ByVal lista As Fakturka.frmListaDok, ByVal id As Long) As Boolean
+        Dim cm As CurrencyManager = CType(lista.BindingContext(lista.Tabelka.DataSource, lista.Tabelka.DataMember), CurrencyManager)
+        For i As Integer = 0 To cm.Count - 1
+            If Val(lista.Tabelka.Item(i, 0)) = id Then
+                lista.Tabelka.CurrentRowIndex = i
+                Return True
+            End If
+        Next
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' Runs akcja, answering each message box shown meanwhile with OK; returns their texts.
+    ''' </summary>
+    Friend Shared Function Komunikaty(ByVal akcja As Action) As List(Of String)
+        Dim teksty As New List(Of String)
+        Dim zegar As New Timer With {.Interval = 100}
+        AddHandler zegar.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms
+                    If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
+                        teksty.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+                        f.Close()
+                        Exit For
+                    End If
+                Next
+            End Sub
+        zegar.Start()
+        akcja()
+        Application.DoEvents()
+        zegar.Stop()
+        Return teksty
+    End Function
+
+    <Fact>
+    Public Sub MenusMakeTheirKindFromTheSelectedDocumentAndRefuseOtherKinds()
+        Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
+        Dim baza As Fakturka.cBaza = Wspolne.Baza()
+        Dim k As New Fakturka.cKontrahent(baza)
+        k.Nazwa = "Kontrahent testów obsługi"
+        k.Nowy()
+        Dim idK As Long = CLng(baza.Wartosc("max(id)", "klienci", ""))
+
+        Dim lista As New Fakturka.frmListaDok(baza, glo)
+        lista.MdiParent = glo
+        lista.Show()
+
+        ' Menu, source kind, the kind the window is turned into.
+        Dim przypadki As New List(Of Tuple(Of MenuItem, String, String)) From {
+            Tuple.Create(lista.menuFVWnaPodstawie, "PFW", "FVW"),
+            Tuple.Create(lista.menuWDTnaPodstawie, "FVW", "WDT"),
+            Tuple.Create(lista.menuRachuneknapodstawie, "PRR", "RAC"),
+            Tuple.Create(lista.mnuZamowienienaPostawie, "FPV", "ZAM"),
+            Tuple.Create(lista.mnuFakturaKoncowa, "ZAM", "FV")}
+        For Each p In przypadki
+            Dim id As Long = Dokument(baza, p.Item2, idK)
+            lista.Odswierz()
+            Assert.True(Zaznacz(lista, id), p.Item2)
+            Dim teksty As List(Of String) = Komunikaty(Sub() p.Item1.PerformClick())
+            Assert.DoesNotContain(teksty, Function(t) t.StartsWith("Nieodpowiedni"))
+            Dim okno As Fakturka.frmDokument = glo.mDokument
+            Assert.True(okno.Visible, p.Item1.Text)
+            Assert.Equal(Typ(baza, p.Item3), okno.Typ)
+            Assert.Equal(id, okno.ID)
+            Assert.Equal("Kontrahent testów obsługi", okno.Controls.Find("txtNazwa", True)(0).Text)
+            okno.Dispose()
+        Next
+
+        ' A source of another kind is refused with the menu's message, and no window opens.
+        Dim fm As Long = Dokument(baza, "FM", idK)
+        lista.Odswierz()
+        Assert.True(Zaznacz(lista, fm))
+        For Each menu As MenuItem In {lista.menuFVWnaPodstawie, lista.menuWDTnaPodstawie, lista.menuRachuneknapodstawie,
+                                      lista.mnuZamowienienaPostawie, lista.mnuFakturaKoncowa, lista.mnuFakturaZaliczkowa}
+            Dim teksty As List(Of String) = Komunikaty(Sub() menu.PerformClick())
+            Assert.Contains(teksty, Function(t) t.StartsWith("Nieodpowiedni typ dokumentu."))
+            Assert.True(glo.mDokument.IsDisposed, menu.Text)
+        Next
+
+        ' Faktura marża makes a new margin invoice (a new document first asks for its contractor);
+        ' the proforma summary opens in the main window.
+        Okna.Obsluz(Of Fakturka.frmListKontrahentow)(Sub(f) f.Close())
+        lista.menuMarza.PerformClick()
+        Assert.Equal(Typ(baza, "FM"), glo.mDokument.Typ)
+        Assert.Equal(0L, glo.mDokument.ID)
+        glo.mDokument.Dispose()
+        lista.menuZestawieniProform.PerformClick()
+        Dim zestawienie As Form = glo.MdiChildren.FirstOrDefault(Function(f) TypeOf f Is Fakturka.frmZestawienieProform)
+        Assert.NotNull(zestawienie)
+        zestawienie.Dispose()
+        lista.Dispose()
+        baza.zamknijBaze()
+    End Sub
+
+    ''' <summary>
+    ''' Prints through the object's own PrintDocument handlers to a preview controller and returns
+    ''' the pages that have anything drawn on them.
+    ''' </summary>
+    Private Shared Function Strony(ByVal obiekt As Object) As Integer
+        Dim doc As New PrintDocument()
+        Dim kontroler As New PreviewPrintController()
+        doc.PrintController = kontroler
+        doc.DefaultPageSettings.Margins = New Margins(100, 100, 100, 100)
+        ' _PDoc is WithEvents: setting it joins the class's Handles _PDoc.* handlers.
+        obiekt.GetType().GetProperty("_PDoc", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).SetValue(obiekt, doc)
+        doc.Print()
+        Dim zapisane As Integer = 0
+        For Each strona As PreviewPageInfo In kontroler.GetPreviewPageInfo()
+            Dim b As New Bitmap(strona.Image)
+            Dim tusz As Boolean = False
+            For x As Integer = 0 To b.Width - 1 Step 3
+                For y As Integer = 0 To b.Height - 1 Step 3
+                    Dim c As Color = b.GetPixel(x, y)
+                    If c.A > 0 AndAlso (c.R < 200 OrElse c.G < 200 OrElse c.B < 200) Then tusz = True : Exit For
+                Next
+                If tusz Then Exit For
+            Next
+            If tusz Then zapisane += 1
+        Next
+        Return zapisane
+    End Function
+
+    <Fact>
+    Public Sub EachPrintPageDrawsItsPage()
+        Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
+        Dim baza As Fakturka.cBaza = Wspolne.Baza()
+        Dim fv As Long = Dokument(baza, "FV", 0)
+        Dim kp As Long = Dokument(baza, "KP", 0)
+
+        Assert.True(Strony(New Fakturka.cDrukuj(baza, fv, glo)) >= 1, "cDrukuj")
+        Assert.True(Strony(New Fakturka.cDrukujKP(baza, kp, glo)) >= 1, "cDrukujKP")
+        For Each okno As Form In New Form() {New Fakturka.frmListKontrahentow(baza, glo), New Fakturka.frmListaDok(baza, glo),
+                                             New Fakturka.frmListaZamowien(baza, glo), New Fakturka.frmPotwierdzenieNadania(baza, glo),
+                                             New Fakturka.frmPrzelewZus(baza, glo)}
+            Assert.Equal(1, Strony(okno))
+            okno.Dispose()
+        Next
+        baza.zamknijBaze()
+    End Sub
+
+End Class

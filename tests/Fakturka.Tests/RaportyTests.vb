@@ -1,0 +1,77 @@
+Imports System.IO
+
+''' <summary>
+''' Reports: the sales summary opened from the document list's menu shows in its preview the
+''' documents its code read from the database, with the header parameters its code set.
+''' </summary>
+Public Class RaportyTests
+
+    <Fact>
+    Public Sub ZestawienieSprzedazyZListyDokumentowPokazujeDokumentyZBazy()
+        Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
+        ' The main window the program's reports open in (StartTests opens and closes a second one).
+        Fakturka.mDanePodstawowe._MDI = glo
+        Dim baza As Fakturka.cBaza = Wspolne.Baza()
+        Dim typ As New Fakturka.cTypDok(baza)
+        Assert.True(typ.CzyJest("FV"))
+        Dim idTypu As Long = typ.Id
+        For Each d As String() In {New String() {"FV 901/RAP", "Odbiorca Raportu A", "100", "23", "123"},
+                                   New String() {"FV 902/RAP", "Odbiorca Raportu B", "50", "4", "54"}}
+            Dim dok As New Fakturka.cDok(baza)
+            dok.Typ = idTypu
+            dok.Nazwa = d(0)
+            dok.NazwaK = d(1)
+            dok.Wyst = New Date(2031, 3, 5)
+            dok.Netto = CDec(d(2)) : dok.Vat = CDec(d(3)) : dok.Brutto = CDec(d(4))
+            dok.Nowy()
+        Next
+
+        ' Sprzedaż → Lista dokumentów, then "Sprzedaż za okres" from the list's menu.
+        glo.mnuListaDok.PerformClick()
+        Dim lista As Fakturka.frmListaDok = Okno(Of Fakturka.frmListaDok)(glo)
+        lista.mnuSprzedazZaOkres.PerformClick()
+        Dim okres As Fakturka.frmWSprzedaz = Okno(Of Fakturka.frmWSprzedaz)(glo)
+        Dim od As String = New Date(2031, 3, 1).ToShortDateString()
+        okres.Controls("txtOd").Text = od
+        okres.Controls("txtDo").Text = New Date(2031, 3, 31).ToShortDateString()
+        ' The page setup dialog the preview asks first is confirmed as it stands.
+        Dim zegar As New Timer With {.Interval = 200}
+        AddHandler zegar.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms
+                                       If f.Visible AndAlso f.Modal AndAlso f.AcceptButton IsNot Nothing Then
+                                           zegar.Stop()
+                                           f.AcceptButton.PerformClick()
+                                           Exit For
+                                       End If
+                                   Next
+                               End Sub
+        zegar.Start()
+        DirectCast(okres.Controls("btPodglad"), Button).PerformClick()
+        zegar.Stop()
+
+        Dim wydruk As Fakturka.wydrukWSprzedaz = Okno(Of Fakturka.wydrukWSprzedaz)(glo)
+        Dim plik As String = Path.Combine(Path.GetTempPath(), "RaportyTests.html")
+        wydruk.PreviewControl1.Report.Export(New FastReport.Export.Html.HTMLExport(), plik)
+        Dim strona As String = Net.WebUtility.HtmlDecode(File.ReadAllText(plik))
+        For Each tekst As String In {"zestawienie: Sprzedaż", "firma: Firma Testowa", "Od dnia " & od,
+                                     "<td>Odbiorca Raportu A</td><td>FV 901/RAP</td>", "<td>Odbiorca Raportu B</td><td>FV 902/RAP</td>"}
+            Assert.Contains(tekst, strona)
+        Next
+        Assert.Equal("1", wydruk.tbPageNo.Text)
+        wydruk.Close()
+        okres.Close()
+        lista.Close()
+    End Sub
+
+    ''' <summary>The newest open child window of the main window of type T.</summary>
+    Private Shared Function Okno(Of T As Form)(ByVal glo As Form) As T
+        Application.DoEvents()
+        Dim wynik As T = Nothing
+        For Each f As Form In glo.MdiChildren
+            If TypeOf f Is T Then wynik = DirectCast(f, T)
+        Next
+        Assert.NotNull(wynik)
+        Return wynik
+    End Function
+
+End Class
