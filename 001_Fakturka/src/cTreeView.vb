@@ -126,8 +126,8 @@ Public Class cTreeView
             ' Nodes without a Tag were never saved, so there is nothing to delete.
             If Trim(tn.Tag) <> "" Then
                 sTag = CInt(tn.Tag)
-                ' Removes rows whose idk is this node's id and whose usun is 0.
-                mBaza.wykonajSQL("DELETE FROM kategorie WHERE idk=" & sTag & " and usun=0")
+                ' Removes this node's row when its usun is 0; its descendants are in the collection too.
+                mBaza.wykonajSQL("DELETE FROM kategorie WHERE id=" & sTag & " and usun=0")
             End If
         Next
 

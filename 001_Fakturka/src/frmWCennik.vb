@@ -7,7 +7,9 @@ Public Class frmWCennik
     Private _Przesuniecie As Long
     Public Sub New(ByVal baza As cBaza, ByVal lista As Object, ByVal gl As Object)
         mBaza = baza
-        obj = lista
+        ' The customer's sales list also opens this window; it holds no goods ids, so obj stays
+        ' Nothing there and the price list comes out empty.
+        obj = TryCast(lista, frmListaTowarow)
         Glo = gl
         InitializeComponent()
         btOkres.Visible = False

@@ -6,8 +6,25 @@ Imports System.Reflection
 ''' are built here the same way the handlers build them). Invoices are saved through cDok first.
 ''' </summary>
 Public Class FinanseTests
+    Implements IDisposable
 
     Private Shared ReadOnly Komunikaty As New List(Of String)
+    Private ReadOnly mOtwarte As List(Of Form)
+
+    ''' <summary>Each test answers the dialogs it causes and closes the windows it opened.</summary>
+    Public Sub New()
+        Wspolne.Glowne()
+        mOtwarte = Application.OpenForms.Cast(Of Form)().ToList()
+        Dialogi()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        mZegar.Stop()
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) Not mOtwarte.Contains(x)).ToList()
+            f.Close()
+        Next
+        Application.DoEvents()
+    End Sub
 
     ''' <summary>Answers every dialog the program opens (page setup, message boxes) with OK.</summary>
     Private Shared Sub Dialogi()
@@ -58,8 +75,6 @@ Public Class FinanseTests
     End Sub
 
     Private Shared Function Baza() As Fakturka.cBaza
-        Dim glo = Wspolne.Glowne()
-        If mZegar Is Nothing Then Dialogi()
         Return Wspolne.Baza()
     End Function
 

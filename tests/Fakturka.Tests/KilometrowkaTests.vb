@@ -16,7 +16,7 @@ Public Class KilometrowkaTests
             AddHandler zegar.Tick,
                 Sub()
                     For Each f As Form In Application.OpenForms
-                        If f.Visible AndAlso f.Modal AndAlso f.GetType().Assembly Is GetType(Form).Assembly Then
+                        If f.Visible AndAlso f.Modal AndAlso Not f.InvokeRequired AndAlso f.GetType().Assembly Is GetType(Form).Assembly Then
                             zegar.Stop()
                             Ile += 1
                             f.DialogResult = DialogResult.OK

@@ -66,6 +66,22 @@ Public Class ListyTests
         zegar.Start()
     End Sub
 
+    ''' <summary>Answers the toolkit's own modal dialogs (page setup, print) with Cancel until stopped.</summary>
+    Private Shared Function OdpowiadajAnuluj() As Timer
+        Dim zegar As New Timer With {.Interval = 300}
+        AddHandler zegar.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms
+                    If f.Visible AndAlso f.Modal AndAlso f.GetType().Namespace = "System.Windows.Forms" Then
+                        f.DialogResult = DialogResult.Cancel
+                        Exit For
+                    End If
+                Next
+            End Sub
+        zegar.Start()
+        Return zegar
+    End Function
+
     <Fact>
     Public Sub ListaDokumentowPokazujeIFiltruje()
         Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
@@ -73,6 +89,7 @@ Public Class ListyTests
         Dim pro As Long = NowyDok("FPV", "PRO 1/L/2026", "Beta Sp", Now.Date.AddDays(-1))
         glo.mnuListaDok.PerformClick()
         Dim f As Fakturka.frmListaDok = Okno(Of Fakturka.frmListaDok)()
+        f.Odswierz()
         Dim ids As List(Of Long) = Widoczne(f.Tabelka)
         Assert.Contains(fv, ids)
         Assert.Contains(pro, ids)
@@ -87,7 +104,28 @@ Public Class ListyTests
         ids = Widoczne(f.Tabelka)
         Assert.Contains(fv, ids)
         Assert.DoesNotContain(pro, ids)
+
+        ' The search box: the customer matches anywhere in its text, the number only from its start.
+        f.NoweDane()
+        ids = Szukaj(f, "lfa s")
+        Assert.Contains(fv, ids)
+        Assert.DoesNotContain(pro, ids)
+        ids = Szukaj(f, "PRO 1/L")
+        Assert.Contains(pro, ids)
+        Assert.DoesNotContain(fv, ids)
+        ids = Szukaj(f, "1/L/2026")
+        Assert.DoesNotContain(fv, ids)
+        Assert.DoesNotContain(pro, ids)
     End Sub
+
+    ''' <summary>Types into the list's search box as the user does; returns the ids left shown.</summary>
+    Private Shared Function Szukaj(ByVal f As Form, ByVal tekst As String) As List(Of Long)
+        Dim pole As Control = CType(f.GetType().GetProperty("lbSzukaj", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).GetValue(f), Control)
+        pole.Text = tekst
+        f.GetType().GetMethod("lbSzukaj_KeyUp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, New Object() {pole, New KeyEventArgs(Keys.A)})
+        Dim tabelka As DataGrid = CType(f.GetType().GetProperty("Tabelka", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).GetValue(f), DataGrid)
+        Return Widoczne(tabelka)
+    End Function
 
     <Fact>
     Public Sub ListyOtwierajaSieZOknaGlownego()
@@ -95,12 +133,19 @@ Public Class ListyTests
         Dim fz As Long = NowyDok("FZ", "FZ 1/L/2026", "Dostawca Sp", Now.Date)
         Dim gw As Long = NowyDok("GW", "GW 1/L/2026", "Klient Gw", Now.Date)
         Dim zam As Long = NowyDok("ZAM", "ZAM 1/L/2026", "Klient Zam", Now.Date)
+        ' A list already open is brought forward as it was; Odswierz reloads it, as a saved document does.
         glo.mnuListaZakupów.PerformClick()
-        Assert.Contains(fz, Widoczne(Okno(Of Fakturka.frmListaDokZak)().Tabelka))
+        Dim zak As Fakturka.frmListaDokZak = Okno(Of Fakturka.frmListaDokZak)()
+        zak.Odswierz()
+        Assert.Contains(fz, Widoczne(zak.Tabelka))
         glo.menuGw.PerformClick()
-        Assert.Contains(gw, Widoczne(Okno(Of Fakturka.frmListaDokGw)().Tabelka))
+        Dim gwl As Fakturka.frmListaDokGw = Okno(Of Fakturka.frmListaDokGw)()
+        gwl.Odswierz()
+        Assert.Contains(gw, Widoczne(gwl.Tabelka))
         glo.mnuListaZamowien.PerformClick()
-        Assert.Contains(zam, Widoczne(Okno(Of Fakturka.frmListaZamowien)().Tabelka))
+        Dim zaml As Fakturka.frmListaZamowien = Okno(Of Fakturka.frmListaZamowien)()
+        zaml.Odswierz()
+        Assert.Contains(zam, Widoczne(zaml.Tabelka))
     End Sub
 
     ''' <summary>A customer with an e-mail address, saved through the program's cKontrahent.</summary>
@@ -163,6 +208,110 @@ Public Class ListyTests
             Dim fzMail As netDumbster.smtp.SmtpMessage = serwer.ReceivedEmail.First(Function(m) m.Headers("Subject").Contains("FZ 8/L/2026"))
             Assert.Contains("FZ 8/L/2026", fzMail.MessageParts(0).BodyData)
         End Using
+    End Sub
+
+    Private Shared Function Wartosc(ByVal pole As String, ByVal tabela As String, ByVal warunek As String) As String
+        Dim b As Fakturka.cBaza = Wspolne.Baza()
+        Dim w As String = CStr(b.Wartosc(pole, tabela, warunek))
+        b.zamknijBaze()
+        Return w
+    End Function
+
+    Private Shared Sub Zdarzenie(ByVal o As Object, ByVal nazwa As String)
+        o.GetType().GetMethod(nazwa, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).Invoke(o, New Object() {Nothing, EventArgs.Empty})
+    End Sub
+
+    ''' <summary>
+    ''' The order list's "Faktura VAT na podstawie" turns the selected pro forma into a VAT invoice
+    ''' with the same customer and items; another kind of document gets a new, empty invoice.
+    ''' </summary>
+    <Fact>
+    Public Sub FakturaNaPodstawieProformyZListyZamowien()
+        Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
+        Dim klient As Long = NowyKlient("Delta Sp", "")
+        Dim pro As Long = NowyDok("FPV", "PRO 5/L/2026", "Delta Sp", Now.Date, klient)
+        Dim b As Fakturka.cBaza = Wspolne.Baza()
+        Dim p As New Fakturka.cPozycja(b)
+        p.NrDok = CStr(pro) : p.Nazwa = "Usluga L" : p.Jm = "szt" : p.Ilosc = 2
+        p.Cena = 50 : p.Cenab = 61.5D : p.Netto = 100 : p.Brutto = 123 : p.Vatw = 23 : p.NazwaVat = "23%"
+        p.Nowy(0, 0, 0)
+        b.zamknijBaze()
+        Dim przed As Long = CLng(Wartosc("max(id)", "dok", ""))
+
+        glo.mnuListaZamowien.PerformClick()
+        Dim lista As Fakturka.frmListaZamowien = Okno(Of Fakturka.frmListaZamowien)()
+        lista.NoweDane()
+        Wybierz(lista.Tabelka, pro)
+        lista.MenuItem15.PerformClick()
+        Application.DoEvents()
+        Dim d As Fakturka.frmDokument = glo.mDokument
+        Okna.Obsluz(Of Fakturka.frmZaplacono)(Sub(z)
+                                                  z.txtZaplacono.Text = "0"
+                                                  Zdarzenie(z, "btZapisz_Click")
+                                              End Sub)
+        ' Saving goes on to print; the print's page setup is cancelled.
+        Dim anuluj As Timer = OdpowiadajAnuluj()
+        Zdarzenie(d, "btZapisz_Click")
+        Application.DoEvents()
+        anuluj.Stop()
+        Dim fv As Long = CLng(Wartosc("max(id)", "dok", ""))
+        Assert.True(fv > przed)
+        Assert.StartsWith("FV/", Wartosc("nazwa", "dok", " where id=" & fv))
+        Assert.Equal("Delta Sp", Wartosc("nazwak", "dok", " where id=" & fv))
+        Assert.Equal("Usluga L", Wartosc("nazwa", "dane", " where nrdok=" & fv))
+        Assert.Equal("PRO 5/L/2026", Wartosc("nazwa", "dok", " where id=" & pro))
+    End Sub
+
+    ''' <summary>
+    ''' The salesmen list's Prowizje opens that salesman's commission documents only; Edytuj
+    ''' changes one through frmDokHand and the list shows the new commission.
+    ''' </summary>
+    <Fact>
+    Public Sub DokumentyHandlowcaZListyHandlowcow()
+        Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
+        Dim fv As Long = NowyDok("FV", "FV 6/L/2026", "Epsilon Sp", Now.Date)
+        Dim b As Fakturka.cBaza = Wspolne.Baza()
+        Dim h As New Fakturka.cHandlowiec(b)
+        h.Nazwa = "Handlowiec L" : h.Skrot = "HL" : h.Procent = 5
+        h.Nowy()
+        Dim idH As Long = CLng(b.Wartosc("max(id)", "handlowiec", ""))
+        h.Nazwa = "Handlowiec M" : h.Skrot = "HM"
+        h.Nowy()
+        Dim idM As Long = CLng(b.Wartosc("max(id)", "handlowiec", ""))
+        Dim dh As New Fakturka.cDokHand(b)
+        dh.IdDok = fv : dh.idHand = idH : dh.Wartosc = 1000 : dh.Koszt = 600 : dh.Procent = 5
+        dh.DataSP = Now.Date : dh.DataZP = Now.Date : dh.DataRoz = Now.Date
+        dh.Nowy()
+        Dim wpis As Long = CLng(b.Wartosc("max(id)", "dokhand", ""))
+        b.zamknijBaze()
+
+        glo.MenuItem17.PerformClick()
+        Dim lh As Fakturka.frmListaHandlowcow = Okno(Of Fakturka.frmListaHandlowcow)()
+        Wybierz(lh.Tabelka, idH)
+        Dim pokazane As List(Of Long) = Nothing
+        Dim prowizja As String = ""
+        Okna.Obsluz(Of Fakturka.frmListaDokHand)(
+            Sub(l)
+                pokazane = Widoczne(l.Tabelka)
+                Wybierz(l.Tabelka, wpis)
+                Okna.Obsluz(Of Fakturka.frmDokHand)(Sub(d)
+                                                        d.txtProwizja.Text = "10"
+                                                        d.btZapisz.PerformClick()
+                                                    End Sub)
+                l.btEdycja.PerformClick()
+                prowizja = CStr(l.Tabelka(l.Tabelka.CurrentRowIndex, 8))
+                l.Close()
+            End Sub)
+        lh.btProwizja.PerformClick()
+        lh.Close()
+        Assert.Contains(wpis, pokazane)
+        ' (1000 - 600) × 10% = 40.00, in the grid and in the saved row.
+        Assert.Equal(40D, CDec(prowizja))
+        Assert.Equal(40D, CDec(Wartosc("(wartosc-koszt)*procent/100", "dokhand", " where id=" & wpis)))
+
+        Dim inny As New Fakturka.frmListaDokHand(Wspolne.Baza(), glo, idM)
+        Assert.DoesNotContain(wpis, Widoczne(inny.Tabelka))
+        inny.Dispose()
     End Sub
 
 End Class

@@ -152,6 +152,7 @@ Public Class OperacjeTests
                                                  f.btArchiwum.PerformClick()
                                                  f.Zip(zip, "")
                                                  f.Close()
+                                                 f.Dispose()
                                              End Sub)
         glo.mnuArchiwizacja.PerformClick()
         Assert.Contains("Opcja niedostępna w wersji bezpłatnej Lite", teksty(0))
@@ -176,6 +177,7 @@ Public Class OperacjeTests
                                                  WybierzPlik(f.OpenPlik, zip)
                                                  f.btPrzywroc.PerformClick()
                                                  f.Close()
+                                                 f.Dispose()
                                              End Sub)
         drugi.mnuArchiwizacja.PerformClick()
         Application.DoEvents()
@@ -357,6 +359,106 @@ Public Class OperacjeTests
         p.Ilosc = ilosc
         p.Jm = "szt"
         p.Nowy(0, 0, 0)
+    End Sub
+
+    <Fact>
+    Public Sub DaneFirmyZapisaneIPokazaneZnowu()
+        Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
+        Dim teksty As New List(Of String)
+        Dim z As Timer = Komunikaty(teksty)
+        Dim dawne As String() = Nothing
+        ' An empty name is refused; the rest is saved, then shown again and put back.
+        Okna.Obsluz(Of Fakturka.frmDane)(Sub(f)
+                                             dawne = {f.txtNazwa.Text, f.txtUlica.Text, f.txtNip.Text, f.txtBank.Text, f.txtEmailSmtpServer.Text}
+                                             f.txtNazwa.Text = ""
+                                             f.btZapisz.PerformClick()
+                                             f.txtNazwa.Text = dawne(0)
+                                             f.txtUlica.Text = "Polna 7"
+                                             f.txtNip.Text = "123-456-32-18"
+                                             f.txtBank.Text = "Bank Testowy"
+                                             f.txtEmailSmtpServer.Text = "smtp.example"
+                                             f.btZapisz.PerformClick()
+                                         End Sub)
+        glo.mnuDane.PerformClick()
+        Assert.Equal({"Podaj nazwe firmy"}, teksty.ToArray)
+        Dim pokazane As String = ""
+        Okna.Obsluz(Of Fakturka.frmDane)(Sub(f)
+                                             pokazane = String.Join("|", {f.txtNazwa.Text, f.txtUlica.Text, f.txtNip.Text, f.txtBank.Text, f.txtEmailSmtpServer.Text})
+                                             f.txtUlica.Text = dawne(1)
+                                             f.txtNip.Text = dawne(2)
+                                             f.txtBank.Text = dawne(3)
+                                             f.txtEmailSmtpServer.Text = dawne(4)
+                                             f.btZapisz.PerformClick()
+                                         End Sub)
+        glo.mnuDane.PerformClick()
+        z.Stop()
+        Assert.Equal(dawne(0) & "|Polna 7|123-456-32-18|Bank Testowy|smtp.example", pokazane)
+    End Sub
+
+    <Fact>
+    Public Sub UzytkownikLogowanieIZmianaHasla()
+        ' The network edition's forms, run as its menu and start run them.
+        Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
+        Dim baza As Fakturka.cBaza = Wspolne.Baza()
+        Dim teksty As New List(Of String)
+        Dim z As Timer = Komunikaty(teksty)
+        Dim nazwa As String = Klucz("u")
+        Dim lista As New Fakturka.frmListaUzytkownikow(baza, glo)
+        lista.MdiParent = glo
+        lista.Show()
+        Okna.Obsluz(Of Fakturka.frmUzytkownik)(Sub(f)
+                                                   f.btZapisz.PerformClick()
+                                                   f.txtNazwa.Text = nazwa
+                                                   f.txtNazwisko.Text = "Jan Kowalski"
+                                                   f.txtHaslo.Text = "tajne"
+                                                   f.txtNazwa.Focus()
+                                                   f.txtNazwisko.Focus()
+                                                   f.txtHaslo.Focus()
+                                                   f.btZapisz.PerformClick()
+                                                   f.Dispose()
+                                               End Sub)
+        lista.btDodaj.PerformClick()
+        Assert.Equal({"Musisz podać Imię i nazwisko! Musisz podać Użytkownika! "}, teksty.ToArray)
+        Assert.Equal(1, DirectCast(lista.Tabelka.DataSource, DataSet).Tables(0).Select("nazwa='" & nazwa & "'").Length)
+        lista.Close()
+        Dim id As Long = CLng(baza.Wartosc("id", "uzytkownik", "where nazwa='" & nazwa & "'"))
+
+        Dim poprzedni As Long = Fakturka.mDanePodstawowe.idUzytkownik
+        Dim poprzedniaNazwa As String = Fakturka.mDanePodstawowe.nUzytkownik
+        Try
+            For Each haslo As String In {"zle", "tajne"}
+                teksty.Clear()
+                Okna.Obsluz(Of Fakturka.frmLogowanie)(Sub(f)
+                                                          f.txtPass.Text = haslo
+                                                          f.btOk.PerformClick()
+                                                          If f.Visible Then f.Close()
+                                                      End Sub)
+                Dim logowanie As New Fakturka.frmLogowanie(baza, nazwa)
+                logowanie.ShowDialog(glo)
+                logowanie.Dispose()
+            Next
+            Assert.Empty(teksty)
+            Assert.Equal(id, Fakturka.mDanePodstawowe.idUzytkownik)
+            Assert.Equal(nazwa, Fakturka.mDanePodstawowe.nUzytkownik)
+
+            For Each stare As String In {"zle", "tajne"}
+                teksty.Clear()
+                Dim zmiana As New Fakturka.frmZmianaHasla(baza)
+                zmiana.Show()
+                zmiana.txtHasloOld.Text = stare
+                zmiana.txtPass.Text = "nowe"
+                zmiana.txtPass2.Text = "nowe"
+                zmiana.btOk.PerformClick()
+                If Not zmiana.IsDisposed Then zmiana.Close()
+            Next
+            Assert.Equal({"Hasło zostało zmienione"}, teksty.ToArray)
+            Assert.Equal("nowe", CStr(baza.Wartosc("haslo", "uzytkownik", "where id=" & id)))
+        Finally
+            Fakturka.mDanePodstawowe.idUzytkownik = poprzedni
+            Fakturka.mDanePodstawowe.nUzytkownik = poprzedniaNazwa
+            z.Stop()
+            baza.zamknijBaze()
+        End Try
     End Sub
 
 End Class

@@ -12,7 +12,7 @@ Public Class PrzelewyTests
         AddHandler zegar.Tick,
             Sub()
                 For Each f As Form In Application.OpenForms
-                    If f.Visible AndAlso f.Modal AndAlso f.GetType().Assembly Is GetType(Form).Assembly Then
+                    If f.Visible AndAlso f.Modal AndAlso Not f.InvokeRequired AndAlso f.GetType().Assembly Is GetType(Form).Assembly Then
                         zegar.Stop()
                         f.DialogResult = If(ok, DialogResult.OK, DialogResult.Cancel)
                         Exit For

@@ -17,8 +17,25 @@ Public Class SprzedazTests
     ' offline) are answered with OK while each test runs.
     Private ReadOnly mDialogi As Timer = Potwierdzaj()
 
+    ''' <summary>Each test leaves only the main window open.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
         mDialogi.Stop()
+        For Each z As Timer In mCzekajace
+            z.Stop()
+        Next
+        mCzekajace.Clear()
+        Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
+        For Each f As Form In glo.MdiChildren
+            f.Close()
+        Next
+        Application.DoEvents()
+    End Sub
+
+    Private Shared ReadOnly mCzekajace As New List(Of Timer)
+
+    ''' <summary>Okna.Obsluz, remembered so that a window a test never saw is not answered by the next.</summary>
+    Private Shared Sub Czekaj(Of T As Form)(akcja As Action(Of T))
+        mCzekajace.Add(Okna.Obsluz(Of T)(akcja))
     End Sub
 
     Private Shared Sub Dane()
@@ -68,7 +85,7 @@ Public Class SprzedazTests
     Private Shared Function Otworz(menu As String, Optional klient As Boolean = True) As Fakturka.frmDokument
         Dane()
         Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
-        Okna.Obsluz(Of Fakturka.frmListKontrahentow)(Sub(l)
+        Czekaj(Of Fakturka.frmListKontrahentow)(Sub(l)
                                                           If klient Then Wybierz(Pole(Of DataGrid)(l, "_Tabelka"), mKlient) : Zdarzenie(l, "btUzyj_Click") Else l.Close()
                                                       End Sub)
         Pole(Of MenuItem)(glo, "_" & menu).PerformClick()
@@ -82,10 +99,10 @@ Public Class SprzedazTests
     End Sub
 
     Private Shared Sub Dodaj(Of TOkno As Form)(d As Fakturka.frmDokument, towar As Long, ilosc As String, rabat As String)
-        Okna.Obsluz(Of Fakturka.frmListaTowarow)(
+        Czekaj(Of Fakturka.frmListaTowarow)(
             Sub(l)
                 Wybierz(Pole(Of DataGrid)(l, "_Tabelka"), towar)
-                Okna.Obsluz(Of TOkno)(Sub(t)
+                Czekaj(Of TOkno)(Sub(t)
                                          Dim il As TextBox = Pole(Of TextBox)(t, "_txtIlosc")
                                          il.Text = ilosc
                                          Zdarzenie(t, "txtIlosc_Leave")
@@ -118,7 +135,7 @@ Public Class SprzedazTests
 
     ''' <summary>Saves as the Zapisz button does, answering the paid dialog with the amount given.</summary>
     Private Shared Function Zapisz(d As Fakturka.frmDokument, zaplacono As String) As Long
-        Okna.Obsluz(Of Fakturka.frmZaplacono)(Sub(z)
+        Czekaj(Of Fakturka.frmZaplacono)(Sub(z)
                                                   z.txtZaplacono.Text = zaplacono
                                                   Zdarzenie(z, "btZapisz_Click")
                                               End Sub)
@@ -142,6 +159,7 @@ Public Class SprzedazTests
         Assert.Equal(0L, d.idK)
         Zdarzenie(d, "btZapisz_Click")
         Assert.Equal(przed, Wartosc("count(*)", "dok", ""))
+        Zdarzenie(d, "btAnuluj_Click")
 
         d = Otworz("mnuFaktura")
         Dodaj(d, mTowar1, "3", "0")
@@ -178,7 +196,7 @@ Public Class SprzedazTests
 
         ' Paid in full through frmOplac: the document is marked paid.
         Dim o As New Fakturka.frmOplac(Wspolne.Baza(), CStr(id), glo)
-        Okna.Obsluz(Of Fakturka.frmOplac)(Sub(f)
+        Czekaj(Of Fakturka.frmOplac)(Sub(f)
                                               f.txtZaplacono.Text = "231,30"
                                               Zdarzenie(f, "btKasa_Click")
                                           End Sub)
@@ -204,7 +222,7 @@ Public Class SprzedazTests
         k.Odpalk(False)
         ' The first item goes from 3 to 1: net -20.00, VAT -4.60, gross -24.60.
         Pole(Of DataGrid)(k, "_grid").CurrentRowIndex = 0
-        Okna.Obsluz(Of Fakturka.frmDodajTowar)(Sub(t)
+        Czekaj(Of Fakturka.frmDodajTowar)(Sub(t)
                                                    t.txtIlosc.Text = "1"
                                                    Zdarzenie(t, "txtIlosc_Leave")
                                                    Zdarzenie(t, "btDodaj_Click")
