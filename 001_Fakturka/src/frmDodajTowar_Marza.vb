@@ -859,7 +859,7 @@ Public Class frmDodajTowar_marza
     Private Sub txtCenaZakupu_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtCenaZakupu.Leave
         Try
             ' The typed unit purchase price is rounded to the mask; a failed conversion gives 0.
-            mCenab_zakup = Format(Val(txtCenaZakupu.Text), mDanePodstawowe.Maska)
+            mCenab_zakup = Format(CDec(txtCenaZakupu.Text), mDanePodstawowe.Maska)
         Catch
             mCenab_zakup = 0
         End Try

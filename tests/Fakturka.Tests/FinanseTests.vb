@@ -14,6 +14,13 @@ Public Class FinanseTests
     ''' <summary>Each test answers the dialogs it causes and closes the windows it opened.</summary>
     Public Sub New()
         Wspolne.Glowne()
+        ' Each print stores its margins 2.54 times wider (see the report), so prints made by other
+        ' tests would decide whether these can still print: the stored margins start unset.
+        For Each strona As String In {"lewy", "prawy", "gora", "dol"}
+            For Each rodzaj As String In {"", "d", "p"}
+                Fakturka.mDanePodstawowe.mParametry.Zapisz(strona & "margin" & rodzaj, "", Fakturka.mDanePodstawowe.idUzytkownik)
+            Next
+        Next
         mOtwarte = Application.OpenForms.Cast(Of Form)().ToList()
         Dialogi()
     End Sub
@@ -180,12 +187,7 @@ Public Class FinanseTests
 
     Private Shared Function DokumentFinansowy(ByVal lista As Fakturka.frmListaFinanse, ByVal pozycja As Object, ByVal idK As Long) As Fakturka.frmDokumentFinansowy
         WybierzKontrahenta(idK)
-        Try
-            If TypeOf pozycja Is MenuItem Then DirectCast(pozycja, MenuItem).PerformClick() Else DirectCast(pozycja, ToolStripItem).PerformClick()
-        Catch ex As Exception
-            Console.WriteLine("ZZZ " & ex.ToString())
-            Throw
-        End Try
+        If TypeOf pozycja Is MenuItem Then DirectCast(pozycja, MenuItem).PerformClick() Else DirectCast(pozycja, ToolStripItem).PerformClick()
         Czekaj(Function() Wspolne.Glowne().mdokumentFinansowy IsNot Nothing AndAlso Wspolne.Glowne().mdokumentFinansowy.Visible)
         Return Wspolne.Glowne().mdokumentFinansowy
     End Function
@@ -394,7 +396,7 @@ Public Class FinanseTests
             Kliknij(p, "btPodglad")
         Next
         Czekaj(Function() Application.OpenForms.OfType(Of Fakturka.wydrukWPlatnosci)().Count() >= 3)
-        Console.WriteLine("KOMUNIKATY " & String.Join(" | ", Komunikaty))
+        Assert.DoesNotContain(Komunikaty, Function(k) k.Contains("Exception") OrElse k.Contains("Nie można"))
         Assert.Equal(3, Application.OpenForms.OfType(Of Fakturka.wydrukWPlatnosci)().Count())
 
         ' Deleting the receipt takes it out of the list and of the cash report.

@@ -28,26 +28,17 @@ Public Class KilometrowkaTests
         End Sub
     End Class
 
-    ''' <summary>Moves the focus out of a field, as Tab does, so its Leave check runs.</summary>
-    Private Shared Sub Opusc(ByVal pole As Control, ByVal dalej As Control)
-        pole.Focus()
-        Application.DoEvents()
-        dalej.Focus()
-        Application.DoEvents()
+    ''' <summary>Leaving a field, as Tab does: the form's own Leave handler for it runs.</summary>
+    Private Shared Sub Opusc(ByVal f As Form, ByVal obsluga As String)
+        f.GetType().GetMethod(obsluga, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {f, EventArgs.Empty})
     End Sub
 
     ''' <summary>Runs the main window's own handler behind a menu the licence leaves disabled.</summary>
     Private Shared Sub Menu(ByVal glo As Fakturka.frmGlo, ByVal obsluga As String)
-        glo.GetType().GetMethod(obsluga, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(glo, Nothing)
+        Dim m As Reflection.MethodInfo = glo.GetType().GetMethod(obsluga, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        m.Invoke(glo, If(m.GetParameters().Length = 0, Nothing, New Object() {glo, EventArgs.Empty}))
         Application.DoEvents()
     End Sub
-
-    Private Shared Function Lista(Of T As Form)(ByVal f As T) As T
-        f.MdiParent = Wspolne.Glowne()
-        f.Show()
-        Application.DoEvents()
-        Return f
-    End Function
 
     Private Shared Function Wydruk(Of T As Form)() As T
         For Each f As Form In Wspolne.Glowne().MdiChildren
@@ -84,16 +75,18 @@ Public Class KilometrowkaTests
                                                  f.txtWlasciciel.Text = "Firma Testowa"
                                                  f.txtPojemnosc.Text = "1600"
                                                  f.txtWartosc.Text = (0.8358D).ToString()
-                                                 Opusc(f.txtWartosc, f.btZapisz)
+                                                 Opusc(f, "txtWartosc_Leave")
                                                  komunikat = New Odpowiedz()
                                                  f.btZapisz.PerformClick()
                                                  Assert.True(f.Visible)
                                                  f.txtMarka.Text = "Skoda"
-                                                 Opusc(f.txtMarka, f.btZapisz)
+                                                 Opusc(f, "txtMarka_Leave")
                                                  f.btZapisz.PerformClick()
                                              End Sub)
         samochody.btDodaj.PerformClick()
         Assert.Equal(1, komunikat.Ile)
+        samochody.Odswierz()
+        samochody.Close()
         Dim idSam As Long = CLng(baza.Wartosc("id", "samochod", "where nrrej='" & nrRej & "'"))
         Assert.True(idSam > 0)
 
@@ -105,10 +98,12 @@ Public Class KilometrowkaTests
                                               f.txtOpis.Text = opisTrasy
                                               f.txtCel.Text = "spotkanie"
                                               f.txtKM.Text = "120"
-                                              Opusc(f.txtOpis, f.btZapisz)
+                                              Opusc(f, "txtOpis_Leave")
                                               f.btZapisz.PerformClick()
                                           End Sub)
         trasy.btDodaj.PerformClick()
+        trasy.Odswierz()
+        trasy.Close()
         Assert.Equal(120, CInt(baza.Wartosc("km", "trasy", "where opis='" & opisTrasy & "'")))
 
         ' A fuel cost for the car.
@@ -122,10 +117,11 @@ Public Class KilometrowkaTests
                                                For i As Integer = 0 To f.cbSam.Items.Count - 1
                                                    If CType(f.cbSam.Items(i), Fakturka.ListValues).LongName = nrRej Then f.cbSam.SelectedIndex = i
                                                Next
-                                               Opusc(f.txtCena, f.btZapisz)
+                                               Opusc(f, "txtCena_Leave")
                                                f.btZapisz.PerformClick()
                                            End Sub)
         paliwo.btDodaj.PerformClick()
+        paliwo.Odswierz()
 
         ' Two trips on the route with the car; the value is the distance times the car's rate.
         Menu(glo, "ListaKilometry")
@@ -135,20 +131,22 @@ Public Class KilometrowkaTests
                                                       For i As Integer = 0 To f.cbSam.Items.Count - 1
                                                           If CType(f.cbSam.Items(i), Fakturka.ListValues).LongName = nrRej Then f.cbSam.SelectedIndex = i
                                                       Next
-                                                      Opusc(f.cbSam, f.cbTrasa)
+                                                      Opusc(f, "cbSam_Leave")
                                                       For i As Integer = 0 To f.cbTrasa.Items.Count - 1
                                                           If CType(f.cbTrasa.Items(i), Fakturka.ListValues).LongName = opisTrasy Then f.cbTrasa.SelectedIndex = i
                                                       Next
-                                                      Opusc(f.cbTrasa, f.txtKm)
+                                                      Opusc(f, "cbTrasa_Leave")
                                                       f.txtDzien.Value = dzien
-                                                      Opusc(f.txtKm, f.btZapisz)
+                                                      Opusc(f, "txtMK_Leave")
                                                       f.btZapisz.PerformClick()
                                                   End Sub)
             kilometry.btDodaj.PerformClick()
         Next
+        kilometry.Odswierz()
 
-        ' The mileage report for the car over November.
-        Dim zk As Fakturka.frmWKilometry = Lista(New Fakturka.frmWKilometry(baza, glo, ""))
+        ' The mileage report, opened by the list's print button, for the car over November.
+        kilometry.btDrukuj.PerformClick()
+        Dim zk As Fakturka.frmWKilometry = Wydruk(Of Fakturka.frmWKilometry)()
         For i As Integer = 0 To zk.cbSam.Items.Count - 1
             If CType(zk.cbSam.Items(i), Fakturka.ListValues).LongName = nrRej Then zk.cbSam.SelectedIndex = i
         Next
@@ -163,8 +161,9 @@ Public Class KilometrowkaTests
         Assert.Equal(240D, Suma(t, "odleglosc"))
         Assert.Equal(2 * Math.Round(120 * 0.8358D, 2), Suma(t, "wartosc"))
 
-        ' The cost report for the car.
-        Dim zp As Fakturka.frmWPaliwa = Lista(New Fakturka.frmWPaliwa(baza, glo, ""))
+        ' The cost report, opened by the costs list's print button, for the car.
+        paliwo.btDrukuj.PerformClick()
+        Dim zp As Fakturka.frmWPaliwa = Wydruk(Of Fakturka.frmWPaliwa)()
         For i As Integer = 0 To zp.cbSam.Items.Count - 1
             If CType(zp.cbSam.Items(i), Fakturka.ListValues).LongName = nrRej Then zp.cbSam.SelectedIndex = i
         Next
@@ -175,6 +174,88 @@ Public Class KilometrowkaTests
         Dim wp As Fakturka.wydrukWPaliwa = Wydruk(Of Fakturka.wydrukWPaliwa)()
         Assert.NotNull(wp)
         Assert.Equal(250.4D, Suma(wp.dataSet.Tables("wyniki"), "wartosc"))
+
+        For Each f As Form In glo.MdiChildren
+            f.Close()
+        Next
+        baza.zamknijBaze()
+    End Sub
+
+    <Fact>
+    Public Sub HandlowiecZDokumentamiProwizjaLiczonaWRaporcie()
+        Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
+        Dim baza As Fakturka.cBaza = Wspolne.Baza()
+        Dim skrot As String = "H" & (Now.Ticks Mod 100)
+
+        ' The salesmen list sits behind the Handlowcy menu, which only Zakupy enables.
+        Menu(glo, "MenuItem17_Click")
+        Dim handlowcy As Fakturka.frmListaHandlowcow = glo.mListaHandlowcow
+        Dim komunikat As Odpowiedz = Nothing
+        Okna.Obsluz(Of Fakturka.frmHandlowiec)(Sub(f)
+                                                   f.txtSkrot.Text = skrot
+                                                   f.txtProcent.Text = "5"
+                                                   Opusc(f, "txtProcent_Leave")
+                                                   komunikat = New Odpowiedz()
+                                                   f.btZapisz.PerformClick()
+                                                   Assert.True(f.Visible)
+                                                   f.txtNazwa.Text = "Jan Handlowy " & skrot
+                                                   Opusc(f, "txtNazwa_Leave")
+                                                   f.btZapisz.PerformClick()
+                                               End Sub)
+        handlowcy.btDodaj.PerformClick()
+        Assert.Equal(1, komunikat.Ile)
+        Dim h As New Fakturka.cHandlowiec(baza)
+        h.CzyJest(skrot)
+        Assert.True(h.Id > 0)
+        handlowcy.Odswierz()
+
+        ' Two saved documents credited to him, as saving a sale with a salesman does; only the
+        ' first is paid.
+        For Each netto As Decimal In {1000D, 500D}
+            Dim nazwa As String = "FV " & skrot & "/" & CInt(netto)
+            baza.wykonajSQL("insert into dok (nazwa, nazwak) values ('" & nazwa & "', 'Klient " & skrot & "')")
+            Dim dh As New Fakturka.cDokHand(baza)
+            dh.IdDok = CLng(baza.Wartosc("id", "dok", "where nazwa='" & nazwa & "'"))
+            dh.idHand = h.Id
+            dh.Wartosc = netto
+            dh.Koszt = If(netto = 1000D, 200D, 0D)
+            dh.Procent = h.Procent
+            dh.DataSP = New Date(2026, 11, 10)
+            dh.DataZP = If(netto = 1000D, New Date(2026, 11, 20), CDate("00:00:00"))
+            dh.DataRoz = CDate("00:00:00")
+            dh.Nowy()
+        Next
+
+        ' Both reports open from the list's menu for the chosen salesman.
+        Dim t As DataTable = CType(handlowcy.Tabelka.DataSource, DataSet).Tables("Customers")
+        For i As Integer = 0 To t.Rows.Count - 1
+            If Val(handlowcy.Tabelka(i, 0)) = h.Id Then handlowcy.Tabelka.CurrentRowIndex = i
+        Next
+        Assert.Equal(h.Id, CLng(Val(handlowcy.Tabelka(handlowcy.Tabelka.CurrentRowIndex, 0))))
+
+        ' Sales: every document credited to him, with (net - cost) x rate.
+        handlowcy.mnuSprzedazK.PerformClick()
+        Dim zs As Fakturka.frmWSprzedazHandlowiec = Wydruk(Of Fakturka.frmWSprzedazHandlowiec)()
+        Dim ok As New Odpowiedz()
+        CType(Pole(zs, "btPodglad"), Button).PerformClick()
+        Dim ws As Fakturka.wydrukWSprzedazHandlowiec = Wydruk(Of Fakturka.wydrukWSprzedazHandlowiec)()
+        Assert.NotNull(ws)
+        Dim s As DataTable = ws.dataSet.Tables("wyniki")
+        Assert.Equal(2, s.Rows.Count)
+        Assert.Equal(1500D, Suma(s, "Netto"))
+        Assert.Equal(65D, Suma(s, "prowizja"))
+
+        ' Commissions: only the paid, not yet settled document.
+        handlowcy.mnuNiePlatnosc.PerformClick()
+        Dim zp As Fakturka.frmWProwizje = Wydruk(Of Fakturka.frmWProwizje)()
+        ok = New Odpowiedz()
+        CType(Pole(zp, "btPodglad"), Button).PerformClick()
+        Dim w As Fakturka.wydrukWProwizje = Wydruk(Of Fakturka.wydrukWProwizje)()
+        Assert.NotNull(w)
+        Dim p As DataTable = w.dataSet.Tables("wyniki")
+        Assert.Equal(1, p.Rows.Count)
+        Assert.Equal(1000D, Suma(p, "Netto"))
+        Assert.Equal(40D, Suma(p, "prowizja"))
 
         For Each f As Form In glo.MdiChildren
             f.Close()

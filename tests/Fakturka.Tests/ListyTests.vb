@@ -50,21 +50,22 @@ Public Class ListyTests
         tabelka.CurrentRowIndex = ids.IndexOf(id)
     End Sub
 
-    ''' <summary>Answers the next message box the program shows (Mono's MessageBoxForm) with OK.</summary>
-    Private Shared Sub ZamknijKomunikat()
+    ''' <summary>Answers every message box the program shows (Mono's MessageBoxForm) with OK and keeps their titles, until stopped.</summary>
+    Private Shared Function ZamykajKomunikaty(ByVal teksty As List(Of String)) As Timer
         Dim zegar As New Timer With {.Interval = 200}
         AddHandler zegar.Tick,
             Sub()
                 For Each f As Form In Application.OpenForms
                     If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
-                        zegar.Stop()
+                        teksty.Add(f.Text)
                         f.Close()
                         Exit For
                     End If
                 Next
             End Sub
         zegar.Start()
-    End Sub
+        Return zegar
+    End Function
 
     ''' <summary>Answers the toolkit's own modal dialogs (page setup, print) with Cancel until stopped.</summary>
     Private Shared Function OdpowiadajAnuluj() As Timer
@@ -86,7 +87,9 @@ Public Class ListyTests
     Public Sub ListaDokumentowPokazujeIFiltruje()
         Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
         Dim fv As Long = NowyDok("FV", "FV 1/L/2026", "Alfa Sp", Now.Date)
-        Dim pro As Long = NowyDok("FPV", "PRO 1/L/2026", "Beta Sp", Now.Date.AddDays(-1))
+        ' Another day of the same year, so a list limited to the current year still shows it.
+        Dim inny As Date = If(Now.Date.DayOfYear = 1, Now.Date.AddDays(1), Now.Date.AddDays(-1))
+        Dim pro As Long = NowyDok("FPV", "PRO 1/L/2026", "Beta Sp", inny)
         glo.mnuListaDok.PerformClick()
         Dim f As Fakturka.frmListaDok = Okno(Of Fakturka.frmListaDok)()
         f.Odswierz()
@@ -128,24 +131,29 @@ Public Class ListyTests
     End Function
 
     <Fact>
-    Public Sub ListyOtwierajaSieZOknaGlownego()
+    Public Sub ZakupyGwarancjeIZamowieniaPokazujaISzukaja()
         Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
-        Dim fz As Long = NowyDok("FZ", "FZ 1/L/2026", "Dostawca Sp", Now.Date)
-        Dim gw As Long = NowyDok("GW", "GW 1/L/2026", "Klient Gw", Now.Date)
-        Dim zam As Long = NowyDok("ZAM", "ZAM 1/L/2026", "Klient Zam", Now.Date)
+        Dim fz As Long = NowyDok("FZ", "FZ 1/L/2026", "Dostawca Omega", Now.Date)
+        Dim gw As Long = NowyDok("GW", "GW 1/L/2026", "Klient Omega", Now.Date)
+        Dim zam As Long = NowyDok("ZAM", "ZAM 1/L/2026", "Klient Omega", Now.Date)
         ' A list already open is brought forward as it was; Odswierz reloads it, as a saved document does.
         glo.mnuListaZakupów.PerformClick()
         Dim zak As Fakturka.frmListaDokZak = Okno(Of Fakturka.frmListaDokZak)()
         zak.Odswierz()
         Assert.Contains(fz, Widoczne(zak.Tabelka))
+        ' Purchases are searched by the supplier's number, not by the own one.
+        Assert.Contains(fz, Szukaj(zak, "omega"))
+        Assert.DoesNotContain(fz, Szukaj(zak, "FZ 1/L"))
         glo.menuGw.PerformClick()
         Dim gwl As Fakturka.frmListaDokGw = Okno(Of Fakturka.frmListaDokGw)()
         gwl.Odswierz()
-        Assert.Contains(gw, Widoczne(gwl.Tabelka))
+        Assert.Contains(gw, Szukaj(gwl, "GW 1/L"))
+        Assert.DoesNotContain(gw, Szukaj(gwl, "Dostawca"))
         glo.mnuListaZamowien.PerformClick()
         Dim zaml As Fakturka.frmListaZamowien = Okno(Of Fakturka.frmListaZamowien)()
         zaml.Odswierz()
-        Assert.Contains(zam, Widoczne(zaml.Tabelka))
+        Assert.Contains(zam, Szukaj(zaml, "ZAM 1/L"))
+        Assert.DoesNotContain(zam, Szukaj(zaml, "Dostawca"))
     End Sub
 
     ''' <summary>A customer with an e-mail address, saved through the program's cKontrahent.</summary>
@@ -163,6 +171,14 @@ Public Class ListyTests
         Return id
     End Function
 
+    Private Shared Function Czekaj(ByVal serwer As netDumbster.smtp.SimpleSmtpServer, ByVal ile As Integer) As Boolean
+        Dim koniec As Date = Now.AddSeconds(10)
+        While serwer.ReceivedEmailCount < ile AndAlso Now < koniec
+            Threading.Thread.Sleep(100)
+        End While
+        Return serwer.ReceivedEmailCount = ile
+    End Function
+
     ''' <summary>
     ''' The guarantee and purchase lists send the selected document as HTML through
     ''' System.Web.Mail to the server names they fix, which the machine's hosts file points here.
@@ -170,44 +186,52 @@ Public Class ListyTests
     <Fact>
     Public Sub WyslanyEmailDocieraZDokumentem()
         Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
-        Okna.Obsluz(Of Fakturka.frmDane)(Sub(f)
-                                             f.txtEmail.Text = "biuro@firma.example"
-                                             f.btZapisz.PerformClick()
-                                         End Sub)
-        glo.mnuDane.PerformClick()
-        Dim bezAdresu As Long = NowyDok("GW", "GW 7/L/2026", "Bez adresu", Now.Date)
-        Dim klient As Long = NowyKlient("Gamma Sp", "gamma@klient.example")
-        Dim gw As Long = NowyDok("GW", "GW 8/L/2026", "Gamma Sp", Now.Date, klient)
-        Dim fz As Long = NowyDok("FZ", "FZ 8/L/2026", "Gamma Sp", Now.Date, klient)
-        Using serwer As netDumbster.smtp.SimpleSmtpServer = netDumbster.smtp.SimpleSmtpServer.Start(25)
-            glo.menuGw.PerformClick()
-            Dim lista As Fakturka.frmListaDokGw = Okno(Of Fakturka.frmListaDokGw)()
-            lista.NoweDane()
-            ' A customer without an address: only a notice, nothing is sent.
-            Wybierz(lista.Tabelka, bezAdresu)
-            ZamknijKomunikat()
-            lista.MenuItem18.PerformClick()
-            Assert.Equal(0, serwer.ReceivedEmailCount)
+        ' Any notice the program shows is answered and kept, so an unexpected one fails the test
+        ' instead of waiting for a user.
+        Dim komunikaty As New List(Of String)
+        Dim zamykaj As Timer = ZamykajKomunikaty(komunikaty)
+        Try
+            ' The sender's address, as the user gives it in the company data.
+            Okna.Obsluz(Of Fakturka.frmDane)(Sub(f)
+                                                 f.txtEmail.Text = "biuro@firma.example"
+                                                 f.btZapisz.PerformClick()
+                                                 If f.Visible Then f.Close()
+                                             End Sub)
+            glo.mnuDane.PerformClick()
+            Dim bezAdresu As Long = NowyDok("GW", "GW 7/L/2026", "Bez adresu", Now.Date)
+            Dim klient As Long = NowyKlient("Gamma Sp", "gamma@klient.example")
+            Dim gw As Long = NowyDok("GW", "GW 8/L/2026", "Gamma Sp", Now.Date, klient)
+            Dim fz As Long = NowyDok("FZ", "FZ 8/L/2026", "Gamma Sp", Now.Date, klient)
+            Using serwer As netDumbster.smtp.SimpleSmtpServer = netDumbster.smtp.Configuration.Configure().WithPort(25).DoNotReuseAddress().Build()
+                glo.menuGw.PerformClick()
+                Dim lista As Fakturka.frmListaDokGw = Okno(Of Fakturka.frmListaDokGw)()
+                lista.NoweDane()
+                ' A customer without an address: only a notice, nothing is sent.
+                Wybierz(lista.Tabelka, bezAdresu)
+                lista.MenuItem18.PerformClick()
+                Application.DoEvents()
+                Assert.Equal(0, serwer.ReceivedEmailCount)
+                Assert.Single(komunikaty)
 
-            Wybierz(lista.Tabelka, gw)
-            lista.MenuItem18.PerformClick()
-            glo.mnuListaZakupów.PerformClick()
-            Dim zak As Fakturka.frmListaDokZak = Okno(Of Fakturka.frmListaDokZak)()
-            zak.NoweDane()
-            Wybierz(zak.Tabelka, fz)
-            zak.MenuItem18.PerformClick()
+                Wybierz(lista.Tabelka, gw)
+                lista.MenuItem18.PerformClick()
+                Assert.True(Czekaj(serwer, 1), "guarantee not received")
+                glo.mnuListaZakupów.PerformClick()
+                Dim zak As Fakturka.frmListaDokZak = Okno(Of Fakturka.frmListaDokZak)()
+                zak.NoweDane()
+                Wybierz(zak.Tabelka, fz)
+                zak.MenuItem18.PerformClick()
 
-            Dim czekaj As Date = Now.AddSeconds(5)
-            While serwer.ReceivedEmailCount < 2 AndAlso Now < czekaj
-                Threading.Thread.Sleep(100)
-            End While
-            Assert.Equal(2, serwer.ReceivedEmailCount)
-            Dim gwMail As netDumbster.smtp.SmtpMessage = serwer.ReceivedEmail.First(Function(m) m.Headers("Subject").Contains("GW 8/L/2026"))
-            Assert.Equal("gamma@klient.example", gwMail.ToAddresses(0).Address)
-            Assert.Contains("GW 8/L/2026", gwMail.MessageParts(0).BodyData)
-            Dim fzMail As netDumbster.smtp.SmtpMessage = serwer.ReceivedEmail.First(Function(m) m.Headers("Subject").Contains("FZ 8/L/2026"))
-            Assert.Contains("FZ 8/L/2026", fzMail.MessageParts(0).BodyData)
-        End Using
+                Assert.True(Czekaj(serwer, 2), "purchase not received")
+                Dim gwMail As netDumbster.smtp.SmtpMessage = serwer.ReceivedEmail.First(Function(m) m.Headers("Subject").Contains("GW 8/L/2026"))
+                Assert.Equal("gamma@klient.example", gwMail.ToAddresses(0).Address)
+                Assert.Contains("GW 8/L/2026", gwMail.MessageParts(0).BodyData)
+                Dim fzMail As netDumbster.smtp.SmtpMessage = serwer.ReceivedEmail.First(Function(m) m.Headers("Subject").Contains("FZ 8/L/2026"))
+                Assert.Contains("FZ 8/L/2026", fzMail.MessageParts(0).BodyData)
+            End Using
+        Finally
+            zamykaj.Stop()
+        End Try
     End Sub
 
     Private Shared Function Wartosc(ByVal pole As String, ByVal tabela As String, ByVal warunek As String) As String

@@ -67,7 +67,6 @@ Public Class PrzelewyTests
         glo.mnuPrzelew.PerformClick()
         Dim lista As Fakturka.frmListaPrzelwow = glo.mPrzelew1
         Dim tytul As String = "FV 1/" & Now.Ticks Mod 100000
-        Dim przed As Integer = Wiersze(lista).Rows.Count
 
         ' The recipient's name is what the record needs: without it nothing is written.
         Okna.Obsluz(Of Fakturka.frmPrzelew)(Sub(f)

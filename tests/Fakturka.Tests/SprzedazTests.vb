@@ -98,7 +98,7 @@ Public Class SprzedazTests
         Dodaj(Of Fakturka.frmDodajTowar)(d, towar, ilosc, rabat)
     End Sub
 
-    Private Shared Sub Dodaj(Of TOkno As Form)(d As Fakturka.frmDokument, towar As Long, ilosc As String, rabat As String)
+    Private Shared Sub Dodaj(Of TOkno As Form)(d As Fakturka.frmDokument, towar As Long, ilosc As String, rabat As String, Optional zakup As String = Nothing)
         Czekaj(Of Fakturka.frmListaTowarow)(
             Sub(l)
                 Wybierz(Pole(Of DataGrid)(l, "_Tabelka"), towar)
@@ -106,6 +106,10 @@ Public Class SprzedazTests
                                          Dim il As TextBox = Pole(Of TextBox)(t, "_txtIlosc")
                                          il.Text = ilosc
                                          Zdarzenie(t, "txtIlosc_Leave")
+                                         If zakup IsNot Nothing Then
+                                             Pole(Of Control)(t, "_txtCenaZakupu").Text = zakup
+                                             Zdarzenie(t, "txtCenaZakupu_Leave")
+                                         End If
                                          Pole(Of Control)(t, "_txtRabat").Text = rabat
                                          Zdarzenie(t, "btDodaj_Click")
                                      End Sub)
@@ -246,16 +250,16 @@ Public Class SprzedazTests
 
     <Fact>
     Public Sub EachKindKeepsItsOwnNumberSeries()
-        ' Faktura VAT MP, Paragon and Proforma each draw from their own type's format and counter.
+        ' Faktura VAT MP, Rachunek uproszczony and Proforma each draw from their own type's format and counter.
         Dim nazwy As New List(Of String)
-        For Each m As String In {"menuFakturaMP", "menuParagon", "mnuProforma", "mnuProforma"}
+        For Each m As String In {"menuFakturaMP", "menuRachunekUproszczony", "mnuProforma", "mnuProforma"}
             Dim d As Fakturka.frmDokument = Otworz(m)
             Dodaj(d, mTowar1, "1", "0")
             Dodaj(d, mTowar2, "1", "0")
             nazwy.Add(Wartosc("nazwa", "dok", " where id=" & Zapisz(d, "0")))
         Next
         Assert.Matches("^FVMP/\d+/\d\d$", nazwy(0))
-        Assert.Matches("^P/\d+/\d\d$", nazwy(1))
+        Assert.Matches("^RU/\d+/\d\d$", nazwy(1))
         Dim n1 As Integer = CInt(nazwy(2).Split("/"c)(1))
         Assert.Equal("PR/" & (n1 + 1) & "/" & Now.ToString("yy"), nazwy(3))
     End Sub
@@ -270,6 +274,54 @@ Public Class SprzedazTests
         Dim id As Long = Zapisz(d, "0")
         Assert.Equal("NP", Wartosc("vat", "dane", " where nrdok=" & id))
         Assert.Equal(210D, CDec(Wartosc("brutto", "dok", " where id=" & id)))
+    End Sub
+
+    <Fact>
+    Public Sub MarginInvoiceKeepsPurchaseTotals()
+        Dim d As Fakturka.frmDokument = Otworz("mnuMarza")
+        ' Margin documents are entered in gross prices, with the purchase price per item.
+        Dodaj(Of Fakturka.frmDodajTowar_marza)(d, mTowar1, "3", "0", "8,50")
+        Dodaj(Of Fakturka.frmDodajTowar_marza)(d, mTowar2, "2", "0", "90,00")
+        Assert.Equal(36.9D + 216D, Kwota(d.txtBrutto.Text))
+        Dim id As Long = Zapisz(d, "0")
+        Assert.StartsWith("FM/", Wartosc("nazwa", "dok", " where id=" & id))
+        ' 3 × 8.50 + 2 × 90.00 bought.
+        Assert.Equal(205.5D, CDec(Wartosc("brutto_zakup", "dok", " where id=" & id)))
+        Assert.Equal(25.5D, CDec(Wartosc("brutto_zakup", "dane", " where nrdok=" & id & " and idtow=" & mTowar1)))
+    End Sub
+
+    <Fact>
+    Public Sub AdvanceInvoiceAndFinalInvoiceOfAnOrder()
+        Dim z As Fakturka.frmDokument = Otworz("mnuZamowienie")
+        Dodaj(z, mTowar1, "3", "0")
+        Dodaj(z, mTowar2, "2", "10")
+        Dim zam As Long = Zapisz(z, "0")
+        ' An advance of 100.00 on the order of 231.30, as the document list's payment does.
+        Pole(Of MenuItem)(Wspolne.Glowne(), "_mnuListaDok").PerformClick()
+        Dim zal As New Fakturka.frmZaliczka(Wspolne.Baza(), CInt(zam), 0)
+        Czekaj(Of Fakturka.frmZaliczka)(Sub(f)
+                                            Pole(Of TextBox)(f, "_txtZaliczka").Text = "100,00"
+                                            Zdarzenie(f, "txtZaliczka_Leave")
+                                            Zdarzenie(f, "btWystaw_Click")
+                                        End Sub)
+        zal.ShowDialog()
+        Dim idZal As String = Wartosc("max(id)", "dok", " where idzam=" & zam & " and iszaliczka=1")
+        Assert.StartsWith("FZAL/", Wartosc("nazwa", "dok", " where id=" & idZal))
+        Assert.Equal(100D, CDec(Wartosc("brutto", "dok", " where id=" & idZal)))
+        Assert.Equal(100D, CDec(Wartosc("zaplacono", "dok", " where id=" & zam)))
+        ' The final invoice made from the order carries only what the advance left.
+        Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
+        Dim k As New Fakturka.frmDokument(Wspolne.Baza(), glo)
+        k.MdiParent = glo
+        k.ID = zam
+        k.Show()
+        k.Odpal()
+        k.Dok_na_FV(CInt(zam))
+        Assert.Equal(131.3D, Kwota(k.txtBrutto.Text))
+        Dim fv As Long = Zapisz(k, "0")
+        Assert.StartsWith("FV/", Wartosc("nazwa", "dok", " where id=" & fv))
+        Assert.Equal(131.3D, CDec(Wartosc("brutto", "dok", " where id=" & fv)))
+        Assert.Equal(CStr(zam), Wartosc("idzam", "dok", " where id=" & fv))
     End Sub
 
     <Fact>

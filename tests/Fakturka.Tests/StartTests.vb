@@ -6,20 +6,19 @@ Public Class StartTests
 
     <Fact>
     Public Sub StartBuildsNewDatabaseAndOpensMainWindow()
-        Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
-        ' The timers are switched on as the last step of frmGlo_Load.
-        Assert.True(glo.Timer1.Enabled)
+        Assert.True(Wspolne.Zaladowane)
 
+        ' The database records the program's own version, which the next start compares.
         Dim baza As Fakturka.cBaza = Wspolne.Baza()
-        Assert.Equal(Application.ProductVersion, CStr(baza.Wartosc("nazwa", "wer", "")))
+        Assert.Equal(GetType(Fakturka.frmGlo).Assembly.GetName().Version.ToString(), CStr(baza.Wartosc("nazwa", "wer", "")))
         Assert.True(baza.Rozmiar("typdok") > 0)
         baza.zamknijBaze()
 
         Dim drugi As New Fakturka.frmGlo()
         drugi.Show()
-        Application.DoEvents()
         Assert.True(drugi.Timer1.Enabled)
         drugi.Close()
+        Wspolne.Glowne()
     End Sub
 
 End Class

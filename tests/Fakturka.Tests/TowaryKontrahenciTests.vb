@@ -226,9 +226,9 @@ Public Class TowaryKontrahenciTests
     <Fact>
     Public Sub UsunietaKategoriaNieWracaPoZapisie()
         Dim glo = Wspolne.Glowne()
-        Dim kat As New Fakturka.frmKategorie(Wspolne.Baza(), glo)
-        kat.MdiParent = glo
-        kat.Show()
+        ' "Kategorie" in the Towary menu is hidden by the designer, but its handler is wired.
+        glo.MenuItem30.PerformClick()
+        Dim kat = Application.OpenForms.OfType(Of Fakturka.frmKategorie)().Last()
         ' The form loads its tree once more on its first activation, which must come before the edits.
         kat.Activate()
         Application.DoEvents()

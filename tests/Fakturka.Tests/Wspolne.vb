@@ -7,10 +7,22 @@ Imports System.IO
 Friend Module Wspolne
 
     Private mGlo As Fakturka.frmGlo
+    Private mZaladowane As Boolean
 
     Friend ReadOnly Property PlikBazy As String
         Get
             Return Path.Combine(Application.StartupPath, "fakturka.mdb")
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Whether frmGlo_Load ran to its end on the first start: its last step switches the timers on
+    ''' (Timer1 switches itself off again at its first tick).
+    ''' </summary>
+    Friend ReadOnly Property Zaladowane As Boolean
+        Get
+            Glowne()
+            Return mZaladowane
         End Get
     End Property
 
@@ -23,8 +35,11 @@ Friend Module Wspolne
                                              End Sub)
             mGlo = New Fakturka.frmGlo()
             mGlo.Show()
+            mZaladowane = mGlo.Timer1.Enabled
             Application.DoEvents()
         End If
+        ' A second start closes its own window, which the program keeps as the MDI parent.
+        Fakturka.mDanePodstawowe._MDI = mGlo
         Return mGlo
     End Function
 
