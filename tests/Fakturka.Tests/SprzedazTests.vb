@@ -12,7 +12,6 @@ Public Class SprzedazTests
     Private Shared mTowar1 As Long
     Private Shared mTowar2 As Long
 
-    ''' <summary>A customer and two products (23% and 8%) of this test class's own.</summary>
     ' The toolkit's own dialogs (page setup before the preview, the update check's message when
     ' offline) are answered with OK while each test runs.
     Private ReadOnly mDialogi As Timer = Potwierdzaj()
@@ -35,9 +34,16 @@ Public Class SprzedazTests
 
     ''' <summary>Okna.Obsluz, remembered so that a window a test never saw is not answered by the next.</summary>
     Private Shared Sub Czekaj(Of T As Form)(akcja As Action(Of T))
-        mCzekajace.Add(Okna.Obsluz(Of T)(akcja))
+        mCzekajace.Add(Okna.Obsluz(Of T)(Sub(f)
+                                             ' A message that came up over the window meanwhile is answered first.
+                                             Do While ZamknijKomunikat()
+                                                 Application.DoEvents()
+                                             Loop
+                                             akcja(f)
+                                         End Sub))
     End Sub
 
+    ''' <summary>A customer and two products (23% and 8%) of this test class's own.</summary>
     Private Shared Sub Dane()
         If mKlient <> 0 Then Return
         Dim b As Fakturka.cBaza = Wspolne.Baza()
@@ -124,17 +130,19 @@ Public Class SprzedazTests
     ''' </summary>
     Private Shared Function Potwierdzaj() As Timer
         Dim zegar As New Timer With {.Interval = 300}
-        AddHandler zegar.Tick,
-            Sub()
-                For Each f As Form In Application.OpenForms
-                    If f.Visible AndAlso f.Modal AndAlso f.GetType().Namespace = "System.Windows.Forms" Then
-                        f.DialogResult = DialogResult.OK
-                        Exit For
-                    End If
-                Next
-            End Sub
+        AddHandler zegar.Tick, Sub() ZamknijKomunikat()
         zegar.Start()
         Return zegar
+    End Function
+
+    Private Shared Function ZamknijKomunikat() As Boolean
+        For Each f As Form In Application.OpenForms
+            If f.Visible AndAlso f.Modal AndAlso f.GetType().Namespace = "System.Windows.Forms" Then
+                f.DialogResult = DialogResult.OK
+                Return True
+            End If
+        Next
+        Return False
     End Function
 
     ''' <summary>Saves as the Zapisz button does, answering the paid dialog with the amount given.</summary>
@@ -250,9 +258,9 @@ Public Class SprzedazTests
 
     <Fact>
     Public Sub EachKindKeepsItsOwnNumberSeries()
-        ' Faktura VAT MP, Rachunek uproszczony and Proforma each draw from their own type's format and counter.
+        ' Faktura VAT MP, Rachunek uproszczony, Proforma and Paragon each draw from their own type's format and counter.
         Dim nazwy As New List(Of String)
-        For Each m As String In {"menuFakturaMP", "menuRachunekUproszczony", "mnuProforma", "mnuProforma"}
+        For Each m As String In {"menuFakturaMP", "menuRachunekUproszczony", "mnuProforma", "mnuProforma", "menuParagon"}
             Dim d As Fakturka.frmDokument = Otworz(m)
             Dodaj(d, mTowar1, "1", "0")
             Dodaj(d, mTowar2, "1", "0")
@@ -262,6 +270,7 @@ Public Class SprzedazTests
         Assert.Matches("^RU/\d+/\d\d$", nazwy(1))
         Dim n1 As Integer = CInt(nazwy(2).Split("/"c)(1))
         Assert.Equal("PR/" & (n1 + 1) & "/" & Now.ToString("yy"), nazwy(3))
+        Assert.Matches("^P/\d+/\d\d$", nazwy(4))
     End Sub
 
     <Fact>
