@@ -35,7 +35,7 @@ Partial Class frmDokument
         Me.Label11 = New System.Windows.Forms.Label
         Me.txtBrutto = New PoleTekstowe.PoleTekstowe
         Me.Label12 = New System.Windows.Forms.Label
-        Me.grid = New System.Windows.Forms.DataGrid
+        Me.grid = New DataGridLista
         Me.btDodaj = New System.Windows.Forms.Button
         Me.btZmien = New System.Windows.Forms.Button
         Me.btUsun = New System.Windows.Forms.Button

@@ -166,7 +166,7 @@ Partial Public Class frmDokument
     Protected WithEvents btDodaj As System.Windows.Forms.Button
     Protected WithEvents btZmien As System.Windows.Forms.Button
     Protected WithEvents btUsun As System.Windows.Forms.Button
-    Protected WithEvents grid As System.Windows.Forms.DataGrid
+    Protected WithEvents grid As DataGridLista
     Protected WithEvents btLista As System.Windows.Forms.Button
     Protected WithEvents Label13 As System.Windows.Forms.Label
     Protected WithEvents cbWystawiajacy As System.Windows.Forms.ComboBox

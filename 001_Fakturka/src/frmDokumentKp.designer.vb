@@ -35,7 +35,7 @@ Partial Class frmDokumentKp
         Me.txtOsoba = New PoleTekstowe.PoleTekstowe()
         Me.btAnuluj = New System.Windows.Forms.Button()
         Me.btZapisz = New System.Windows.Forms.Button()
-        Me.grid = New System.Windows.Forms.DataGrid()
+        Me.grid = New DataGridLista()
         Me.btDodaj = New System.Windows.Forms.Button()
         Me.btZmien = New System.Windows.Forms.Button()
         Me.btUsun = New System.Windows.Forms.Button()
@@ -377,7 +377,7 @@ Partial Class frmDokumentKp
     Protected WithEvents btDodaj As System.Windows.Forms.Button
     Protected WithEvents btZmien As System.Windows.Forms.Button
     Protected WithEvents btUsun As System.Windows.Forms.Button
-    Protected WithEvents grid As System.Windows.Forms.DataGrid
+    Protected WithEvents grid As DataGridLista
     Protected WithEvents btLista As System.Windows.Forms.Button
     Protected WithEvents Label13 As System.Windows.Forms.Label
     Protected WithEvents cbWystawiajacy As System.Windows.Forms.ComboBox

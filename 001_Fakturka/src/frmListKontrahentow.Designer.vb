@@ -21,7 +21,7 @@ Partial Class frmListKontrahentow
     'Do not modify it using the code editor.
     Friend WithEvents btEdycja As System.Windows.Forms.Button
     Friend WithEvents btDodaj As System.Windows.Forms.Button
-    Friend WithEvents Tabelka As System.Windows.Forms.DataGrid
+    Friend WithEvents Tabelka As DataGridLista
     Friend WithEvents btUsun As System.Windows.Forms.Button
     Friend WithEvents btUzyj As System.Windows.Forms.Button
     Friend WithEvents btWydruki As System.Windows.Forms.Button
@@ -55,7 +55,7 @@ Partial Class frmListKontrahentow
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmListKontrahentow))
         Me.btEdycja = New System.Windows.Forms.Button
         Me.btDodaj = New System.Windows.Forms.Button
-        Me.Tabelka = New System.Windows.Forms.DataGrid
+        Me.Tabelka = New DataGridLista
         Me.btUsun = New System.Windows.Forms.Button
         Me.btUzyj = New System.Windows.Forms.Button
         Me.btWydruki = New System.Windows.Forms.Button

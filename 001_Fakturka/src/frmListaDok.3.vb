@@ -9,7 +9,7 @@ Partial Public Class frmListaDok
         Me.btDrukuj = New System.Windows.Forms.Button
         Me.btEdycja = New System.Windows.Forms.Button
         Me.btDodaj = New System.Windows.Forms.Button
-        Me.Tabelka = New System.Windows.Forms.DataGrid
+        Me.Tabelka = New DataGridLista
         Me.ContextMenu2 = New System.Windows.Forms.ContextMenu
         Me.mnuWplataBank = New System.Windows.Forms.MenuItem
         Me.mnuWplataKasa = New System.Windows.Forms.MenuItem

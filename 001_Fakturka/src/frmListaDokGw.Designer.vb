@@ -19,7 +19,7 @@ Partial Class frmListaDokGw
 	Friend WithEvents btDrukuj As System.Windows.Forms.Button
 	Friend WithEvents btEdycja As System.Windows.Forms.Button
 	Friend WithEvents btDodaj As System.Windows.Forms.Button
-	Friend WithEvents Tabelka As System.Windows.Forms.DataGrid
+	Friend WithEvents Tabelka As DataGridLista
 	Friend WithEvents btUsun As System.Windows.Forms.Button
 	Friend WithEvents MenuItem7 As System.Windows.Forms.MenuItem
 	Friend WithEvents ContextMenu2 As System.Windows.Forms.ContextMenu
@@ -45,7 +45,7 @@ Partial Class frmListaDokGw
 		Me.btDrukuj = New System.Windows.Forms.Button()
 		Me.btEdycja = New System.Windows.Forms.Button()
 		Me.btDodaj = New System.Windows.Forms.Button()
-		Me.Tabelka = New System.Windows.Forms.DataGrid()
+		Me.Tabelka = New DataGridLista()
 		Me.ContextMenu2 = New System.Windows.Forms.ContextMenu()
 		Me.MenuItem12 = New System.Windows.Forms.MenuItem()
 		Me.btUsun = New System.Windows.Forms.Button()

@@ -19,7 +19,7 @@ Partial Class frmListaDokHand
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmListaDokHand))
-        Me.Tabelka = New System.Windows.Forms.DataGrid()
+        Me.Tabelka = New DataGridLista()
         Me.btDodaj = New System.Windows.Forms.Button()
         Me.btEdycja = New System.Windows.Forms.Button()
         Me.btUsun = New System.Windows.Forms.Button()
@@ -127,7 +127,7 @@ Partial Class frmListaDokHand
         Me.PerformLayout()
 
     End Sub
-    Friend WithEvents Tabelka As System.Windows.Forms.DataGrid
+    Friend WithEvents Tabelka As DataGridLista
     Friend WithEvents btDodaj As System.Windows.Forms.Button
     Friend WithEvents btEdycja As System.Windows.Forms.Button
     Friend WithEvents btUsun As System.Windows.Forms.Button

@@ -11,7 +11,7 @@ Partial Class frmListaDokZak
     Friend WithEvents btDrukuj As System.Windows.Forms.Button
     Friend WithEvents btEdycja As System.Windows.Forms.Button
     Friend WithEvents btDodaj As System.Windows.Forms.Button
-    Friend WithEvents Tabelka As System.Windows.Forms.DataGrid
+    Friend WithEvents Tabelka As DataGridLista
     Friend WithEvents btUsun As System.Windows.Forms.Button
 
     'Required by the Windows Form Designer
@@ -27,7 +27,7 @@ Partial Class frmListaDokZak
         Me.btDrukuj = New System.Windows.Forms.Button
         Me.btEdycja = New System.Windows.Forms.Button
         Me.btDodaj = New System.Windows.Forms.Button
-        Me.Tabelka = New System.Windows.Forms.DataGrid
+        Me.Tabelka = New DataGridLista
         Me.btUsun = New System.Windows.Forms.Button
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.btKorekta = New System.Windows.Forms.Button

@@ -19,7 +19,7 @@ Partial Class frmListaKP
     Friend WithEvents btDrukuj As System.Windows.Forms.Button
     Friend WithEvents btEdycja As System.Windows.Forms.Button
     Friend WithEvents btDodaj As System.Windows.Forms.Button
-    Friend WithEvents Tabelka As System.Windows.Forms.DataGrid
+    Friend WithEvents Tabelka As DataGridLista
     Friend WithEvents btUsun As System.Windows.Forms.Button
     Friend WithEvents MenuItem7 As System.Windows.Forms.MenuItem
     Friend WithEvents czas As System.Windows.Forms.Timer
@@ -40,7 +40,7 @@ Partial Class frmListaKP
         Me.btDrukuj = New System.Windows.Forms.Button
         Me.btEdycja = New System.Windows.Forms.Button
         Me.btDodaj = New System.Windows.Forms.Button
-        Me.Tabelka = New System.Windows.Forms.DataGrid
+        Me.Tabelka = New DataGridLista
         Me.btUsun = New System.Windows.Forms.Button
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.Button1 = New System.Windows.Forms.Button

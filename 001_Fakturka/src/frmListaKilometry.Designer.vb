@@ -17,7 +17,7 @@ Partial Class frmListaKilometry
 
     Friend WithEvents btEdycja As System.Windows.Forms.Button
     Friend WithEvents btDodaj As System.Windows.Forms.Button
-    Friend WithEvents Tabelka As System.Windows.Forms.DataGrid
+    Friend WithEvents Tabelka As DataGridLista
 
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
@@ -29,7 +29,7 @@ Partial Class frmListaKilometry
         Me.btDrukuj = New System.Windows.Forms.Button
         Me.btEdycja = New System.Windows.Forms.Button
         Me.btDodaj = New System.Windows.Forms.Button
-        Me.Tabelka = New System.Windows.Forms.DataGrid
+        Me.Tabelka = New DataGridLista
         Me.btUsun = New System.Windows.Forms.Button
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.czas = New System.Windows.Forms.Timer(Me.components)

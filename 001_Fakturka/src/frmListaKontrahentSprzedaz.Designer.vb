@@ -14,7 +14,7 @@ Partial Class frmListaKontrahentSprzedaz
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 
-    Friend WithEvents Tabelka As System.Windows.Forms.DataGrid
+    Friend WithEvents Tabelka As DataGridLista
     Friend WithEvents btWydruki As System.Windows.Forms.Button
     Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
     Friend WithEvents ContextMenu1 As System.Windows.Forms.ContextMenu
@@ -28,7 +28,7 @@ Partial Class frmListaKontrahentSprzedaz
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmListaKontrahentSprzedaz))
-        Me.Tabelka = New System.Windows.Forms.DataGrid()
+        Me.Tabelka = New DataGridLista()
         Me.btWydruki = New System.Windows.Forms.Button()
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.ContextMenu1 = New System.Windows.Forms.ContextMenu()

@@ -17,7 +17,7 @@ Partial Class frmListaNot
     Friend WithEvents btDrukuj As System.Windows.Forms.Button
     Friend WithEvents btEdycja As System.Windows.Forms.Button
     Friend WithEvents btDodaj As System.Windows.Forms.Button
-    Friend WithEvents Tabelka As System.Windows.Forms.DataGrid
+    Friend WithEvents Tabelka As DataGridLista
     Friend WithEvents btUsun As System.Windows.Forms.Button
     Friend WithEvents czas As System.Windows.Forms.Timer
     Friend WithEvents Label1 As System.Windows.Forms.Label
@@ -33,7 +33,7 @@ Partial Class frmListaNot
         Me.btDrukuj = New System.Windows.Forms.Button
         Me.btEdycja = New System.Windows.Forms.Button
         Me.btDodaj = New System.Windows.Forms.Button
-        Me.Tabelka = New System.Windows.Forms.DataGrid
+        Me.Tabelka = New DataGridLista
         Me.btUsun = New System.Windows.Forms.Button
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.czas = New System.Windows.Forms.Timer(Me.components)

@@ -12,7 +12,7 @@ Partial Class frmListaPaliwo
     Friend WithEvents btDrukuj As System.Windows.Forms.Button
     Friend WithEvents btEdycja As System.Windows.Forms.Button
     Friend WithEvents btDodaj As System.Windows.Forms.Button
-    Friend WithEvents Tabelka As System.Windows.Forms.DataGrid
+    Friend WithEvents Tabelka As DataGridLista
     Friend WithEvents btUsun As System.Windows.Forms.Button
     Friend WithEvents czas As System.Windows.Forms.Timer
     Friend WithEvents Label1 As System.Windows.Forms.Label
@@ -24,7 +24,7 @@ Partial Class frmListaPaliwo
         Me.btDrukuj = New System.Windows.Forms.Button()
         Me.btEdycja = New System.Windows.Forms.Button()
         Me.btDodaj = New System.Windows.Forms.Button()
-        Me.Tabelka = New System.Windows.Forms.DataGrid()
+        Me.Tabelka = New DataGridLista()
         Me.btUsun = New System.Windows.Forms.Button()
         Me.czas = New System.Windows.Forms.Timer(Me.components)
         Me.Label1 = New System.Windows.Forms.Label()

@@ -17,7 +17,7 @@ Partial Class frmListaPrzelwow
     Friend WithEvents btEdycja As System.Windows.Forms.Button
     Friend WithEvents btDodaj As System.Windows.Forms.Button
     Friend WithEvents btUsun As System.Windows.Forms.Button
-    Friend WithEvents Tabelka As System.Windows.Forms.DataGrid
+    Friend WithEvents Tabelka As DataGridLista
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
@@ -30,7 +30,7 @@ Partial Class frmListaPrzelwow
         Me.btEdycja = New System.Windows.Forms.Button
         Me.btDodaj = New System.Windows.Forms.Button
         Me.btUsun = New System.Windows.Forms.Button
-        Me.Tabelka = New System.Windows.Forms.DataGrid
+        Me.Tabelka = New DataGridLista
         CType(Me.Tabelka, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '

@@ -14,13 +14,13 @@ Partial Class frmListaTowarySprzedaz
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 
-    Friend WithEvents Tabelka As System.Windows.Forms.DataGrid
+    Friend WithEvents Tabelka As DataGridLista
     Friend WithEvents btWyjscie As System.Windows.Forms.Button
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
-        Me.Tabelka = New System.Windows.Forms.DataGrid()
+        Me.Tabelka = New DataGridLista()
         Me.btWyjscie = New System.Windows.Forms.Button()
         CType(Me.Tabelka, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()

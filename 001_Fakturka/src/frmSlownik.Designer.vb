@@ -16,7 +16,7 @@ Partial Class frmSlownik
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 
-    Friend WithEvents Tabelka As System.Windows.Forms.DataGrid
+    Friend WithEvents Tabelka As DataGridLista
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents txtNazwa As System.Windows.Forms.TextBox
     Friend WithEvents Label2 As System.Windows.Forms.Label
@@ -35,7 +35,7 @@ Partial Class frmSlownik
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
     Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmSlownik))
-    Me.Tabelka = New System.Windows.Forms.DataGrid
+    Me.Tabelka = New DataGridLista
     Me.Label1 = New System.Windows.Forms.Label
     Me.txtNazwa = New System.Windows.Forms.TextBox
     Me.Label2 = New System.Windows.Forms.Label

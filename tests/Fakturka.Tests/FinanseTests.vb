@@ -35,7 +35,7 @@ Public Class FinanseTests
 
     ''' <summary>Answers every dialog the program opens (page setup, message boxes) with OK.</summary>
     Private Shared Sub Dialogi()
-        Dim zegar As New Timer With {.Interval = 150}
+        Dim zegar As New Timer With {.Interval = 50}
         AddHandler zegar.Tick,
             Sub()
                 For Each f As Form In Application.OpenForms

@@ -46,6 +46,11 @@ Public Class OperacjeTests
     ''' <summary>Whether the customers' list window, opened from the menu, shows the customer.</summary>
     Private Shared Function NaLiscieKontrahentow(ByVal indeks As String) As Boolean
         Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
+        ' A list left open by an earlier step shows the rows of its own opening, so it is closed
+        ' and the menu opens it anew.
+        For Each okno As Form In glo.MdiChildren
+            If TypeOf okno Is Fakturka.frmListKontrahentow Then okno.Close()
+        Next
         glo.mnuListaKon.PerformClick()
         Application.DoEvents()
         For Each okno As Form In glo.MdiChildren
