@@ -207,7 +207,11 @@ Public Class KilometrowkaTests
         Dim h As New Fakturka.cHandlowiec(baza)
         h.CzyJest(skrot)
         Assert.True(h.Id > 0)
+        ' Mono's grid shows a row added to an open list only once the list is opened anew.
         handlowcy.Odswierz()
+        handlowcy.Close()
+        Menu(glo, "MenuItem17_Click")
+        handlowcy = glo.mListaHandlowcow
 
         ' Two saved documents credited to him, as saving a sale with a salesman does; only the
         ' first is paid.

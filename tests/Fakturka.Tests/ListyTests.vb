@@ -275,9 +275,12 @@ Public Class ListyTests
                                               End Sub)
         ' Saving goes on to print; the print's page setup is cancelled.
         Dim anuluj As Timer = OdpowiadajAnuluj()
-        Zdarzenie(d, "btZapisz_Click")
-        Application.DoEvents()
-        anuluj.Stop()
+        Try
+            Zdarzenie(d, "btZapisz_Click")
+            Application.DoEvents()
+        Finally
+            anuluj.Stop()
+        End Try
         Dim fv As Long = CLng(Wartosc("max(id)", "dok", ""))
         Assert.True(fv > przed)
         Assert.StartsWith("FV/", Wartosc("nazwa", "dok", " where id=" & fv))
