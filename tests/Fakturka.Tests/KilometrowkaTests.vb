@@ -217,7 +217,7 @@ Public Class KilometrowkaTests
         ' first is paid.
         For Each netto As Decimal In {1000D, 500D}
             Dim nazwa As String = "FV " & skrot & "/" & CInt(netto)
-            baza.wykonajSQL("insert into dok (nazwa, nazwak) values ('" & nazwa & "', 'Klient " & skrot & "')")
+            baza.wykonajSQL("insert into dok (nazwa, nazwak, wyst, sprz) values ('" & nazwa & "', 'Klient " & skrot & "', #2026-11-10#, #2026-11-10#)")
             Dim dh As New Fakturka.cDokHand(baza)
             dh.IdDok = CLng(baza.Wartosc("id", "dok", "where nazwa='" & nazwa & "'"))
             dh.idHand = h.Id

@@ -1,6 +1,7 @@
 ''' <summary>
 ''' Answers a window the program opens modally, the way a user would: a timer on the UI thread
-''' waits for the first visible form of type T and hands it to akcja.
+''' waits for a visible form of type T (the modal one where another of that type is open too, else
+''' the one opened last) and hands it to akcja.
 ''' </summary>
 Friend Module Okna
 
@@ -8,13 +9,16 @@ Friend Module Okna
         Dim zegar As New Timer With {.Interval = 200}
         AddHandler zegar.Tick,
             Sub()
+                Dim znalezione As T = Nothing
                 For Each f As Form In Application.OpenForms
                     If TypeOf f Is T AndAlso f.Visible Then
-                        zegar.Stop()
-                        akcja(DirectCast(f, T))
-                        Exit For
+                        If znalezione Is Nothing OrElse Not znalezione.Modal Then znalezione = DirectCast(f, T)
                     End If
                 Next
+                If znalezione IsNot Nothing Then
+                    zegar.Stop()
+                    akcja(znalezione)
+                End If
             End Sub
         zegar.Start()
         Return zegar
