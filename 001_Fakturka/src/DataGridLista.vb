@@ -1,7 +1,8 @@
 ''' <summary>
 ''' The grid of the program's lists and documents. The lists check CurrentRowIndex &lt; 0 for
 ''' "nothing selected"; Mono's DataGrid gives 0 while its list has no rows, so this one gives -1
-''' then, as the lists expect.
+''' then, as the lists expect. Mono's grid also begins an edit on entering, which fails while
+''' the list has no rows; entering an empty list then only enters it.
 ''' </summary>
 Public Class DataGridLista
     Inherits System.Windows.Forms.DataGrid
@@ -16,5 +17,16 @@ Public Class DataGridLista
             MyBase.CurrentRowIndex = value
         End Set
     End Property
+
+    Protected Overrides Sub OnEnter(ByVal e As System.EventArgs)
+        If Me.CurrentRowIndex >= 0 Then
+            MyBase.OnEnter(e)
+        Else
+            Try
+                MyBase.OnEnter(e)
+            Catch ex As IndexOutOfRangeException
+            End Try
+        End If
+    End Sub
 
 End Class

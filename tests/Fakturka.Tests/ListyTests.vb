@@ -341,4 +341,23 @@ Public Class ListyTests
         inny.Dispose()
     End Sub
 
+    ''' <summary>
+    ''' With no document on the list, Edytuj and entering the grid do nothing, as the list's
+    ''' "nothing selected" guard means.
+    ''' </summary>
+    <Fact>
+    Public Sub PustaListaNiczegoNieWybiera()
+        Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
+        glo.mnuListaDok.PerformClick()
+        Dim lista As Fakturka.frmListaDok = Okno(Of Fakturka.frmListaDok)()
+        Dim menedzer As CurrencyManager = CType(lista.BindingContext(lista.Tabelka.DataSource, lista.Tabelka.DataMember), CurrencyManager)
+        CType(menedzer.List, DataView).RowFilter = "1 = 0"
+        Assert.Equal(-1, lista.Tabelka.CurrentRowIndex)
+        lista.btEdycja.PerformClick()
+        lista.Tabelka.Focus()
+        Application.DoEvents()
+        Assert.False(lista.IsDisposed)
+        lista.Close()
+    End Sub
+
 End Class
