@@ -334,6 +334,47 @@ Public Class SprzedazTests
     End Sub
 
     <Fact>
+    Public Sub AdvanceCorrectionStoresTheDifference()
+        Dim z As Fakturka.frmDokument = Otworz("mnuZamowienie")
+        Dodaj(z, mTowar1, "3", "0")
+        Dodaj(z, mTowar2, "2", "10")
+        Dim zam As Long = Zapisz(z, "0")
+        Pole(Of MenuItem)(Wspolne.Glowne(), "_mnuListaDok").PerformClick()
+        Dim zal As New Fakturka.frmZaliczka(Wspolne.Baza(), CInt(zam), 0)
+        Czekaj(Of Fakturka.frmZaliczka)(Sub(f)
+                                            Pole(Of TextBox)(f, "_txtZaliczka").Text = "100,00"
+                                            Zdarzenie(f, "txtZaliczka_Leave")
+                                            Zdarzenie(f, "btWystaw_Click")
+                                        End Sub)
+        zal.ShowDialog()
+        Dim idZal As String = Wartosc("max(id)", "dok", " where idzam=" & zam & " and iszaliczka=1")
+        ' As the document list's Koryguj opens it for an advance invoice: the advance goes from
+        ' 100.00 to 80.00; an empty reason is refused first.
+        Dim przed As String = Wartosc("max(id)", "dok", "")
+        Dim bezPrzyczyny As String = Nothing
+        Dim k As New Fakturka.frmZaliczkaKorekta(Wspolne.Baza(), CInt(idZal), 0)
+        Czekaj(Of Fakturka.frmZaliczkaKorekta)(Sub(f)
+                                                   Pole(Of TextBox)(f, "_txtZaliczkaKorekta").Text = "80"
+                                                   Zdarzenie(f, "txtZaliczkaKorekta_Leave")
+                                                   Zdarzenie(f, "btWystaw_Click")
+                                                   bezPrzyczyny = Wartosc("max(id)", "dok", "")
+                                                   Pole(Of TextBox)(f, "_txtPrzyczyna").Text = "Mniejsza zaliczka"
+                                                   Zdarzenie(f, "btWystaw_Click")
+                                               End Sub)
+        k.ShowDialog()
+        Assert.Equal(przed, bezPrzyczyny)
+        Dim kid As String = Wartosc("korekta", "dok", " where id=" & idZal)
+        Assert.NotEqual("0", kid)
+        Assert.StartsWith("FKZAL/", Wartosc("nazwa", "dok", " where id=" & kid))
+        Assert.Equal(-20D, CDec(Wartosc("brutto", "dok", " where id=" & kid)))
+        Assert.Equal(idZal, Wartosc("skorygowany", "dok", " where id=" & kid))
+        ' Its VAT lines share the difference out over the advance's rates.
+        Assert.Equal(-20D, CDec(Wartosc("sum(brutto)", "vat", " where iddok=" & kid)))
+        ' The order now counts 80.00 paid.
+        Assert.Equal(80D, CDec(Wartosc("zaplacono", "dok", " where id=" & zam)))
+    End Sub
+
+    <Fact>
     Public Sub CurrencyInvoiceNeedsRateAndStoresBothCurrencies()
         Dim d As Fakturka.frmDokument = Otworz("mnuFaktwwalucie")
         Pole(Of TextBox)(d, "_txtWaluta").Text = "EUR"
