@@ -19,14 +19,10 @@ Public Class DataGridLista
     End Property
 
     Protected Overrides Sub OnEnter(ByVal e As System.EventArgs)
-        If Me.CurrentRowIndex >= 0 Then
+        Try
             MyBase.OnEnter(e)
-        Else
-            Try
-                MyBase.OnEnter(e)
-            Catch ex As IndexOutOfRangeException
-            End Try
-        End If
+        Catch ex As IndexOutOfRangeException When Me.CurrentRowIndex < 0
+        End Try
     End Sub
 
 End Class

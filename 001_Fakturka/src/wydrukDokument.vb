@@ -562,11 +562,6 @@ Public Class wydrukDokument
     ''' Builds the one-row "dok" table. "oryginal2" is filled only for modes 1 and 4, where a second
     ''' label is printed.
     ''' </summary>
-
-    ''' <summary>
-    ''' Builds the one-row "dok" table. "oryginal2" is filled only for modes 1 and 4, where a second
-    ''' label is printed.
-    ''' </summary>
     Public Sub Dokument()
 
         Dim dt As DataTable
