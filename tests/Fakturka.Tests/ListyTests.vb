@@ -67,14 +67,14 @@ Public Class ListyTests
         Return zegar
     End Function
 
-    ''' <summary>Answers the toolkit's own modal dialogs (page setup, print) with Cancel until stopped.</summary>
-    Private Shared Function OdpowiadajAnuluj() As Timer
+    ''' <summary>Answers the toolkit's own modal dialogs (page setup, print) with wynik until stopped.</summary>
+    Private Shared Function Odpowiadaj(ByVal wynik As DialogResult) As Timer
         Dim zegar As New Timer With {.Interval = 300}
         AddHandler zegar.Tick,
             Sub()
                 For Each f As Form In Application.OpenForms
                     If f.Visible AndAlso f.Modal AndAlso f.GetType().Namespace = "System.Windows.Forms" Then
-                        f.DialogResult = DialogResult.Cancel
+                        f.DialogResult = wynik
                         Exit For
                     End If
                 Next
@@ -171,17 +171,69 @@ Public Class ListyTests
         Return id
     End Function
 
-    Private Shared Function Czekaj(ByVal serwer As netDumbster.smtp.SimpleSmtpServer, ByVal ile As Integer) As Boolean
-        Dim koniec As Date = Now.AddSeconds(10)
-        While serwer.ReceivedEmailCount < ile AndAlso Now < koniec
-            Threading.Thread.Sleep(100)
-        End While
-        Return serwer.ReceivedEmailCount = ile
+    Private Const Skrzynka As String = "http://127.0.0.1:5080/api/messages"
+
+    ''' <summary>
+    ''' The messages the local SMTP server holds (smtp4dev, which tests/run starts on port 25), as
+    ''' its web API lists them: id, to, subject, attachmentCount.
+    ''' </summary>
+    Private Shared Function Poczta() As List(Of Dictionary(Of String, Object))
+        Using w As New Net.WebClient With {.Encoding = Text.Encoding.UTF8}
+            Dim lista As Dictionary(Of String, Object) = New Web.Script.Serialization.JavaScriptSerializer().Deserialize(Of Dictionary(Of String, Object))(w.DownloadString(Skrzynka & "?pageSize=100"))
+            Return CType(lista("results"), ArrayList).Cast(Of Dictionary(Of String, Object)).ToList()
+        End Using
     End Function
+
+    ''' <summary>Waits for the message whose subject ends with temat, then gives it with its part (html, raw).</summary>
+    Private Shared Function Odebrana(ByVal temat As String, ByVal czesc As String) As Dictionary(Of String, Object)
+        Dim koniec As Date = Now.AddSeconds(30)
+        Do
+            Dim m As Dictionary(Of String, Object) = Poczta().FirstOrDefault(Function(p) CStr(p("subject")).EndsWith(temat))
+            If m IsNot Nothing Then
+                Using w As New Net.WebClient With {.Encoding = Text.Encoding.UTF8}
+                    m(czesc) = w.DownloadString(Skrzynka & "/" & CStr(m("id")) & "/" & czesc)
+                End Using
+                Return m
+            End If
+            Assert.True(Now < koniec, temat & " not received")
+            Threading.Thread.Sleep(200)
+        Loop
+    End Function
+
+    ''' <summary>Runs xdotool, the user's mouse and keyboard on the X display, and gives the first line it prints.</summary>
+    Private Shared Function Xdotool(ByVal polecenie As String) As String
+        Dim p As New Diagnostics.ProcessStartInfo("xdotool", polecenie) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
+        Using x As Diagnostics.Process = Diagnostics.Process.Start(p)
+            Dim wynik As String = x.StandardOutput.ReadLine()
+            x.WaitForExit()
+            Return If(wynik, "")
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' Waits for the window of the mailer the program starts, types there as the user does, and
+    ''' waits for the mailer to close it once the message is sent.
+    ''' </summary>
+    Private Shared Sub WpiszWOknoPoczty(ByVal klawisze As String)
+        Const Szukaj As String = "search --onlyvisible --name ""^Wy.*lij dokument$"""
+        Dim oknoPoczty As String = ""
+        Dim koniec As Date = Now.AddSeconds(30)
+        While oknoPoczty = "" AndAlso Now < koniec
+            oknoPoczty = Xdotool(Szukaj)
+        End While
+        Assert.True(oknoPoczty <> "", "mailer window not shown")
+        ' A second for the shown window to take the keyboard.
+        Xdotool("sleep 1 windowfocus --sync " & oknoPoczty & " " & klawisze)
+        While Xdotool(Szukaj) <> ""
+            Assert.True(Now < koniec, "mailer not closed")
+        End While
+    End Sub
 
     ''' <summary>
     ''' The guarantee and purchase lists send the selected document as HTML through
     ''' System.Web.Mail to the server names they fix, which the machine's hosts file points here.
+    ''' The sales list hands the document's PDF to the mailer beside the program (smf.exe), which
+    ''' sends through the company's SMTP server.
     ''' </summary>
     <Fact>
     Public Sub WyslanyEmailDocieraZDokumentem()
@@ -194,6 +246,10 @@ Public Class ListyTests
             ' The sender's address, as the user gives it in the company data.
             Okna.Obsluz(Of Fakturka.frmDane)(Sub(f)
                                                  f.txtEmail.Text = "biuro@firma.example"
+                                                 ' The SMTP tab, behind the licence, keeps what the mailer sends with.
+                                                 f.txtEmailFrom.Text = "biuro@firma.example"
+                                                 f.txtEmailSmtpServer.Text = "127.0.0.1"
+                                                 f.txtEmailSmtpPort.Text = "25"
                                                  f.btZapisz.PerformClick()
                                                  If f.Visible Then f.Close()
                                              End Sub)
@@ -202,33 +258,61 @@ Public Class ListyTests
             Dim klient As Long = NowyKlient("Gamma Sp", "gamma@klient.example")
             Dim gw As Long = NowyDok("GW", "GW 8/L/2026", "Gamma Sp", Now.Date, klient)
             Dim fz As Long = NowyDok("FZ", "FZ 8/L/2026", "Gamma Sp", Now.Date, klient)
-            Using serwer As netDumbster.smtp.SimpleSmtpServer = netDumbster.smtp.Configuration.Configure().WithPort(25).DoNotReuseAddress().Build()
-                glo.menuGw.PerformClick()
-                Dim lista As Fakturka.frmListaDokGw = Okno(Of Fakturka.frmListaDokGw)()
-                lista.NoweDane()
-                ' A customer without an address: only a notice, nothing is sent.
-                Wybierz(lista.Tabelka, bezAdresu)
-                lista.MenuItem18.PerformClick()
-                Application.DoEvents()
-                Assert.Equal(0, serwer.ReceivedEmailCount)
-                Assert.Single(komunikaty)
-
-                Wybierz(lista.Tabelka, gw)
-                lista.MenuItem18.PerformClick()
-                Assert.True(Czekaj(serwer, 1), "guarantee not received")
-                glo.mnuListaZakupów.PerformClick()
-                Dim zak As Fakturka.frmListaDokZak = Okno(Of Fakturka.frmListaDokZak)()
-                zak.NoweDane()
-                Wybierz(zak.Tabelka, fz)
-                zak.MenuItem18.PerformClick()
-
-                Assert.True(Czekaj(serwer, 2), "purchase not received")
-                Dim gwMail As netDumbster.smtp.SmtpMessage = serwer.ReceivedEmail.First(Function(m) m.Headers("Subject").Contains("GW 8/L/2026"))
-                Assert.Equal("gamma@klient.example", gwMail.ToAddresses(0).Address)
-                Assert.Contains("GW 8/L/2026", gwMail.MessageParts(0).BodyData)
-                Dim fzMail As netDumbster.smtp.SmtpMessage = serwer.ReceivedEmail.First(Function(m) m.Headers("Subject").Contains("FZ 8/L/2026"))
-                Assert.Contains("FZ 8/L/2026", fzMail.MessageParts(0).BodyData)
+            Using w As New Net.WebClient
+                w.UploadString(Skrzynka & "/*", "DELETE", "")
             End Using
+            glo.menuGw.PerformClick()
+            Dim lista As Fakturka.frmListaDokGw = Okno(Of Fakturka.frmListaDokGw)()
+            lista.NoweDane()
+            ' A customer without an address: only a notice, nothing is sent.
+            Wybierz(lista.Tabelka, bezAdresu)
+            lista.MenuItem18.PerformClick()
+            Application.DoEvents()
+            Assert.Empty(Poczta())
+            Assert.Single(komunikaty)
+
+            Wybierz(lista.Tabelka, gw)
+            lista.MenuItem18.PerformClick()
+            glo.mnuListaZakupów.PerformClick()
+            Dim zak As Fakturka.frmListaDokZak = Okno(Of Fakturka.frmListaDokZak)()
+            zak.NoweDane()
+            Wybierz(zak.Tabelka, fz)
+            zak.MenuItem18.PerformClick()
+
+            Dim gwMail As Dictionary(Of String, Object) = Odebrana("GW 8/L/2026", "html")
+            Assert.Equal("gamma@klient.example", CType(gwMail("to"), ArrayList)(0))
+            Assert.Contains("GW 8/L/2026", CStr(gwMail("html")))
+            Assert.Contains("FZ 8/L/2026", CStr(Odebrana("FZ 8/L/2026", "html")("html")))
+
+            ' The sales list's Wyślij (behind the licence) hands the PDF to the mailer, where the
+            ' user types the recipient and presses Enter.
+            Dim fv As Long = NowyDok("FV", "FV 8/L/2026", "Gamma Sp", Now.Date, klient)
+            glo.mnuListaDok.PerformClick()
+            Dim sprzedaz As Fakturka.frmListaDok = Okno(Of Fakturka.frmListaDok)()
+            sprzedaz.Odswierz()
+            Wybierz(sprzedaz.Tabelka, fv)
+            Dim ok As Timer = Odpowiadaj(DialogResult.OK)
+            Zdarzenie(sprzedaz, "MenuItem18_Click")
+            ok.Stop()
+            WpiszWOknoPoczty("type --terminator KONIEC gamma@klient.example KONIEC key Return")
+            Dim fvMail As Dictionary(Of String, Object) = Odebrana("Faktura", "raw")
+            Assert.Equal("gamma@klient.example", CType(fvMail("to"), ArrayList)(0))
+            Assert.Equal(1, fvMail("attachmentCount"))
+            ' The document's PDF ("%PDF-" in base64).
+            Assert.Contains("FV_8_L_2026.pdf", CStr(fvMail("raw")))
+            Assert.Contains("JVBERi0", CStr(fvMail("raw")))
+
+            ' The order list's Wyślij gives the mailer the customer's address and the HTML.
+            Dim pro As Long = NowyDok("FPV", "PRO 8/L/2026", "Gamma Sp", Now.Date, klient)
+            glo.mnuListaZamowien.PerformClick()
+            Dim zamowienia As Fakturka.frmListaZamowien = Okno(Of Fakturka.frmListaZamowien)()
+            zamowienia.NoweDane()
+            Wybierz(zamowienia.Tabelka, pro)
+            Zdarzenie(zamowienia, "MenuItem18_Click")
+            WpiszWOknoPoczty("key Return")
+            Dim proMail As Dictionary(Of String, Object) = Odebrana("Proforma", "raw")
+            Assert.Equal("gamma@klient.example", CType(proMail("to"), ArrayList)(0))
+            Assert.Contains("8_L_2026.html", CStr(proMail("raw")))
         Finally
             zamykaj.Stop()
         End Try
@@ -274,7 +358,7 @@ Public Class ListyTests
                                                   Zdarzenie(z, "btZapisz_Click")
                                               End Sub)
         ' Saving goes on to print; the print's page setup is cancelled.
-        Dim anuluj As Timer = OdpowiadajAnuluj()
+        Dim anuluj As Timer = Odpowiadaj(DialogResult.Cancel)
         Try
             Zdarzenie(d, "btZapisz_Click")
             Application.DoEvents()
