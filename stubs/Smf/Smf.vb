@@ -44,8 +44,8 @@ Module Program
             firma.Odswierz()
             Using wiadomosc As New MailMessage(firma.EmailFrom, txtDo.Text.Trim(), txtTemat.Text, txtTresc.Text)
                 If IO.File.Exists(plik) Then wiadomosc.Attachments.Add(New Attachment(plik))
-                Dim smtp As New SmtpClient(firma.EmailSmtpServer, CInt(Val(firma.EmailSmtpPort)))
-                If smtp.Port = 0 Then smtp.Port = 25
+                Dim smtp As New SmtpClient(firma.EmailSmtpServer)
+                If Val(firma.EmailSmtpPort) > 0 Then smtp.Port = CInt(Val(firma.EmailSmtpPort))
                 smtp.EnableSsl = firma.EmailSmtpSsl <> 0
                 If firma.EmailSmtpUser <> "" Then smtp.Credentials = New Net.NetworkCredential(firma.EmailSmtpUser, firma.EmailSmtpPass)
                 smtp.Send(wiadomosc)

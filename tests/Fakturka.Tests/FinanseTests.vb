@@ -14,13 +14,7 @@ Public Class FinanseTests
     ''' <summary>Each test answers the dialogs it causes and closes the windows it opened.</summary>
     Public Sub New()
         Wspolne.Glowne()
-        ' Each print stores its margins 2.54 times wider (see the report), so prints made by other
-        ' tests would decide whether these can still print: the stored margins start unset.
-        For Each strona As String In {"lewy", "prawy", "gora", "dol"}
-            For Each rodzaj As String In {"", "d", "p"}
-                Fakturka.mDanePodstawowe.mParametry.Zapisz(strona & "margin" & rodzaj, "", Fakturka.mDanePodstawowe.idUzytkownik)
-            Next
-        Next
+        Wspolne.MarginesyOdNowa()
         mOtwarte = Application.OpenForms.Cast(Of Form)().ToList()
         Dialogi()
     End Sub

@@ -232,8 +232,8 @@ Public Class ListyTests
     ''' <summary>
     ''' The guarantee and purchase lists send the selected document as HTML through
     ''' System.Web.Mail to the server names they fix, which the machine's hosts file points here.
-    ''' The sales list hands the document's PDF to the mailer beside the program (smf.exe), which
-    ''' sends through the company's SMTP server.
+    ''' The sales and order lists hand the document's PDF or HTML to the mailer beside the program
+    ''' (smf.exe), which sends through the company's SMTP server.
     ''' </summary>
     <Fact>
     Public Sub WyslanyEmailDocieraZDokumentem()
@@ -291,6 +291,7 @@ Public Class ListyTests
             Dim sprzedaz As Fakturka.frmListaDok = Okno(Of Fakturka.frmListaDok)()
             sprzedaz.Odswierz()
             Wybierz(sprzedaz.Tabelka, fv)
+            Wspolne.MarginesyOdNowa()
             Dim ok As Timer = Odpowiadaj(DialogResult.OK)
             Zdarzenie(sprzedaz, "MenuItem18_Click")
             ok.Stop()

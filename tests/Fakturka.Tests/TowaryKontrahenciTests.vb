@@ -194,9 +194,7 @@ Public Class TowaryKontrahenciTests
         ZapiszFakture(b, k.Id, t.Id, 2, 12.5D)
         b.zamknijBaze()
         ' Earlier printouts leave their margins behind; the page setup starts from the defaults.
-        For Each m In {"lewymargin", "prawymargin", "goramargin", "dolmargin"}
-            Fakturka.mDanePodstawowe.mParametry.Zapisz(m, "", Fakturka.mDanePodstawowe.idUzytkownik)
-        Next
+        Wspolne.MarginesyOdNowa()
 
         Using odp As New Odpowiedzi()
             glo.mnuListaKon.PerformClick()
