@@ -243,7 +243,7 @@ Partial Class wydrukPodglad
         '
         'wydrukPodglad
         '
-        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        'AutoScaleDimensions comes from each preview that inherits this form: set here as well, Mono scaled the controls twice
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(889, 600)
         Me.Controls.Add(Me.btnWord)
