@@ -71,21 +71,19 @@ Namespace FastReport.Export.Pdf
                 Dim content As New MemoryStream
                 Dim y As Single = p.TopMargin
                 For Each l As PreparedLine In p.Lines
-                    Dim edges() As Single = p.CellEdges(l)
+                    Dim edges() As Single = l.Edges
                     For c As Integer = 0 To l.Cells.Length - 1
                         If l.Cells(c) = "" Then Continue For
                         Dim x As Single = edges(c) * pt
-                        Dim w As Single = (edges(c + 1) - edges(c) - 1) * pt
                         Dim top As Single = (p.Height - y) * pt
-                        Dim h As Single = PreparedPage.LineHeight * pt
                         Dim ops As String = String.Format(Globalization.CultureInfo.InvariantCulture,
-                            "q {0:0.##} {1:0.##} {2:0.##} {3:0.##} re W n BT /{4} {5:0.##} Tf {0:0.##} {6:0.##} Td (",
-                            x, top - h, w, h, If(l.Bold, "F2", "F1"), PreparedPage.FontSize * pt, top - PreparedPage.FontSize * pt)
+                            "BT /{1} {2:0.##} Tf {0:0.##} {3:0.##} Td (",
+                            x, If(l.Bold, "F2", "F1"), PreparedPage.FontSize * pt, top - PreparedPage.FontSize * pt)
                         Dim bytes() As Byte = Latin(ops)
                         content.Write(bytes, 0, bytes.Length)
                         bytes = TextBytes(l.Cells(c))
                         content.Write(bytes, 0, bytes.Length)
-                        bytes = Latin(") Tj ET Q" & vbLf)
+                        bytes = Latin(") Tj ET" & vbLf)
                         content.Write(bytes, 0, bytes.Length)
                     Next
                     y += PreparedPage.LineHeight
@@ -158,15 +156,25 @@ Namespace FastReport.Export.OoXML
         Friend Overrides Sub Write(ByVal pages As List(Of PreparedPage), ByVal fileName As String, ByVal title As String)
             Dim rows As New StringBuilder
             Dim r As Integer = 0
+            ' Each column as wide as its widest cell of a table line (in characters of 10 point
+            ' Arial, about 1.5 mm of the prepared 3 mm text); a line of one cell runs on over the
+            ' empty cells beside it.
+            Dim widths As New List(Of Single)
             For Each p As PreparedPage In pages
                 For Each l As PreparedLine In p.Lines
                     r += 1
                     rows.Append("<row r=""" & r & """>")
                     For c As Integer = 0 To l.Cells.Length - 1
                         rows.Append("<c r=""" & ColumnName(c) & r & """ t=""inlineStr""" & If(l.Bold, " s=""1""", "") & "><is><t xml:space=""preserve"">" & Xml(l.Cells(c)) & "</t></is></c>")
+                        If c = widths.Count Then widths.Add(0)
+                        If l.Cells.Length > 1 Then widths(c) = Math.Max(widths(c), l.Edges(c + 1) - l.Edges(c))
                     Next
                     rows.Append("</row>")
                 Next
+            Next
+            Dim cols As New StringBuilder
+            For c As Integer = 0 To widths.Count - 1
+                If widths(c) > 0 Then cols.Append("<col min=""" & (c + 1) & """ max=""" & (c + 1) & """ width=""" & CInt(Math.Ceiling(widths(c) / 1.5)) & """ customWidth=""1""/>")
             Next
             Dim zip As New ZipWriter
             zip.Add("[Content_Types].xml", "<?xml version=""1.0"" encoding=""UTF-8"" standalone=""yes""?><Types xmlns=""http://schemas.openxmlformats.org/package/2006/content-types""><Default Extension=""rels"" ContentType=""application/vnd.openxmlformats-package.relationships+xml""/><Default Extension=""xml"" ContentType=""application/xml""/><Override PartName=""/xl/workbook.xml"" ContentType=""application/vnd.openxmlformats-officedocument.spreadsheetml.sheet.main+xml""/><Override PartName=""/xl/worksheets/sheet1.xml"" ContentType=""application/vnd.openxmlformats-officedocument.spreadsheetml.worksheet+xml""/><Override PartName=""/xl/styles.xml"" ContentType=""application/vnd.openxmlformats-officedocument.spreadsheetml.styles+xml""/></Types>")
@@ -174,7 +182,7 @@ Namespace FastReport.Export.OoXML
             zip.Add("xl/workbook.xml", "<?xml version=""1.0"" encoding=""UTF-8"" standalone=""yes""?><workbook xmlns=""http://schemas.openxmlformats.org/spreadsheetml/2006/main"" xmlns:r=""http://schemas.openxmlformats.org/officeDocument/2006/relationships""><sheets><sheet name=""Page1"" sheetId=""1"" r:id=""rId1""/></sheets></workbook>")
             zip.Add("xl/_rels/workbook.xml.rels", "<?xml version=""1.0"" encoding=""UTF-8"" standalone=""yes""?><Relationships xmlns=""http://schemas.openxmlformats.org/package/2006/relationships""><Relationship Id=""rId1"" Type=""http://schemas.openxmlformats.org/officeDocument/2006/relationships/worksheet"" Target=""worksheets/sheet1.xml""/><Relationship Id=""rId2"" Type=""http://schemas.openxmlformats.org/officeDocument/2006/relationships/styles"" Target=""styles.xml""/></Relationships>")
             zip.Add("xl/styles.xml", "<?xml version=""1.0"" encoding=""UTF-8"" standalone=""yes""?><styleSheet xmlns=""http://schemas.openxmlformats.org/spreadsheetml/2006/main""><fonts count=""2""><font><sz val=""10""/><name val=""Arial""/></font><font><b/><sz val=""10""/><name val=""Arial""/></font></fonts><fills count=""2""><fill><patternFill patternType=""none""/></fill><fill><patternFill patternType=""gray125""/></fill></fills><borders count=""1""><border><left/><right/><top/><bottom/><diagonal/></border></borders><cellStyleXfs count=""1""><xf numFmtId=""0"" fontId=""0"" fillId=""0"" borderId=""0""/></cellStyleXfs><cellXfs count=""2""><xf numFmtId=""0"" fontId=""0"" fillId=""0"" borderId=""0"" xfId=""0""/><xf numFmtId=""0"" fontId=""1"" fillId=""0"" borderId=""0"" xfId=""0"" applyFont=""1""/></cellXfs><cellStyles count=""1""><cellStyle name=""Normal"" xfId=""0"" builtinId=""0""/></cellStyles></styleSheet>")
-            zip.Add("xl/worksheets/sheet1.xml", "<?xml version=""1.0"" encoding=""UTF-8"" standalone=""yes""?><worksheet xmlns=""http://schemas.openxmlformats.org/spreadsheetml/2006/main""><sheetData>" & rows.ToString() & "</sheetData></worksheet>")
+            zip.Add("xl/worksheets/sheet1.xml", "<?xml version=""1.0"" encoding=""UTF-8"" standalone=""yes""?><worksheet xmlns=""http://schemas.openxmlformats.org/spreadsheetml/2006/main"">" & If(cols.Length > 0, "<cols>" & cols.ToString() & "</cols>", "") & "<sheetData>" & rows.ToString() & "</sheetData></worksheet>")
             zip.Save(fileName)
         End Sub
 
@@ -200,8 +208,8 @@ Namespace FastReport.Export.OoXML
             Dim body As New StringBuilder
             For i As Integer = 0 To pages.Count - 1
                 Dim p As PreparedPage = pages(i)
-                ' A line of one cell becomes a paragraph; a run of lines with the same number of
-                ' cells becomes a table with that many equal columns.
+                ' A line of one cell becomes a paragraph; a run of lines with the same cell edges
+                ' becomes a table with those columns.
                 Dim k As Integer = 0
                 While k < p.Lines.Count
                     Dim l As PreparedLine = p.Lines(k)
@@ -210,17 +218,15 @@ Namespace FastReport.Export.OoXML
                         k += 1
                         Continue While
                     End If
-                    Dim n As Integer = l.Cells.Length
-                    Dim colWidth As Integer = CInt((p.Width - p.LeftMargin - p.RightMargin) / n * twip)
-                    body.Append("<w:tbl><w:tblPr><w:tblW w:w=""0"" w:type=""auto""/><w:tblBorders><w:top w:val=""single"" w:sz=""4""/><w:left w:val=""single"" w:sz=""4""/><w:bottom w:val=""single"" w:sz=""4""/><w:right w:val=""single"" w:sz=""4""/><w:insideH w:val=""single"" w:sz=""4""/><w:insideV w:val=""single"" w:sz=""4""/></w:tblBorders></w:tblPr><w:tblGrid>")
-                    For c As Integer = 1 To n
-                        body.Append("<w:gridCol w:w=""" & colWidth & """/>")
+                    body.Append("<w:tbl><w:tblPr><w:tblW w:w=""0"" w:type=""auto""/><w:tblBorders><w:top w:val=""single"" w:sz=""4""/><w:left w:val=""single"" w:sz=""4""/><w:bottom w:val=""single"" w:sz=""4""/><w:right w:val=""single"" w:sz=""4""/><w:insideH w:val=""single"" w:sz=""4""/><w:insideV w:val=""single"" w:sz=""4""/></w:tblBorders><w:tblCellMar><w:left w:w=""57"" w:type=""dxa""/><w:right w:w=""57"" w:type=""dxa""/></w:tblCellMar></w:tblPr><w:tblGrid>")
+                    For c As Integer = 0 To l.Cells.Length - 1
+                        body.Append("<w:gridCol w:w=""" & CInt((l.Edges(c + 1) - l.Edges(c)) * twip) & """/>")
                     Next
                     body.Append("</w:tblGrid>")
-                    While k < p.Lines.Count AndAlso p.Lines(k).Cells.Length = n
+                    While k < p.Lines.Count AndAlso p.Lines(k).Edges.SequenceEqual(l.Edges)
                         body.Append("<w:tr>")
-                        For Each cell As String In p.Lines(k).Cells
-                            body.Append("<w:tc><w:tcPr><w:tcW w:w=""" & colWidth & """ w:type=""dxa""/></w:tcPr><w:p>" & Run(cell, p.Lines(k).Bold) & "</w:p></w:tc>")
+                        For c As Integer = 0 To l.Cells.Length - 1
+                            body.Append("<w:tc><w:tcPr><w:tcW w:w=""" & CInt((l.Edges(c + 1) - l.Edges(c)) * twip) & """ w:type=""dxa""/></w:tcPr><w:p>" & Run(p.Lines(k).Cells(c), p.Lines(k).Bold) & "</w:p></w:tc>")
                         Next
                         body.Append("</w:tr>")
                         k += 1
@@ -239,8 +245,10 @@ Namespace FastReport.Export.OoXML
             zip.Save(fileName)
         End Sub
 
+        ''' <summary>A run in the font the pages were laid out in (Arial, 3 mm: 8.5 points), which
+        ''' fits its column.</summary>
         Private Shared Function Run(ByVal text As String, ByVal bold As Boolean) As String
-            Return "<w:r>" & If(bold, "<w:rPr><w:b/></w:rPr>", "") & "<w:t xml:space=""preserve"">" & Xml(text) & "</w:t></w:r>"
+            Return "<w:r><w:rPr><w:rFonts w:ascii=""Arial"" w:hAnsi=""Arial"" w:cs=""Arial""/>" & If(bold, "<w:b/>", "") & "<w:sz w:val=""17""/></w:rPr><w:t xml:space=""preserve"">" & Xml(text) & "</w:t></w:r>"
         End Function
     End Class
 

@@ -128,33 +128,40 @@ Namespace FastReport
         End Property
 
         ''' <summary>Lays out the parameters (name: value) and then each registered table, its
-        ''' column names and its rows, in pages of the first template page's size.</summary>
+        ''' column names and its rows, in pages of the first template page's size. A table's
+        ''' columns are as wide as their content.</summary>
         Public Function Prepare() As Boolean
             Dim page As ReportPage = If(_pages.Count > 0, _pages(0), New ReportPage)
             Dim lines As New List(Of FastReport.Preview.PreparedLine)
+            Dim usable As Single = page.PaperWidth - page.LeftMargin - page.RightMargin
             For Each p As KeyValuePair(Of String, Object) In _parameters
                 Dim text As String = If(p.Value Is Nothing, "", p.Value.ToString())
                 Dim parts() As String = text.Replace(vbCr, "").Split(ChrW(10))
-                lines.Add(New FastReport.Preview.PreparedLine(False, p.Key & ": " & parts(0)))
-                For i As Integer = 1 To parts.Length - 1
-                    lines.Add(New FastReport.Preview.PreparedLine(False, "    " & parts(i)))
-                Next
+                AddRow(lines, page, False, {p.Key & ": " & String.Join(vbLf & "    ", parts)}, {usable})
             Next
             For Each t As System.Data.DataTable In _data
-                lines.Add(New FastReport.Preview.PreparedLine(False, ""))
-                lines.Add(New FastReport.Preview.PreparedLine(True, t.TableName))
+                AddRow(lines, page, False, {""}, {usable})
+                AddRow(lines, page, True, {t.TableName}, {usable})
                 Dim names(t.Columns.Count - 1) As String
                 For c As Integer = 0 To names.Length - 1
                     names(c) = t.Columns(c).ColumnName
                 Next
-                lines.Add(New FastReport.Preview.PreparedLine(True, names))
+                Dim rows As New List(Of String()) From {names}
                 For Each r As System.Data.DataRow In t.Rows
                     If r.RowState = System.Data.DataRowState.Deleted Then Continue For
                     Dim cells(names.Length - 1) As String
                     For c As Integer = 0 To cells.Length - 1
                         cells(c) = Convert.ToString(r(c))
                     Next
-                    lines.Add(New FastReport.Preview.PreparedLine(False, cells))
+                    rows.Add(cells)
+                Next
+                Dim widths(names.Length - 1) As Single
+                For c As Integer = 0 To widths.Length - 1
+                    Dim column As Integer = c
+                    widths(c) = Math.Min(usable, rows.Max(Function(cells) Measure(cells(column), cells Is names)))
+                Next
+                For Each cells As String() In rows
+                    AddRow(lines, page, cells Is names, cells, widths)
                 Next
             Next
 
@@ -171,6 +178,59 @@ Namespace FastReport
             If current Is Nothing Then PreparedPages.Add(New FastReport.Preview.PreparedPage(page))
             Return True
         End Function
+
+        ' Texts are measured in the font Draw prints them in, at ten times its size, where the
+        ' screen's rounding of each letter's width doesn't add up.
+        Private Shared ReadOnly Measuring As Graphics = Graphics.FromImage(New Bitmap(1, 1))
+        Private Shared ReadOnly MeasuringFonts() As Font = {
+            New Font("Arial", FastReport.Preview.PreparedPage.FontSize * 10, FontStyle.Regular, GraphicsUnit.Millimeter),
+            New Font("Arial", FastReport.Preview.PreparedPage.FontSize * 10, FontStyle.Bold, GraphicsUnit.Millimeter)}
+
+        ''' <summary>A text's width in millimetres: its widest line, and 2 mm to the next
+        ''' cell.</summary>
+        Private Shared Function Measure(ByVal text As String, ByVal bold As Boolean) As Single
+            Return text.Replace(vbCr, "").Split(ChrW(10)).Max(Function(t) Measuring.MeasureString(t, MeasuringFonts(If(bold, 1, 0))).Width) * 2.54F / Measuring.DpiX + 2
+        End Function
+
+        ''' <summary>Adds a row's cells as lines, in columns of the given widths from the left
+        ''' margin: the columns that don't fit beside the ones before on the page's width go on in
+        ''' the next line(s), and each cell's text goes on in the next line(s) at its line breaks and
+        ''' where it is wider than its column (at a space where there is one).</summary>
+        Private Shared Sub AddRow(ByVal lines As List(Of FastReport.Preview.PreparedLine), ByVal page As ReportPage, ByVal bold As Boolean, ByVal cells() As String, ByVal widths() As Single)
+            Dim first As Integer = 0
+            While first < cells.Length
+                Dim last As Integer = first
+                Dim x As Single = widths(first)
+                While last + 1 < cells.Length AndAlso x + widths(last + 1) <= page.PaperWidth - page.LeftMargin - page.RightMargin
+                    last += 1
+                    x += widths(last)
+                End While
+                Dim edges(last - first + 1) As Single
+                Dim texts As New List(Of List(Of String))
+                edges(0) = page.LeftMargin
+                For c As Integer = first To last
+                    edges(c - first + 1) = edges(c - first) + widths(c)
+                    Dim parts As New List(Of String)
+                    For Each part As String In cells(c).Replace(vbCr, "").Split(ChrW(10))
+                        Do
+                            Dim n As Integer = part.Length
+                            While n > 1 AndAlso Measure(part.Substring(0, n), bold) > widths(c)
+                                n -= 1
+                            End While
+                            If n < part.Length AndAlso part.LastIndexOf(" "c, n) > 0 Then n = part.LastIndexOf(" "c, n)
+                            parts.Add(part.Substring(0, n))
+                            part = part.Substring(n).TrimStart(" "c)
+                        Loop While part <> ""
+                    Next
+                    texts.Add(parts)
+                Next
+                For k As Integer = 0 To texts.Max(Function(p) p.Count) - 1
+                    Dim line As Integer = k
+                    lines.Add(New FastReport.Preview.PreparedLine(bold, edges, texts.Select(Function(p) If(line < p.Count, p(line), "")).ToArray()))
+                Next
+                first = last + 1
+            End While
+        End Sub
 
         ''' <summary>Shows the prepared pages in Preview, or in a window of its own when no
         ''' preview control was set.</summary>
@@ -209,7 +269,7 @@ Namespace FastReport
                         ' The printer's page unit is a hundredth of an inch on .NET; Mono's printer
                         ' graphics draws and measures in points whatever its PageUnit says.
                         Dim unitsPerMm As Single = If(Type.GetType("Mono.Runtime") Is Nothing, 100.0F, 72.0F) / 25.4F
-                        pages(index).Draw(e.Graphics, 0, 0, unitsPerMm, 1)
+                        pages(index).Draw(e.Graphics, 0, 0, unitsPerMm)
                         index += 1
                         e.HasMorePages = index < pages.Count
                     End Sub
@@ -239,13 +299,16 @@ End Namespace
 
 Namespace FastReport.Preview
 
-    ''' <summary>One line of a prepared page: its cells side by side; a bold line is a title or
-    ''' the column names of a table.</summary>
+    ''' <summary>One line of a prepared page: its cells side by side, the left edge of each and at
+    ''' the end the right edge of the last in millimetres; a bold line is a title or the column
+    ''' names of a table.</summary>
     Public Class PreparedLine
         Public ReadOnly Bold As Boolean
+        Public ReadOnly Edges() As Single
         Public ReadOnly Cells() As String
-        Public Sub New(ByVal bold As Boolean, ByVal ParamArray cells() As String)
+        Public Sub New(ByVal bold As Boolean, ByVal edges() As Single, ByVal ParamArray cells() As String)
             Me.Bold = bold
+            Me.Edges = edges
             Me.Cells = cells
         End Sub
     End Class
@@ -263,41 +326,21 @@ Namespace FastReport.Preview
             TopMargin = page.TopMargin : BottomMargin = page.BottomMargin
         End Sub
 
-        ''' <summary>The left edge of each cell of a line, and at the end the right margin, in
-        ''' millimetres. A single cell takes the whole width.</summary>
-        Public Function CellEdges(ByVal line As PreparedLine) As Single()
-            Dim n As Integer = Math.Max(1, line.Cells.Length)
-            Dim w As Single = (Width - LeftMargin - RightMargin) / n
-            Dim edges(n) As Single
-            For i As Integer = 0 To n
-                edges(i) = LeftMargin + i * w
-            Next
-            Return edges
-        End Function
-
         ''' <summary>Draws the page's lines with the page's top left corner at (left, top),
-        ''' unitsPerMm device units to a millimetre and the font scaled by zoom. Each cell's text
-        ''' is cut to the cell's width (Mono's printing drops text drawn into a clip or a too
-        ''' small rectangle, so it is drawn at a point).</summary>
-        Public Sub Draw(ByVal g As Graphics, ByVal left As Single, ByVal top As Single, ByVal unitsPerMm As Single, ByVal zoom As Single)
-            Dim points As Single = FontSize * 72.0F / 25.4F * zoom
-            Using regular As New Font("Arial", points, FontStyle.Regular, GraphicsUnit.Point),
-                  bold As New Font("Arial", points, FontStyle.Bold, GraphicsUnit.Point)
+        ''' unitsPerMm device units to a millimetre, and the font's size in those units too (Mono's
+        ''' printer graphics draws a font sized in points a third larger). Each cell's text fits
+        ''' its cell as Prepare laid it out; it is drawn at a point (Mono's printing drops text
+        ''' drawn into a clip or a too small rectangle).</summary>
+        Public Sub Draw(ByVal g As Graphics, ByVal left As Single, ByVal top As Single, ByVal unitsPerMm As Single)
+            Using regular As New Font("Arial", FontSize * unitsPerMm, FontStyle.Regular, GraphicsUnit.World),
+                  bold As New Font("Arial", FontSize * unitsPerMm, FontStyle.Bold, GraphicsUnit.World)
                 Dim y As Single = TopMargin
                 For Each l As PreparedLine In Lines
-                    Dim edges() As Single = CellEdges(l)
+                    Dim edges() As Single = l.Edges
                     Dim font As Font = If(l.Bold, bold, regular)
                     For c As Integer = 0 To l.Cells.Length - 1
                         Dim text As String = l.Cells(c)
                         If text = "" Then Continue For
-                        Dim width As Single = (edges(c + 1) - edges(c) - 1) * unitsPerMm
-                        Dim measured As Single = g.MeasureString(text, font).Width
-                        If measured > width Then
-                            text = If(width <= 0, "", text.Substring(0, Math.Max(0, CInt(Math.Floor(text.Length * width / measured)))))
-                            While text.Length > 0 AndAlso g.MeasureString(text, font).Width > width
-                                text = text.Substring(0, text.Length - 1)
-                            End While
-                        End If
                         g.DrawString(text, font, Brushes.Black, left + edges(c) * unitsPerMm, top + y * unitsPerMm)
                     Next
                     y += LineHeight
@@ -423,7 +466,7 @@ Namespace FastReport.Preview
             Dim page As New RectangleF(AutoScrollPosition.X + _pageOffset.X, AutoScrollPosition.Y + _pageOffset.Y, p.Width * PixelsPerMm, p.Height * PixelsPerMm)
             g.FillRectangle(Brushes.White, page)
             g.DrawRectangle(Pens.Gray, page.X, page.Y, page.Width, page.Height)
-            p.Draw(g, page.X, page.Y, PixelsPerMm, _zoom)
+            p.Draw(g, page.X, page.Y, PixelsPerMm)
         End Sub
     End Class
 End Namespace

@@ -2,7 +2,8 @@ Imports System.IO
 
 ''' <summary>
 ''' Reports: the sales summary opened from the document list's menu shows in its preview the
-''' documents its code read from the database, with the header parameters its code set.
+''' documents its code read from the database, with the header parameters its code set; an
+''' invoice's preview exports each of its values whole.
 ''' </summary>
 Public Class RaportyTests
 
@@ -25,6 +26,10 @@ Public Class RaportyTests
             dok.Netto = CDec(d(2)) : dok.Vat = CDec(d(3)) : dok.Brutto = CDec(d(4))
             dok.Nowy()
         Next
+        For i As Integer = 1 To 58 ' enough documents for a second page
+            Dim dok As New Fakturka.cDok(baza) With {.Typ = idTypu, .Nazwa = "FV " & i & "/STR", .NazwaK = "Odbiorca Raportu D", .Wyst = New Date(2031, 3, 5)}
+            dok.Nowy()
+        Next
 
         ' Sprzedaż → Lista dokumentów, then "Sprzedaż za okres" from the list's menu.
         glo.mnuListaDok.PerformClick()
@@ -34,18 +39,7 @@ Public Class RaportyTests
         Dim od As String = New Date(2031, 3, 1).ToShortDateString()
         okres.Controls("txtOd").Text = od
         okres.Controls("txtDo").Text = New Date(2031, 3, 31).ToShortDateString()
-        ' The page setup dialog the preview asks first is confirmed as it stands.
-        Dim zegar As New Timer With {.Interval = 200}
-        AddHandler zegar.Tick, Sub()
-                                   For Each f As Form In Application.OpenForms
-                                       If f.Visible AndAlso f.Modal AndAlso f.AcceptButton IsNot Nothing Then
-                                           zegar.Stop()
-                                           f.AcceptButton.PerformClick()
-                                           Exit For
-                                       End If
-                                   Next
-                               End Sub
-        zegar.Start()
+        Dim zegar As Timer = UstawieniaStrony()
         DirectCast(okres.Controls("btPodglad"), Button).PerformClick()
         zegar.Stop()
 
@@ -58,10 +52,65 @@ Public Class RaportyTests
             Assert.Contains(tekst, strona)
         Next
         Assert.Equal("1", wydruk.tbPageNo.Text)
+        ' The paging buttons show an arrow within the window and page forward, back, to the last and the first page.
+        Dim przyciski As Button() = {wydruk.btnNext, wydruk.btnPrior, wydruk.btnLast, wydruk.btnFirst}
+        For i As Integer = 0 To 3
+            Assert.InRange(przyciski(i).Right, 1, wydruk.ClientSize.Width)
+            Assert.NotEqual(0, DirectCast(przyciski(i).Image, Drawing.Bitmap).GetPixel(11, 12).A)
+            przyciski(i).PerformClick()
+            Assert.Equal({"2", "1", "2", "1"}(i), wydruk.tbPageNo.Text)
+        Next
         wydruk.Close()
         okres.Close()
         lista.Close()
     End Sub
+
+    ''' <summary>
+    ''' An invoice's values wider than their columns (its number, the amount in words) and the
+    ''' buyer's address of several lines come out whole, line by line, in the preview's PDF export
+    ''' as pdftotext reads it.
+    ''' </summary>
+    <Fact>
+    Public Sub FakturaWEksporciePdfMaWartosciWCalosciIWierszeAdresu()
+        Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
+        Wspolne.MarginesyOdNowa()
+        Dim baza As Fakturka.cBaza = Wspolne.Baza()
+        Dim typ As New Fakturka.cTypDok(baza)
+        Assert.True(typ.CzyJest("FV"))
+        Dim dok As New Fakturka.cDok(baza)
+        dok.Typ = typ.Id : dok.Nazwa = "FV 903/RAP" : dok.NazwaK = "Odbiorca Raportu C"
+        dok.Ulica = "ul. Długa 7" : dok.KodPoczt = "60-100" : dok.Miasto = "Poznań" : dok.Nip = "7770001122"
+        dok.Wyst = New Date(2031, 3, 5) : dok.Brutto = 4567.89D
+        dok.Nowy()
+        Dim w As New Fakturka.wydrukDokument(baza, CLng(baza.Wartosc("max(id)", "dok", "")), glo, False)
+        Dim zegar As Timer = UstawieniaStrony()
+        Assert.True(w.Podglad())
+        zegar.Stop()
+        Dim plik As String = Path.Combine(Path.GetTempPath(), "RaportyTests.pdf")
+        w.PreviewControl1.Report.Export(New FastReport.Export.Pdf.PDFExport(), plik)
+        Dim tekst As String = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("pdftotext", "-layout " & plik & " -") With {.UseShellExecute = False, .RedirectStandardOutput = True}).StandardOutput.ReadToEnd()
+        For Each wartosc As String In {"Faktura Nr FV 903/RAP", "Słownie: cztery tysiące pięćset sześćdziesiąt siedem złotych osiemdziesiąt dziewięć groszy",
+                                       "ul. Długa 7" & vbLf, "60-100 Poznań" & vbLf, "NIP: 7770001122" & vbLf}
+            Assert.Contains(wartosc, tekst)
+        Next
+        w.Close()
+    End Sub
+
+    ''' <summary>Confirms the page setup dialog a preview asks first as it stands.</summary>
+    Private Shared Function UstawieniaStrony() As Timer
+        Dim zegar As New Timer With {.Interval = 200}
+        AddHandler zegar.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms
+                                       If f.Visible AndAlso f.Modal AndAlso f.AcceptButton IsNot Nothing Then
+                                           zegar.Stop()
+                                           f.AcceptButton.PerformClick()
+                                           Exit For
+                                       End If
+                                   Next
+                               End Sub
+        zegar.Start()
+        Return zegar
+    End Function
 
     ''' <summary>The newest open child window of the main window of type T.</summary>
     Private Shared Function Okno(Of T As Form)(ByVal glo As Form) As T
