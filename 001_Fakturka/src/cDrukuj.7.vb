@@ -239,9 +239,9 @@ Partial Public Class cDrukuj
         If Dok.Typ = typ Then
             If I3 = 1 And Val(I5) > 0 Then wrt(3) = Left(wrt(3), Len(wrt(3)) - 6) & Dok.Waluta & " "
         Else
-            ' Left(..., Len - 6) cuts the six characters "złoty " when a hundreds digit is
-            ' present, so 101 reads "sto jeden złotych".
-            If I3 = 1 And Val(I5) > 0 Then wrt(3) = Left(wrt(3), Len(wrt(3)) - 6) & "złotych "
+            ' Left(..., Len - 6) cuts the six characters "złoty " in a whole amount above 1, so 21
+            ' reads "dwadzieścia jeden złotych".
+            If I3 = 1 And Int(r) > 1 Then wrt(3) = Left(wrt(3), Len(wrt(3)) - 6) & "złotych "
         End If
         If LiczbaCyfr = 5 Then
             GoTo Koniec
@@ -298,9 +298,9 @@ Partial Public Class cDrukuj
 
         I6 = Val(I6)
         wrt(6) = ee(CInt(I6))
-        ' Cuts the seven characters "tysiąc " when a hundred-thousands digit is present: 101000
-        ' gives "sto jeden tysięcy".
-        If I6 = 1 And Val(I8) > 0 Then wrt(6) = Left(wrt(6), Len(wrt(6)) - 7) & "tysięcy "
+        ' Cuts the seven characters "tysiąc " when a ten- or hundred-thousands digit is present:
+        ' 21000 gives "dwadzieścia jeden tysięcy".
+        If I6 = 1 And Val(I8 & I7) > 0 Then wrt(6) = Left(wrt(6), Len(wrt(6)) - 7) & "tysięcy "
         If LiczbaCyfr = 8 Then GoTo Koniec
 
         I7 = Val(I7)

@@ -1168,14 +1168,17 @@ Public Class cDrukujKP
                 jednos_zl(2) = dziesiatki_gr(dGr) + "groszy"
             End If
         End If
+        ' Below, dziesiatki_gr words the tens of złote, thousands and millions, where a zero digit
+        ' gives no word: 101 reads "sto jeden złotych", not "sto zero groszyjeden złotych".
+        dziesiatki_gr(0) = ""
 
         'И определяем ZŁOTE
         'единицы złotych
         jZl = Val(jZl)
         jednos_zl(3) = units_zl(jZl)
-        ' For 101, "jeden złoty " loses its last 6 characters ("złoty ") and becomes "jeden
-        ' złotych ".
-        If jZl = 1 And Val(sZl) > 0 Then
+        ' For a whole amount above 1, e.g. 21, "jeden złoty " loses its last 6 characters ("złoty
+        ' ") and becomes "jeden złotych ".
+        If jZl = 1 And Int(r) > 1 Then
             jednos_zl(3) = Left(jednos_zl(3), Len(jednos_zl(3)) - 6) + "złotych "
         End If
 
@@ -1210,9 +1213,9 @@ Public Class cDrukujKP
         If pos_zl = 7 Then GoTo Pantalyki
         jTys = Val(jTys)
         jednos_zl(6) = tys(jTys)
-        ' Same trimming as for złote: "jeden tysiąc " minus 7 characters is "jeden ", so 101 000
-        ' reads "sto jeden tysięcy ".
-        If jTys = 1 And Val(sTys) > 0 Then
+        ' Same trimming as for złote: "jeden tysiąc " minus 7 characters is "jeden ", so 21 000
+        ' reads "dwadzieścia jeden tysięcy ".
+        If jTys = 1 And Val(sTys & dTys) > 0 Then
             jednos_zl(6) = Left(jednos_zl(6), _
             Len(jednos_zl(6)) - 7) + "tysięcy "
         End If

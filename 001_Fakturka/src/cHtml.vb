@@ -1648,7 +1648,7 @@ KoniecPoz:
             If ZlJ = 1 And Val(ZlS) > 0 Then
                 Slowa(3) = Left(Slowa(3), Len(Slowa(3)) - 6) & Dok.Waluta & " "
             End If
-        ElseIf ZlJ = 1 And Val(ZlS) > 0 Then
+        ElseIf ZlJ = 1 And Int(r) > 1 Then
             Slowa(3) = Left(Slowa(3), Len(Slowa(3)) - 6) & "złotych "
         End If
 
@@ -1694,8 +1694,8 @@ KoniecPoz:
                     TysJ = CLng(Val(TysJ))
                     Slowa(6) = Tysiace(TysJ)
                     ' "jeden tysiąc " loses its last seven characters, "tysiąc ". For example,
-                    ' 101000 gives "sto jeden tysięcy".
-                    If TysJ = 1 And Val(TysS) > 0 Then
+                    ' 21000 gives "dwadzieścia jeden tysięcy".
+                    If TysJ = 1 And Val(TysS & TysD) > 0 Then
                         Slowa(6) = Left(Slowa(6), Len(Slowa(6)) - 7) & "tysięcy "
                     End If
 

@@ -108,7 +108,7 @@ Public Class frmArchiwum
         Dim size As Long
         Dim pliki(2) As String
         Dim pliki3(2) As String
-        pliki(0) = Application.StartupPath + "/fakturka.exe.cfg"
+        pliki(0) = Application.StartupPath + "/Fakturka.exe.cfg"
         pliki3(0) = Application.StartupPath + "/datafaktury.exe.cfg"
         If mDanePodstawowe.Sieciowa = 1 Then
             pliki(1) = sciezka + "/fakturka.mdb"

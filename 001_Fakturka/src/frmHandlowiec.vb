@@ -114,7 +114,7 @@ Public Class frmHandlowiec
             Else
                 Dim rs As New cRekord(mBaza)
                 Dim st As String
-                st = "select indeks from handlowiec where skrot='" + rs.KonwersjaSql(txtSkrot.Text) + "'"
+                st = "select id from handlowiec where skrot='" + rs.KonwersjaSql(txtSkrot.Text) + "'"
                 rs.otworzRs(st)
 
                 ' No rows means no salesperson has this code yet.

@@ -1416,9 +1416,9 @@ dalej:
         ' Jedn. lub Dziesiatki
         Jedn = Val(Jedn)
         Digits(3) = GroupZl(Jedn)
-        ' "jeden złoty " loses its last 6 characters ("złoty ") and gets "złotych" instead. So 101
-        ' reads "sto jeden złotych".
-        If Jedn = 1 And Val(Setki) > 0 Then
+        ' "jeden złoty " loses its last 6 characters ("złoty ") and gets "złotych" instead when the
+        ' whole amount is above 1. So 21 reads "dwadzieścia jeden złotych".
+        If Jedn = 1 And Int(r) > 1 Then
             Digits(3) = Strings.Left(Digits(3), Len(Digits(3)) - 6) & "złotych "
         End If
 
@@ -1456,8 +1456,8 @@ dalej:
                     TysJ = Val(TysJ)
                     Digits(6) = GroupTys(TysJ)
                     ' This is the same trim as for złoty. "jeden tysiąc " loses its 7-character
-                    ' "tysiąc ", so 101 000 reads "sto jeden tysięcy".
-                    If TysJ = 1 And Val(TysS) > 0 Then
+                    ' "tysiąc ", so 21 000 reads "dwadzieścia jeden tysięcy".
+                    If TysJ = 1 And Val(TysS & TysD) > 0 Then
                         Digits(6) = Strings.Left(Digits(6), Len(Digits(6)) - 7) & "tysięcy "
                     End If
 

@@ -206,11 +206,12 @@ Partial Public Class frmListaZamowien
         napis1(3) = zl1(osprodt)
 
         If dok.Typ = typ Then
-            ' A final one after a nonzero hundreds digit takes the plural: the 6-character "złoty
-            ' " is cut off, so 101 reads "sto jeden złotych".
+            ' A final one takes the plural after a nonzero hundreds digit, and in złoty in any
+            ' whole amount above 1: the 6-character "złoty " is cut off, so 21 reads "dwadzieścia
+            ' jeden złotych".
             If osprodt = 1 And Val(tys1) > 0 Then napis1(3) = Strings.Left(napis1(3), Len(napis1(3)) - 6) & dok.Waluta & " "
         Else
-            If osprodt = 1 And Val(tys1) > 0 Then napis1(3) = Strings.Left(napis1(3), Len(napis1(3)) - 6) & "złotych "
+            If osprodt = 1 And Int(r) > 1 Then napis1(3) = Strings.Left(napis1(3), Len(napis1(3)) - 6) & "złotych "
         End If
 
         If dlugosc = 5 Then
@@ -264,8 +265,8 @@ Partial Public Class frmListaZamowien
 
         tys10 = Val(tys10)
         napis1(6) = tys1s(tys10)
-        ' Cuts the 7-character "tysiąc " so that 101 000 reads "sto jeden tysięcy".
-        If tys10 = 1 And Val(mln1) > 0 Then
+        ' Cuts the 7-character "tysiąc " so that 21 000 reads "dwadzieścia jeden tysięcy".
+        If tys10 = 1 And Val(mln1 & tys100) > 0 Then
             napis1(6) = Strings.Left(napis1(6), Len(napis1(6)) - 7) + "tysięcy "
         End If
 

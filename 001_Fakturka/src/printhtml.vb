@@ -651,9 +651,9 @@ Public Class printhtml
         Uj(3) = Left(Uj(3), Len(Uj(3)) - 6) & Dok.Waluta & " "
       End If
     Else
-      ' Cuts the 6 characters of "złoty ", so "jeden złoty " becomes "jeden złotych"; for example,
-      ' 101 reads "sto jeden złotych".
-      If DziesiatkiMil = 1 And Val(WartosTys) > 0 Then
+      ' Cuts the 6 characters of "złoty ", so "jeden złoty " becomes "jeden złotych" in a whole
+      ' amount above 1; for example, 21 reads "dwadzieścia jeden złotych".
+      If DziesiatkiMil = 1 And Int(r) > 1 Then
         Uj(3) = Left(Uj(3), Len(Uj(3)) - 6) & "złotych "
       End If
     End If
@@ -722,8 +722,8 @@ Public Class printhtml
 
 
           Uj(6) = t(JednoTys) 'wstawienie tysiecy
-          If JednoTys = 1 And Val(SetkiTys) > 0 Then
-            ' Cuts the 7 characters of "tysiąc ", so 101 000 reads "sto jeden tysięcy".
+          If JednoTys = 1 And Val(SetkiTys & DziesiatkiTys) > 0 Then
+            ' Cuts the 7 characters of "tysiąc ", so 21 000 reads "dwadzieścia jeden tysięcy".
             Uj(6) = Left(Uj(6), Len(Uj(6)) - 7) & "tysięcy "
           End If
 

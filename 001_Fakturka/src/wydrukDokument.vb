@@ -1280,13 +1280,14 @@ Public Class wydrukDokument
         maslownie(3) = SerialSlownie(RJednosci)
 
         If Dok.Typ = typ Then
-            ' A units digit of one with a nonzero hundreds digit takes the plural. Cutting 6
-            ' characters turns "jeden złoty " into "jeden ", so 101 becomes "sto jeden złotych".
+            ' A units digit of one takes the plural after a nonzero hundreds digit, and in złoty in
+            ' any whole amount above 1. Cutting 6 characters turns "jeden złoty " into "jeden ", so
+            ' 21 becomes "dwadzieścia jeden złotych".
             If RJednosci = 1 And Val(RSetki) > 0 Then
                 maslownie(3) = Strings.Left(maslownie(3), Len(maslownie(3)) - 6) & Dok.Waluta & " "
             End If
         Else
-            If RJednosci = 1 And Val(RSetki) > 0 Then
+            If RJednosci = 1 And Int(r) > 1 Then
                 maslownie(3) = Strings.Left(maslownie(3), Len(maslownie(3)) - 6) & "złotych "
             End If
 
@@ -1346,9 +1347,9 @@ Public Class wydrukDokument
         maslownie(6) = nascieslownie(A2)
 
 
-        ' The same plural rule applies to thousands. The 7 characters cut are "tysiąc ", so 101000
-        ' gives "sto jeden tysięcy".
-        If A2 = 1 And Val(C2) > 0 Then
+        ' The same plural rule applies to thousands. The 7 characters cut are "tysiąc ", so 21000
+        ' gives "dwadzieścia jeden tysięcy".
+        If A2 = 1 And Val(C2 & B2) > 0 Then
             maslownie(6) = Strings.Left(maslownie(6), Len(maslownie(6)) - 7) & "tysięcy "
 
         End If

@@ -1113,13 +1113,14 @@ Public Class wydrukFinanse
                 rozbicie(3) = Zl(jednosci)
 
                 If Dok.Typ = typ Then
-                    ' When the hundreds digit is non-zero, the ending "złoty " is cut (6
-                    ' characters) and replaced. For example, 101 gives "sto jeden złotych".
+                    ' The ending "złoty " is cut (6 characters) and replaced after a non-zero
+                    ' hundreds digit, and in złoty in any whole amount above 1. For example, 21
+                    ' gives "dwadzieścia jeden złotych".
                     If jednosci = 1 And Val(setkie) > 0 Then
                         rozbicie(3) = Strings.Left(rozbicie(3), Len(rozbicie(3)) - 6) + Dok.Waluta + " "
                     End If
                 Else
-                    If jednosci = 1 And Val(setkie) > 0 Then
+                    If jednosci = 1 And Int(r) > 1 Then
                         rozbicie(3) = Strings.Left(rozbicie(3), Len(rozbicie(3)) - 6) + "złotych "
                     End If
 
@@ -1180,7 +1181,7 @@ Public Class wydrukFinanse
                 dziesiatkii = Val(dziesiatkii)
                 rozbicie(6) = miliony(dziesiatkii)
                 'dodatkowo 
-                If dziesiatkii = 1 And Val(milionya) > 0 Then
+                If dziesiatkii = 1 And Val(milionya & setkii) > 0 Then
                     rozbicie(6) = Strings.Left(rozbicie(6), Len(rozbicie(6)) - 7) + "tysięcy "
                 End If
                 If k = 8 Then Exit Select

@@ -311,9 +311,9 @@ Public Class wydrukMultiPaczka
         If (t = 0 AndAlso j > 1) Then Czesci(2) = CyfraGR(j) & "groszy"   'poprawka dwudziestek
         i = CLng(Val(i))
         Czesci(3) = KZ1(i)
-        ' Drops the 6 characters "złoty " when the hundreds digit is non-zero. For example, 101
-        ' gives "sto jeden złotych".
-        If (i = 1 And Val(m) > 0) Then Czesci(3) = Strings.Left(Czesci(3), Len(Czesci(3)) - 6) & "złotych " 'JEDEN ZŁOTY
+        ' Drops the 6 characters "złoty " when the whole amount is above 1. For example, 21 gives
+        ' "dwadzieścia jeden złotych".
+        If (i = 1 And Int(r) > 1) Then Czesci(3) = Strings.Left(Czesci(3), Len(Czesci(3)) - 6) & "złotych " 'JEDEN ZŁOTY
         If (5 = k) Then GoTo Koniec 'dla 0 i złotych
 
         r1 = CLng(Val(r1))
@@ -335,9 +335,9 @@ Public Class wydrukMultiPaczka
 
         o = CLng(Val(o))
         Czesci(6) = KZ3(o)
-        ' Drops the 7 characters "tysiąc " when the hundreds of thousands digit is non-zero. For
-        ' example, 101000 gives "sto jeden tysięcy".
-        If ((o = 1) And (Val(w) > 0)) Then Czesci(6) = Strings.Left(Czesci(6), Len(Czesci(6)) - 7) & "tysięcy " 'poprawa JEDEN TYS... załatwia tysiące
+        ' Drops the 7 characters "tysiąc " when the tens or hundreds of thousands digit is
+        ' non-zero. For example, 21000 gives "dwadzieścia jeden tysięcy".
+        If ((o = 1) And (Val(w & s) > 0)) Then Czesci(6) = Strings.Left(Czesci(6), Len(Czesci(6)) - 7) & "tysięcy " 'poprawa JEDEN TYS... załatwia tysiące
         If (8 = k) Then GoTo Koniec
 
         s = CLng(Val(s))

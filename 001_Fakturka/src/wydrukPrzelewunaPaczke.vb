@@ -575,7 +575,7 @@ Public Class wydrukPrzelewunaPaczke
         dziesiatki(6) = "sześćdziesiąt " : dziesiatki(7) = "siedemdziesiąt " : dziesiatki(8) = "osiemdziesiąt " : dziesiatki(9) = "dziewięćdziesiąt "
         jednosci(0) = "" : jednosci(1) = "jeden złoty " : jednosci(2) = "dwa złote " : jednosci(3) = "trzy złote "
         jednosci(4) = "cztery złote " : jednosci(5) = "pięć złotych " : jednosci(6) = "sześć złotych "
-        jednosci(7) = "siedem złotych " : jednosci(8) = "osiem złotych " : jednosci(9) = "dziwięć złotych "
+        jednosci(7) = "siedem złotych " : jednosci(8) = "osiem złotych " : jednosci(9) = "dziewięć złotych "
         nastki(0) = "dziesięć " : nastki(1) = "jedenaście " : nastki(2) = "dwanaście " : nastki(3) = "trzynaście "
         nastki(4) = "czternaście " : nastki(5) = "piętnaście " : nastki(6) = "szesnaście "
         nastki(7) = "siedemnaście " : nastki(8) = "osiemnaście " : nastki(9) = "dziewiętnaście "
@@ -638,8 +638,9 @@ Public Class wydrukPrzelewunaPaczke
         wynik(1) = "" : wynik(2) = e & s & "/100"
         f = Val(f) : wynik(3) = jednosci(f)
 
-        ' Drops the six characters "złoty " so that 101 reads "sto jeden złotych".
-        If f = 1 And Val(h) > 0 Then wynik(3) = Mid(wynik(3), 1, (Len(wynik(3)) - 6)) & "złotych "
+        ' Drops the six characters "złoty " of a whole amount above 1, so that 21 reads
+        ' "dwadzieścia jeden złotych".
+        If f = 1 And Int(r) > 1 Then wynik(3) = Mid(wynik(3), 1, (Len(wynik(3)) - 6)) & "złotych "
         If mult = 5 Then GoTo NoHundereds
         g = Val(g)
         If g = 1 Then
@@ -659,8 +660,9 @@ Public Class wydrukPrzelewunaPaczke
         If mult = 7 Then GoTo EndThingy
         u = Val(u)
         wynik(6) = dzieta(u)
-        ' Drops the seven characters "tysiąc " so that 101000 reads "sto jeden tysięcy".
-        If u = 1 And Val(U1) > 0 Then wynik(6) = Mid(wynik(6), 1, (Len(wynik(6)) - 7)) & "tysięcy "
+        ' Drops the seven characters "tysiąc " after a tens or hundreds of thousands digit, so that
+        ' 21000 reads "dwadzieścia jeden tysięcy".
+        If u = 1 And Val(U1 & v) > 0 Then wynik(6) = Mid(wynik(6), 1, (Len(wynik(6)) - 7)) & "tysięcy "
         If mult = 8 Then GoTo EndThingy
         v = Val(v)
         If v = 1 Then

@@ -301,8 +301,9 @@ Public Class wydrukWPrzelew
         If TSetek = 0 AndAlso TDziesiatki > 1 Then czesci(2) = BezGroszy2(TDziesiatki) + "groszy"
         TJednosci = Val(TJednosci)
         czesci(3) = BezGroszy(TJednosci)
-        ' Cuts "złoty " (6 characters) so that, for example, 101 gives "sto jeden złotych".
-        If TJednosci = 1 And Val(STDziesiatki) > 0 Then czesci(3) = Strings.Left(czesci(3), Len(czesci(3)) - 6) + "złotych "
+        ' Cuts "złoty " (6 characters) when the whole amount is above 1, so that, for example, 21
+        ' gives "dwadzieścia jeden złotych".
+        If TJednosci = 1 And Int(r) > 1 Then czesci(3) = Strings.Left(czesci(3), Len(czesci(3)) - 6) + "złotych "
 
         If dlugosc = 5 Then GoTo Koniec
         STSetek = Val(STSetek)
@@ -326,8 +327,9 @@ Public Class wydrukWPrzelew
 
         STJednosci = Val(STJednosci)
         czesci(6) = TysTys(STJednosci)
-        ' Cuts "tysiąc " (7 characters), for example 101000 gives "sto jeden tysięcy".
-        If STJednosci = 1 And Val(Dziesiatki) > 0 Then czesci(6) = Strings.Left(czesci(6), Len(czesci(6)) - 7) + "tysięcy "
+        ' Cuts "tysiąc " (7 characters) when a tens or hundreds of thousands digit is present, for
+        ' example 21000 gives "dwadzieścia jeden tysięcy".
+        If STJednosci = 1 And Val(Dziesiatki & Setek) > 0 Then czesci(6) = Strings.Left(czesci(6), Len(czesci(6)) - 7) + "tysięcy "
         If dlugosc = 8 Then GoTo Koniec
         Setek = Val(Setek)
         If Setek = 1 Then

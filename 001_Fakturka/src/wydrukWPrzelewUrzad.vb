@@ -389,9 +389,9 @@ Public Class wydrukWPrzelewUrzad
         jednosci = Val(jednosci)
         bufor(3) = naOsoby(jednosci)
 
-        If jednosci = 1 And Val(setki) > 0 Then
-            ' Drops "złoty " (6 characters) from "jeden złoty " and adds "złotych ", so 101 reads
-            ' "sto jeden złotych".
+        If jednosci = 1 And Int(r) > 1 Then
+            ' Drops "złoty " (6 characters) from "jeden złoty " and adds "złotych " when the whole
+            ' amount is above 1, so 21 reads "dwadzieścia jeden złotych".
             bufor(3) = Strings.Left(bufor(3), Len(bufor(3)) - 6) & "złotych "
         End If
 
@@ -426,8 +426,9 @@ Public Class wydrukWPrzelewUrzad
                     jednosciTysiecy = Val(jednosciTysiecy)
                     bufor(6) = naScianeGA(jednosciTysiecy)
 
-                    If jednosciTysiecy = 1 And Val(setkiTysiecy) > 0 Then
-                        ' Drops "tysiąc " (7 characters), so 101000 reads "sto jeden tysięcy".
+                    If jednosciTysiecy = 1 And Val(setkiTysiecy & dziesiatkiTysiecy) > 0 Then
+                        ' Drops "tysiąc " (7 characters) when a tens or hundreds of thousands
+                        ' digit is present, so 21000 reads "dwadzieścia jeden tysięcy".
                         bufor(6) = Strings.Left(bufor(6), Len(bufor(6)) - 7) & "tysięcy "
                     End If
 

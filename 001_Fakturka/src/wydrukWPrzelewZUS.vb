@@ -397,9 +397,9 @@ Public Class wydrukWPrzelewZUS
         v3 = Val(v3)
         Tabsetki(3) = TabZl(v3)
 
-        ' Drops the six characters "złoty " and appends "złotych " when a hundreds digit is
-        ' present, so 101 gives "sto jeden złotych".
-        If v3 = 1 And Val(v5) > 0 Then
+        ' Drops the six characters "złoty " and appends "złotych " in a whole amount above 1, so 21
+        ' gives "dwadzieścia jeden złotych".
+        If v3 = 1 And Int(r) > 1 Then
             Tabsetki(3) = Strings.Left(Tabsetki(3), Len(Tabsetki(3)) - 6) & "złotych "
         End If
 
@@ -433,9 +433,9 @@ Public Class wydrukWPrzelewZUS
         v6 = Val(v6)
         Tabsetki(6) = TabTys(v6)
 
-        ' "tysiąc " is seven characters. It becomes "tysięcy " when a hundreds-of-thousands digit
-        ' is present.
-        If v6 = 1 And Val(v8) > 0 Then
+        ' "tysiąc " is seven characters. It becomes "tysięcy " when a tens- or
+        ' hundreds-of-thousands digit is present.
+        If v6 = 1 And Val(v8 & v7) > 0 Then
             Tabsetki(6) = Strings.Left(Tabsetki(6), Len(Tabsetki(6)) - 7) & "tysięcy "
         End If
 

@@ -8,9 +8,10 @@ Imports System.Data
 Public Class KilometrowkaTests
 
     ''' <summary>Closes the next modal window of the forms library (a message or the page setup)
-    ''' with OK and tells how many were answered.</summary>
+    ''' with OK and tells how many were answered and the message's text.</summary>
     Private Class Odpowiedz
         Public Ile As Integer
+        Public Tekst As String
         Private ReadOnly zegar As New Timer With {.Interval = 200}
         Public Sub New()
             AddHandler zegar.Tick,
@@ -19,6 +20,8 @@ Public Class KilometrowkaTests
                         If f.Visible AndAlso f.Modal AndAlso Not f.InvokeRequired AndAlso f.GetType().Assembly Is GetType(Form).Assembly Then
                             zegar.Stop()
                             Ile += 1
+                            Dim pole As Reflection.FieldInfo = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                            If pole IsNot Nothing Then Tekst = CStr(pole.GetValue(f))
                             f.DialogResult = DialogResult.OK
                             Exit For
                         End If
@@ -265,6 +268,41 @@ Public Class KilometrowkaTests
             f.Close()
         Next
         baza.zamknijBaze()
+    End Sub
+
+    ''' <summary>
+    ''' Handlowcy > Lista handlowców > Dodaj: a second salesman with a code already used is refused
+    ''' with the program's message, and only the first is stored.
+    ''' </summary>
+    <Fact>
+    Public Sub HandlowiecZUzytymSkrotemOdrzucony()
+        Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
+        Dim skrot As String = "S" & (Now.Ticks Mod 100)
+        Menu(glo, "MenuItem17_Click")
+        Dim handlowcy As Fakturka.frmListaHandlowcow = glo.mListaHandlowcow
+        Dim komunikat As Odpowiedz = Nothing
+        Dim otwarte As Boolean
+        For Each drugi As Boolean In {False, True}
+            Okna.Obsluz(Of Fakturka.frmHandlowiec)(Sub(f)
+                                                       f.txtSkrot.Text = skrot
+                                                       f.txtNazwa.Text = If(drugi, "Drugi ", "Pierwszy ") & skrot
+                                                       f.txtProcent.Text = "5"
+                                                       Opusc(f, "txtProcent_Leave")
+                                                       If drugi Then komunikat = New Odpowiedz()
+                                                       f.btZapisz.PerformClick()
+                                                       otwarte = f.Visible
+                                                       If otwarte Then f.btAnuluj.PerformClick()
+                                                   End Sub)
+            handlowcy.btDodaj.PerformClick()
+        Next
+        Assert.True(otwarte)
+        Assert.Equal(1, komunikat.Ile)
+        Assert.Equal("Handlowiec o skrócie: '" & skrot & "' istniej w bazie. Podaj inny.", komunikat.Tekst)
+        Dim baza As Fakturka.cBaza = Wspolne.Baza()
+        Assert.Equal(1, CInt(baza.Wartosc("count(*)", "handlowiec", "where skrot='" & skrot & "'")))
+        baza.zamknijBaze()
+        handlowcy.Odswierz()
+        handlowcy.Close()
     End Sub
 
 End Class

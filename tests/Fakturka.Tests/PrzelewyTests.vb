@@ -250,4 +250,36 @@ Public Class PrzelewyTests
         Zamknij(glo)
     End Sub
 
+    ''' <summary>
+    ''' The amount in words in every copy of Slownie: a whole amount above one that ends in one takes
+    ''' "złotych", and a thousands group above one that ends in one "tysięcy". Each copy is called on
+    ''' its window or class built as the program builds it; the copies that take a document type get
+    ''' one no document has, so they use the złoty words.
+    ''' </summary>
+    <Fact>
+    Public Sub KwotaSlownieWeWszystkichKopiach()
+        Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
+        Dim b As Fakturka.cBaza = Wspolne.Baza()
+        Dim ukryte As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        ' The orders list reads the document its e-mail fills in.
+        Dim zamowienia As New Fakturka.frmListaZamowien(b, glo)
+        zamowienia.GetType().GetField("dok", ukryte).SetValue(zamowienia, New Fakturka.cDok(b))
+        Dim kopie As Object() = {New Fakturka.wydrukWPrzelew(b, glo, 0), New Fakturka.wydrukWPrzelewUrzad(b, glo, 0),
+            New Fakturka.wydrukWPrzelewZUS(b, glo, 0), New Fakturka.wydrukKP(b, 0, glo), New Fakturka.wydrukFinanse(b, 0, glo),
+            New Fakturka.wydrukDokument(b, 0, glo, False), New Fakturka.wydrukMultiPaczka(b, glo, New Fakturka.DaneMultiPaczka()),
+            New Fakturka.wydrukPrzelewunaPaczke(b, Nothing, glo), New Fakturka.cDrukuj(b, 0L, glo), New Fakturka.cDrukujKP(b, 0, glo),
+            New Fakturka.cHtml(b, 0, glo), New Fakturka.printhtml(b, 0), New Fakturka.frmListaDokZak(b, glo), zamowienia}
+        Dim slowa As New Dictionary(Of Decimal, String) From {{1D, "jeden złoty "}, {21D, "dwadzieścia jeden złotych "},
+            {101D, "sto jeden złotych "}, {1001D, "jeden tysiąc jeden złotych "}, {2001.15D, "dwa tysiące jeden złotych "},
+            {21000D, "dwadzieścia jeden tysięcy złotych "}, {101000D, "sto jeden tysięcy złotych "}}
+        For Each k As Object In kopie
+            Dim slownie As Reflection.MethodInfo = k.GetType().GetMethod("Slownie", ukryte)
+            For Each p As KeyValuePair(Of Decimal, String) In slowa
+                Dim wynik As String = CStr(slownie.Invoke(k, If(slownie.GetParameters().Length = 1, New Object() {p.Key}, New Object() {p.Key, -1L})))
+                Assert.True(wynik.StartsWith(p.Value), k.GetType().Name & " " & p.Key & ": " & wynik)
+            Next
+        Next
+        b.zamknijBaze()
+    End Sub
+
 End Class
