@@ -497,6 +497,13 @@ Partial Public Class cDrukuj
         If _currentPage = 1 Then _currentPageK = 0
         _currentPageK += 1
 
+        ' Mono's printer Graphics places text and sizes World fonts in points whatever its PageUnit
+        ' says, while lines and DrawString's clipping box follow PageUnit (hundredths of an inch), so
+        ' the text fell outside its box and was cut away or ran over the table. There the page is
+        ' drawn in points scaled to hundredths of an inch, once the font heights below are read; the
+        ' same Graphics serves every page, so each page first returns to hundredths of an inch.
+        Dim drukarkaMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing AndAlso Not _PDoc.PrintController.IsPreview
+        If drukarkaMono Then e.Graphics.PageUnit = GraphicsUnit.Display : e.Graphics.ResetTransform()
         leftMargin = e.MarginBounds.Left
         rightMargin = e.MarginBounds.Right
         topMargin = e.MarginBounds.Top
@@ -506,6 +513,7 @@ Partial Public Class cDrukuj
         bodyFontHeight = _bodyFont.GetHeight(e.Graphics)
         headerHeight = _headerFont.GetHeight(e.Graphics)
         footerHeight = _SmallFont.GetHeight(e.Graphics)
+        If drukarkaMono Then e.Graphics.PageUnit = GraphicsUnit.Point : e.Graphics.ScaleTransform(0.72F, 0.72F)
         ReportheaderR = New RectangleF(leftMargin, topMargin, pageWidth, headerHeight)
         bodyR = New RectangleF(leftMargin, topMargin + headerHeight, pageWidth, pageHeight - headerHeight - footerHeight)
         ReportFooterR = New RectangleF(leftMargin, bottomMargin - footerHeight, pageWidth, footerHeight)

@@ -484,6 +484,11 @@ Public Class frmPotwierdzenieNadania
         pageWidth = e.MarginBounds.Width
         pageHeight = e.MarginBounds.Height
         bodyFontHeight = _bodyFont.GetHeight(e.Graphics)
+        ' Mono's printer Graphics places text and sizes World fonts in points whatever its PageUnit
+        ' says, while lines and DrawString's clipping box follow PageUnit (hundredths of an inch), so
+        ' the text fell outside its box and was cut away. There the page is drawn in points scaled to
+        ' hundredths of an inch, once the font heights above are read.
+        If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso Not _PDoc.PrintController.IsPreview Then e.Graphics.PageUnit = GraphicsUnit.Point : e.Graphics.ScaleTransform(0.72F, 0.72F)
 
         Firma = New cFirma(mBaza)
         Firma.Odswierz()

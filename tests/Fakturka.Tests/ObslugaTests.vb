@@ -175,4 +175,49 @@ Public Class ObslugaTests
         baza.zamknijBaze()
     End Sub
 
+    ''' <summary>
+    ''' The document list's Potwierdzenie nadania printed with Drukuj to the default queue (the PDF
+    ''' one, README Printing): the file holds the title, the address, the sender and the box labels.
+    ''' </summary>
+    <Fact>
+    Public Sub PotwierdzenieNadaniaDrukujeCalyTekst()
+        Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
+        Dim baza As Fakturka.cBaza = Wspolne.Baza()
+        Dim id As Long = Dokument(baza, "FV", 0)
+        Dim lista As New Fakturka.frmListaDok(baza, glo) With {.MdiParent = glo}
+        lista.Show()
+        lista.Odswierz()
+        Assert.True(Zaznacz(lista, id))
+        lista.mnuNadanie.PerformClick()
+        Dim okno = Application.OpenForms.OfType(Of Fakturka.frmPotwierdzenieNadania)().Last()
+        Dim znak As String = "Adresat " & Now.Ticks
+        okno.txtOdbiorca.Text = znak
+        okno.txtUlO.Text = "ul. Długa 7"
+        ' The printer and page setup dialogs are answered with OK.
+        Dim zegar As New Timer With {.Interval = 100}
+        AddHandler zegar.Tick, Sub() Application.OpenForms.OfType(Of Form)().Where(Function(f) f.Modal AndAlso f.AcceptButton IsNot Nothing).ToList().ForEach(Sub(f) f.AcceptButton.PerformClick())
+        zegar.Start()
+        okno.btWydruk.PerformClick()
+        zegar.Stop()
+
+        ' The queue writes to ~/PDF, where other prints land too: this one is the file naming the addressee.
+        Dim tekst As String = ""
+        Dim koniec As Date = Now.AddSeconds(60)
+        While Not tekst.Contains(znak) AndAlso Now < koniec
+            Threading.Thread.Sleep(500)
+            For Each plik In New IO.DirectoryInfo(Environment.GetEnvironmentVariable("HOME") & "/PDF").GetFiles("*.pdf").Where(Function(p) p.LastWriteTime > Now.AddSeconds(-60) AndAlso p.LastWriteTime < Now.AddSeconds(-1))
+                Dim p = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & plik.FullName & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                Dim t As String = p.StandardOutput.ReadToEnd()
+                If t.Contains(znak) Then tekst = t
+            Next
+        End While
+        Assert.Contains(znak, tekst)
+        For Each s In {"POTWIERDZENIE NADANIA", "ul. Długa 7", "Firma Testowa", "Nr nadawczy"}
+            Assert.Contains(s, tekst)
+        Next
+        okno.Close()
+        lista.Close()
+        baza.zamknijBaze()
+    End Sub
+
 End Class
