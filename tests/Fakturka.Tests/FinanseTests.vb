@@ -14,7 +14,6 @@ Public Class FinanseTests
     ''' <summary>Each test answers the dialogs it causes and closes the windows it opened.</summary>
     Public Sub New()
         Wspolne.Glowne()
-        Wspolne.MarginesyOdNowa()
         mOtwarte = Application.OpenForms.Cast(Of Form)().ToList()
         Dialogi()
     End Sub

@@ -291,7 +291,6 @@ Public Class ListyTests
             Dim sprzedaz As Fakturka.frmListaDok = Okno(Of Fakturka.frmListaDok)()
             sprzedaz.Odswierz()
             Wybierz(sprzedaz.Tabelka, fv)
-            Wspolne.MarginesyOdNowa()
             Dim ok As Timer = Odpowiadaj(DialogResult.OK)
             Zdarzenie(sprzedaz, "MenuItem18_Click")
             ok.Stop()

@@ -73,7 +73,6 @@ Public Class RaportyTests
     <Fact>
     Public Sub FakturaWEksporciePdfMaWartosciWCalosciIWierszeAdresu()
         Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
-        Wspolne.MarginesyOdNowa()
         Dim baza As Fakturka.cBaza = Wspolne.Baza()
         Dim typ As New Fakturka.cTypDok(baza)
         Assert.True(typ.CzyJest("FV"))

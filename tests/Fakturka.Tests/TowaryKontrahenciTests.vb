@@ -193,8 +193,6 @@ Public Class TowaryKontrahenciTests
         ZapiszFakture(b, k.Id, t.Id, 3, 10)
         ZapiszFakture(b, k.Id, t.Id, 2, 12.5D)
         b.zamknijBaze()
-        ' Earlier printouts leave their margins behind; the page setup starts from the defaults.
-        Wspolne.MarginesyOdNowa()
 
         Using odp As New Odpowiedzi()
             glo.mnuListaKon.PerformClick()

@@ -51,16 +51,4 @@ Friend Module Wspolne
         Return b
     End Function
 
-    ''' <summary>
-    ''' Clears the stored print margins. Each print stores them 2.54 times wider under Mono (see the
-    ''' README), so prints made by other tests would decide whether the next one still fits.
-    ''' </summary>
-    Friend Sub MarginesyOdNowa()
-        For Each strona As String In {"lewy", "prawy", "gora", "dol"}
-            For Each rodzaj As String In {"", "d", "p"}
-                Fakturka.mDanePodstawowe.mParametry.Zapisz(strona & "margin" & rodzaj, "", Fakturka.mDanePodstawowe.idUzytkownik)
-            Next
-        Next
-    End Sub
-
 End Module
