@@ -1,0 +1,166 @@
+Imports System.Linq
+Imports System.Reflection
+
+''' <summary>
+''' Lists whose grid (DataGridLista, on Mono's DataGrid) is empty, loses its last row or gains a
+''' row while open: each opens, adds, deletes and shows its rows without an error.
+''' </summary>
+Public Class PusteListyTests
+
+    Private Shared Function Unikalny(ByVal poczatek As String) As String
+        Return poczatek & " " & Guid.NewGuid().ToString("N").Substring(0, 8)
+    End Function
+
+    ''' <summary>A product saved through the program's cTowar; returns its id.</summary>
+    Private Shared Function Towar(ByVal nazwa As String) As Long
+        Dim b As Fakturka.cBaza = Wspolne.Baza()
+        Dim t As New Fakturka.cTowar(b)
+        t.Nazwa = nazwa : t.Indeks = nazwa : t.Jm = "szt" : t.Vat = 1 : t.Cena = 10 : t.Cenab = 12.3D
+        t.Pkwiu = "" : t.Gw = "" : t.Aktualizacja = Now
+        t.Nowy()
+        Dim id As Long = CLng(b.Wartosc("id", "towar", " where indeks='" & nazwa & "'"))
+        b.zamknijBaze()
+        Return id
+    End Function
+
+    ''' <summary>Picks the row whose first column holds id, as the user's click on it.</summary>
+    Private Shared Sub Wybierz(ByVal g As DataGrid, ByVal id As Long)
+        Dim cm As CurrencyManager = CType(g.BindingContext(g.DataSource, g.DataMember), CurrencyManager)
+        For i As Integer = 0 To cm.Count - 1
+            If CLng(g(i, 0)) = id Then g.CurrentRowIndex = i
+        Next
+    End Sub
+
+    ''' <summary>A field of the form's own.</summary>
+    Private Shared Function Pole(Of T)(ByVal o As Object, ByVal nazwa As String) As T
+        Return CType(o.GetType().GetField(nazwa, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(o), T)
+    End Function
+
+    ''' <summary>Raises a handler of the form's own, as its control's event does.</summary>
+    Private Shared Sub Zdarzenie(ByVal o As Object, ByVal nazwa As String, Optional ByVal e As EventArgs = Nothing)
+        o.GetType().GetMethod(nazwa, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(o, {o, If(e, EventArgs.Empty)})
+    End Sub
+
+    ''' <summary>Answers the toolkit's message boxes and dialogs with Yes (OK) until disposed.</summary>
+    Private Shared Function Tak() As Timer
+        Dim zegar As New Timer With {.Interval = 200}
+        AddHandler zegar.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms
+                    If f.Visible AndAlso f.Modal AndAlso f.GetType().Namespace = "System.Windows.Forms" Then f.DialogResult = DialogResult.Yes : Exit For
+                Next
+            End Sub
+        zegar.Start()
+        Return zegar
+    End Function
+
+    ''' <summary>A product never sold: its sales list (Zestawienie) opens empty, and can be entered and left.</summary>
+    <Fact>
+    Public Sub PustaListaSieOtwiera()
+        Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
+        Dim id As Long = Towar(Unikalny("Niesprzedany"))
+        glo.mnuListaTow.PerformClick()
+        Dim lista As Fakturka.frmListaTowarow = Application.OpenForms.OfType(Of Fakturka.frmListaTowarow)().Last()
+        lista.Odswierz()
+        Wybierz(lista.Tabelka, id)
+        lista.btZestawienie.PerformClick()
+        Dim sprzedaz As Fakturka.frmListaTowarySprzedaz = Application.OpenForms.OfType(Of Fakturka.frmListaTowarySprzedaz)().Last()
+        Assert.Equal(-1, sprzedaz.Tabelka.CurrentRowIndex)
+        ' Entered and left, as a click on it and one back on the product list do.
+        sprzedaz.Tabelka.Focus()
+        lista.Tabelka.Focus()
+        Application.DoEvents()
+        Assert.True(sprzedaz.Visible)
+        sprzedaz.Close()
+        lista.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Sprzedaż > Faktura asks for the customer: the search finds none, the user clicks the empty
+    ''' list, then Dodaj; the customer added there is picked for the invoice.
+    ''' </summary>
+    <Fact>
+    Public Sub DodajWPustymWyborzeDodajeIWybiera()
+        Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
+        Dim nazwa As String = Unikalny("Nowy klient")
+        Dim widac As Integer
+        Okna.Obsluz(Of Fakturka.frmListKontrahentow)(
+            Sub(l)
+                ' Each click moves the focus as the user's does: to the search box, the empty list, Dodaj, Użyj.
+                l.lbSzukaj.Focus()
+                l.lbSzukaj.Text = nazwa
+                Zdarzenie(l, "lbSzukaj_KeyUp", New KeyEventArgs(Keys.A))
+                l.Tabelka.Focus()
+                Okna.Obsluz(Of Fakturka.frmKontrahent)(Sub(k)
+                                                            k.txtNazwa.Text = nazwa
+                                                            GetType(Control).GetMethod("OnLeave", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(k.txtNazwa, {EventArgs.Empty})
+                                                            k.btZapisz.PerformClick()
+                                                        End Sub)
+                l.btDodaj.Focus()
+                l.btDodaj.PerformClick()
+                widac = l.Tabelka.VisibleRowCount
+                l.btUzyj.Focus()
+                l.btUzyj.PerformClick()
+            End Sub)
+        glo.mnuFaktura.PerformClick()
+        Dim dokument As Fakturka.frmDokument = glo.mDokument
+        Assert.Equal(1, widac)
+        Assert.Equal(nazwa, Pole(Of Control)(dokument, "_txtNazwa").Text)
+        dokument.Close()
+    End Sub
+
+    ''' <summary>The last row of Lista towarów deleted: the one before it is current, and the list can be entered.</summary>
+    <Fact>
+    Public Sub UsunietyOstatniWierszZostawiaListe()
+        Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
+        ' The list is ordered by name; these two come after any other.
+        Dim przedostatni As Long = Towar(Unikalny("Żółw A"))
+        Dim ostatni As Long = Towar(Unikalny("Żółw B"))
+        glo.mnuListaTow.PerformClick()
+        Dim lista As Fakturka.frmListaTowarow = Application.OpenForms.OfType(Of Fakturka.frmListaTowarow)().Last()
+        lista.Odswierz()
+        Wybierz(lista.Tabelka, ostatni)
+        Using odpowiedzi As Timer = Tak()
+            lista.btUsun.PerformClick()
+        End Using
+        Dim ile As Integer = CType(lista.BindingContext(lista.Tabelka.DataSource, lista.Tabelka.DataMember), CurrencyManager).Count
+        Assert.Equal(ile - 1, lista.Tabelka.CurrentRowIndex)
+        Assert.Equal(przedostatni, CLng(lista.Tabelka(lista.Tabelka.CurrentRowIndex, 0)))
+        lista.lbSzukaj.Focus()
+        lista.Tabelka.Focus()
+        Application.DoEvents()
+        lista.Close()
+    End Sub
+
+    ''' <summary>The first item added to a new invoice shows in its grid at once.</summary>
+    <Fact>
+    Public Sub DodanyWierszWidacOdRazu()
+        Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
+        Dim b As Fakturka.cBaza = Wspolne.Baza()
+        Dim k As New Fakturka.cKontrahent(b)
+        k.Nazwa = Unikalny("Klient pozycji") : k.Indeks = k.Nazwa
+        k.Nowy()
+        Dim idK As Long = CLng(b.Wartosc("id", "klienci", " where indeks='" & k.Indeks & "'"))
+        b.zamknijBaze()
+        Dim idT As Long = Towar(Unikalny("Pozycja"))
+        Okna.Obsluz(Of Fakturka.frmListKontrahentow)(Sub(l)
+                                                          Wybierz(l.Tabelka, idK)
+                                                          l.btUzyj.PerformClick()
+                                                      End Sub)
+        glo.mnuFaktura.PerformClick()
+        Dim dokument As Fakturka.frmDokument = glo.mDokument
+        Okna.Obsluz(Of Fakturka.frmListaTowarow)(Sub(l)
+                                                      Wybierz(l.Tabelka, idT)
+                                                      Okna.Obsluz(Of Fakturka.frmDodajTowar)(Sub(t)
+                                                                                                  Pole(Of Control)(t, "_txtIlosc").Text = "1"
+                                                                                                  Zdarzenie(t, "txtIlosc_Leave")
+                                                                                                  Zdarzenie(t, "btDodaj_Click")
+                                                                                              End Sub)
+                                                      l.btUzyj.PerformClick()
+                                                  End Sub)
+        Zdarzenie(dokument, "btDodaj_Click")
+        Assert.Equal(1, Pole(Of DataGrid)(dokument, "_grid").VisibleRowCount)
+        dokument.Close()
+    End Sub
+
+End Class
