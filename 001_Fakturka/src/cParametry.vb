@@ -24,9 +24,9 @@ Public Class cParametry
         rs.otworzRs(mSql)
         If Not rs.czyKoniec Then mOpis = rs.Wartosc("opis")
         rs.Close()
-        ' Print margins (the *margin* names) are stored in tenths of a millimetre, whole millimetres,
+        ' Print margins (the *mar* names) are stored in tenths of a millimetre, whole millimetres,
         ' which Windows' page setup dialog takes as they are; Mono's takes hundredths of an inch.
-        If nazwa.Contains("margin") AndAlso IsNumeric(mOpis) AndAlso Type.GetType("Mono.Runtime") IsNot Nothing Then mOpis = CLng(CLng(mOpis / 10) * 3.94)
+        If nazwa.Contains("mar") AndAlso IsNumeric(mOpis) AndAlso Type.GetType("Mono.Runtime") IsNot Nothing Then mOpis = CLng(CLng(mOpis / 10) * 3.94)
         Return mOpis
     End Function
     Public Overloads Sub Usun(ByVal Id As Long)

@@ -269,7 +269,13 @@ Namespace FastReport
                         ' The printer's page unit is a hundredth of an inch on .NET; Mono's printer
                         ' graphics draws and measures in points whatever its PageUnit says.
                         Dim unitsPerMm As Single = If(Type.GetType("Mono.Runtime") Is Nothing, 100.0F, 72.0F) / 25.4F
-                        pages(index).Draw(e.Graphics, 0, 0, unitsPerMm)
+                        ' Drawn ten times larger at a tenth of the scale, as Prepare measures: at the
+                        ' printed size each letter's width is rounded to a whole point, and a long
+                        ' value ran into the next cell.
+                        Dim stand As Drawing2D.GraphicsState = e.Graphics.Save()
+                        e.Graphics.ScaleTransform(0.1F, 0.1F)
+                        pages(index).Draw(e.Graphics, 0, 0, unitsPerMm * 10)
+                        e.Graphics.Restore(stand)
                         index += 1
                         e.HasMorePages = index < pages.Count
                     End Sub
