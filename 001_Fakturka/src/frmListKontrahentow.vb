@@ -271,7 +271,7 @@ Public Class frmListKontrahentow
             ' The grid row is removed only after the database delete reports success.
             If kontrahent.Usun(Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))) Then
 
-                myDataSet.Tables(0).Rows.RemoveAt(Tabelka.CurrentRowIndex)
+                myDataSet.Tables(0).Rows.Remove(CType(BindingContext(Tabelka.DataSource, Tabelka.DataMember).Current, DataRowView).Row)
                 Tabelka.Focus()
 
             End If

@@ -336,7 +336,7 @@ Public Class frmListaDokHand
             Dim Kont As New cDokHand(mBaza)
             ' The row leaves the grid only after the delete reports success.
             If Kont.Usun(Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))) Then
-                myDataSet.Tables(0).Rows.RemoveAt(Tabelka.CurrentRowIndex)
+                myDataSet.Tables(0).Rows.Remove(CType(BindingContext(Tabelka.DataSource, Tabelka.DataMember).Current, DataRowView).Row)
                 Tabelka.Focus()
             End If
         End If

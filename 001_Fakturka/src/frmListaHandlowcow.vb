@@ -180,7 +180,7 @@ Public Class frmListaHandlowcow
         Dim mHandlowiec As New cHandlowiec(mBaza)
         If mHandlowiec.Usun(Val(Tabelka(Tabelka.CurrentRowIndex, 0))) Then
             ' The row leaves the local table only after Usun reports success.
-            myDataSet.Tables(0).Rows.RemoveAt(Tabelka.CurrentRowIndex)
+            myDataSet.Tables(0).Rows.Remove(CType(BindingContext(Tabelka.DataSource, Tabelka.DataMember).Current, DataRowView).Row)
             Tabelka.Focus()
         End If
     End Sub

@@ -145,7 +145,7 @@ Public Class frmListaKilometry
             If klienci.Usun(Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))) = True Then
                 ' The local row is removed only after the database delete reports success, so no
                 ' re-query is needed.
-                myDataSet.Tables(0).Rows.RemoveAt(Tabelka.CurrentRowIndex)
+                myDataSet.Tables(0).Rows.Remove(CType(BindingContext(Tabelka.DataSource, Tabelka.DataMember).Current, DataRowView).Row)
                 Tabelka.Focus()
             End If
         End If

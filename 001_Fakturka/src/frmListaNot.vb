@@ -114,7 +114,7 @@ Public Class frmListaNot
             Dim mPit As New cNota(mBaza)
             mPit.CzyJest(Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0)))
             If mPit.Usun(Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))) Then
-                myDataSet.Tables(0).Rows.RemoveAt(Tabelka.CurrentRowIndex)
+                myDataSet.Tables(0).Rows.Remove(CType(BindingContext(Tabelka.DataSource, Tabelka.DataMember).Current, DataRowView).Row)
                 Tabelka.Focus()
             End If
         End If

@@ -115,7 +115,7 @@ Public Class frmListaPaliwo
         If MessageBox.Show("Czy jesteś pewien, że chcesz usunąć koszt " & Tabelka.Item(Tabelka.CurrentRowIndex, 1) & " - " & Tabelka.Item(Tabelka.CurrentRowIndex, 3) & "?", "Pytanie", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.Yes Then
             Dim mPa As New cPaliwo(mBaza)
             If mPa.Usun(Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))) Then
-                myDataSet.Tables(0).Rows.RemoveAt(Tabelka.CurrentRowIndex)
+                myDataSet.Tables(0).Rows.Remove(CType(BindingContext(Tabelka.DataSource, Tabelka.DataMember).Current, DataRowView).Row)
                 Tabelka.Focus()
             End If
         End If

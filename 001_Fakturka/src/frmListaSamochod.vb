@@ -121,7 +121,7 @@ Public Class frmListaSamochod
         If MessageBox.Show("Czy jesteś pewien, że chcesz usunąć wybrany samochód " & Tabelka.Item(Tabelka.CurrentRowIndex, 1) & " - " & Tabelka.Item(Tabelka.CurrentRowIndex, 2) & "?", "Pytanie", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
             Dim del As New cSamochod(mBaza)
             If del.Usun(CLng(Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0)))) = True Then
-                myDataSet.Tables(0).Rows.RemoveAt(Tabelka.CurrentRowIndex)
+                myDataSet.Tables(0).Rows.Remove(CType(BindingContext(Tabelka.DataSource, Tabelka.DataMember).Current, DataRowView).Row)
                 Tabelka.Focus()
             End If
         End If

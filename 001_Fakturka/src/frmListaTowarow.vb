@@ -333,7 +333,7 @@ Public Class frmListaTowarow
         If MessageBox.Show("Czy jesteś pewien, że chcesz usunąć wybrany towar " & Tabelka.Item(Tabelka.CurrentRowIndex, 1) & " - " & Tabelka.Item(Tabelka.CurrentRowIndex, 2) & "?", "Pytanie", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
             Dim mObiek As New cTowar(mBaza)
             If mObiek.Usun(Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))) = True Then
-                myDataSet.Tables(0).Rows.RemoveAt(Tabelka.CurrentRowIndex)
+                myDataSet.Tables(0).Rows.Remove(CType(BindingContext(Tabelka.DataSource, Tabelka.DataMember).Current, DataRowView).Row)
                 Tabelka.Focus()
             End If
         End If

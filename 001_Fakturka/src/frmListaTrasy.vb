@@ -119,7 +119,7 @@ Public Class frmListaTrasy
             Dim mTrasa As New cTrasy(mBaza)
             If mTrasa.Usun(Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))) = True Then
                 ' Removes the row locally so the grid updates without another query.
-                myDataSet.Tables(0).Rows.RemoveAt(Tabelka.CurrentRowIndex)
+                myDataSet.Tables(0).Rows.Remove(CType(BindingContext(Tabelka.DataSource, Tabelka.DataMember).Current, DataRowView).Row)
                 Tabelka.Focus()
             End If
         End If

@@ -118,7 +118,7 @@ Public Class frmListaUzytkownikow
 
             ' The grid row is removed only after the database delete reports success.
             If mFaktura.Usun(Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))) Then
-                myDataSet.Tables(0).Rows.RemoveAt(Tabelka.CurrentRowIndex)
+                myDataSet.Tables(0).Rows.Remove(CType(BindingContext(Tabelka.DataSource, Tabelka.DataMember).Current, DataRowView).Row)
                 Tabelka.Focus()
             End If
 

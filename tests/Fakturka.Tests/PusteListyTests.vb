@@ -114,7 +114,9 @@ Public Class PusteListyTests
     Public Sub UsunietyOstatniWierszZostawiaListe()
         Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
         ' The list is ordered by name; these two come after any other.
-        Dim przedostatni As Long = Towar(Unikalny("Żółw A"))
+        Towar(Unikalny("Aaa"))
+        Dim nazwaA As String = Unikalny("Żółw A")
+        Dim przedostatni As Long = Towar(nazwaA)
         Dim ostatni As Long = Towar(Unikalny("Żółw B"))
         glo.mnuListaTow.PerformClick()
         Dim lista As Fakturka.frmListaTowarow = Application.OpenForms.OfType(Of Fakturka.frmListaTowarow)().Last()
@@ -129,6 +131,16 @@ Public Class PusteListyTests
         lista.lbSzukaj.Focus()
         lista.Tabelka.Focus()
         Application.DoEvents()
+        ' Narrowed by a search to that one row, the row deleted is the one picked; the others stay.
+        lista.lbSzukaj.Focus()
+        lista.lbSzukaj.Text = nazwaA
+        Zdarzenie(lista, "lbSzukaj_KeyUp", New KeyEventArgs(Keys.A))
+        Dim tabela As Data.DataTable = CType(lista.Tabelka.DataSource, Data.DataView).Table
+        Using odpowiedzi As Timer = Tak()
+            lista.btUsun.PerformClick()
+        End Using
+        Assert.Equal(ile - 1, tabela.Rows.Count)
+        Assert.Empty(tabela.Select("id=" & przedostatni))
         lista.Close()
     End Sub
 
