@@ -67,22 +67,6 @@ Public Class ListyTests
         Return zegar
     End Function
 
-    ''' <summary>Answers the toolkit's own modal dialogs (page setup, print) with wynik until stopped.</summary>
-    Private Shared Function Odpowiadaj(ByVal wynik As DialogResult) As Timer
-        Dim zegar As New Timer With {.Interval = 300}
-        AddHandler zegar.Tick,
-            Sub()
-                For Each f As Form In Application.OpenForms
-                    If f.Visible AndAlso f.Modal AndAlso f.GetType().Namespace = "System.Windows.Forms" Then
-                        f.DialogResult = wynik
-                        Exit For
-                    End If
-                Next
-            End Sub
-        zegar.Start()
-        Return zegar
-    End Function
-
     <Fact>
     Public Sub ListaDokumentowPokazujeIFiltruje()
         Dim glo As Fakturka.frmGlo = Wspolne.Glowne()

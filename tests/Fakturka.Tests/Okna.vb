@@ -24,4 +24,20 @@ Friend Module Okna
         Return zegar
     End Function
 
+    ''' <summary>Answers the toolkit's own modal dialogs (page setup, print) with wynik until stopped.</summary>
+    Friend Function Odpowiadaj(ByVal wynik As DialogResult) As Timer
+        Dim zegar As New Timer With {.Interval = 300}
+        AddHandler zegar.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms
+                    If f.Visible AndAlso f.Modal AndAlso f.GetType().Namespace = "System.Windows.Forms" Then
+                        f.DialogResult = wynik
+                        Exit For
+                    End If
+                Next
+            End Sub
+        zegar.Start()
+        Return zegar
+    End Function
+
 End Module

@@ -41,19 +41,6 @@ Public Class PusteListyTests
         o.GetType().GetMethod(nazwa, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(o, {o, If(e, EventArgs.Empty)})
     End Sub
 
-    ''' <summary>Answers the toolkit's message boxes and dialogs with Yes (OK) until disposed.</summary>
-    Private Shared Function Tak() As Timer
-        Dim zegar As New Timer With {.Interval = 200}
-        AddHandler zegar.Tick,
-            Sub()
-                For Each f As Form In Application.OpenForms
-                    If f.Visible AndAlso f.Modal AndAlso f.GetType().Namespace = "System.Windows.Forms" Then f.DialogResult = DialogResult.Yes : Exit For
-                Next
-            End Sub
-        zegar.Start()
-        Return zegar
-    End Function
-
     ''' <summary>A product never sold: its sales list (Zestawienie) opens empty, and can be entered and left.</summary>
     <Fact>
     Public Sub PustaListaSieOtwiera()
@@ -122,7 +109,7 @@ Public Class PusteListyTests
         Dim lista As Fakturka.frmListaTowarow = Application.OpenForms.OfType(Of Fakturka.frmListaTowarow)().Last()
         lista.Odswierz()
         Wybierz(lista.Tabelka, ostatni)
-        Using odpowiedzi As Timer = Tak()
+        Using odpowiedzi As Timer = Okna.Odpowiadaj(DialogResult.Yes)
             lista.btUsun.PerformClick()
         End Using
         Dim ile As Integer = CType(lista.BindingContext(lista.Tabelka.DataSource, lista.Tabelka.DataMember), CurrencyManager).Count
@@ -136,7 +123,7 @@ Public Class PusteListyTests
         lista.lbSzukaj.Text = nazwaA
         Zdarzenie(lista, "lbSzukaj_KeyUp", New KeyEventArgs(Keys.A))
         Dim tabela As Data.DataTable = CType(lista.Tabelka.DataSource, Data.DataView).Table
-        Using odpowiedzi As Timer = Tak()
+        Using odpowiedzi As Timer = Okna.Odpowiadaj(DialogResult.Yes)
             lista.btUsun.PerformClick()
         End Using
         Assert.Equal(ile - 1, tabela.Rows.Count)

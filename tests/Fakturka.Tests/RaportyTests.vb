@@ -39,7 +39,7 @@ Public Class RaportyTests
         Dim od As String = New Date(2031, 3, 1).ToShortDateString()
         okres.Controls("txtOd").Text = od
         okres.Controls("txtDo").Text = New Date(2031, 3, 31).ToShortDateString()
-        Dim zegar As Timer = UstawieniaStrony()
+        Dim zegar As Timer = Okna.Odpowiadaj(DialogResult.OK)
         DirectCast(okres.Controls("btPodglad"), Button).PerformClick()
         zegar.Stop()
 
@@ -82,7 +82,7 @@ Public Class RaportyTests
         dok.Wyst = New Date(2031, 3, 5) : dok.Brutto = 4567.89D
         dok.Nowy()
         Dim w As New Fakturka.wydrukDokument(baza, CLng(baza.Wartosc("max(id)", "dok", "")), glo, False)
-        Dim zegar As Timer = UstawieniaStrony()
+        Dim zegar As Timer = Okna.Odpowiadaj(DialogResult.OK)
         Assert.True(w.Podglad())
         zegar.Stop()
         Dim plik As String = Path.Combine(Path.GetTempPath(), "RaportyTests.pdf")
@@ -94,22 +94,6 @@ Public Class RaportyTests
         Next
         w.Close()
     End Sub
-
-    ''' <summary>Confirms the page setup dialog a preview asks first as it stands.</summary>
-    Private Shared Function UstawieniaStrony() As Timer
-        Dim zegar As New Timer With {.Interval = 200}
-        AddHandler zegar.Tick, Sub()
-                                   For Each f As Form In Application.OpenForms
-                                       If f.Visible AndAlso f.Modal AndAlso f.AcceptButton IsNot Nothing Then
-                                           zegar.Stop()
-                                           f.AcceptButton.PerformClick()
-                                           Exit For
-                                       End If
-                                   Next
-                               End Sub
-        zegar.Start()
-        Return zegar
-    End Function
 
     ''' <summary>The newest open child window of the main window of type T.</summary>
     Private Shared Function Okno(Of T As Form)(ByVal glo As Form) As T
