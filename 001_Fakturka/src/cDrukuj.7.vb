@@ -232,6 +232,8 @@ Partial Public Class cDrukuj
             If I1 = 0 Then
                 If I2 > 1 Then wrt(2) = b(I2) & "groszy"
             End If
+            ' "jeden grosz" takes "y" after tens of 2 to 9: 0.21 gives "dwadzieścia jeden groszy".
+            If I1 = 1 And I2 > 1 Then wrt(1) = wrt(1) & "y"
         End If
 
         I3 = Val(I3)

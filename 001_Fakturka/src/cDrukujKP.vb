@@ -1168,6 +1168,8 @@ Public Class cDrukujKP
                 jednos_zl(2) = dziesiatki_gr(dGr) + "groszy"
             End If
         End If
+        ' "jeden grosz" takes "y" after tens of 2 to 9, so 0.21 gives "dwadzieścia jeden groszy".
+        If jGr = 1 And dGr > 1 Then jednos_zl(1) = jednos_zl(1) + "y"
         ' Below, dziesiatki_gr words the tens of złote, thousands and millions, where a zero digit
         ' gives no word: 101 reads "sto jeden złotych", not "sto zero groszyjeden złotych".
         dziesiatki_gr(0) = ""

@@ -1640,6 +1640,9 @@ KoniecPoz:
             End If
         ElseIf GrJ = 0 AndAlso GrD > 1 Then
             Slowa(2) = Dziesiatki(GrD) & "groszy"
+        ElseIf GrJ = 1 And GrD > 1 Then
+            ' "jeden grosz" takes "y" after tens of 2 to 9: 0.21 gives "dwadzieścia jeden groszy".
+            Slowa(1) = Slowa(1) & "y"
         End If
 
         ZlJ = CLng(Val(ZlJ))

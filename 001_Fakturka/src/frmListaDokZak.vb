@@ -1413,6 +1413,8 @@ dalej:
         If GroszeJ = 0 AndAlso GroszeD > 1 Then
             Digits(2) = Group3(GroszeD) & "groszy"
         End If
+        ' "jeden grosz" takes "y" after tens of 2 to 9, so 0,21 gives "dwadzieścia jeden groszy".
+        If GroszeJ = 1 And GroszeD > 1 Then Digits(1) = Digits(1) & "y"
         ' Jedn. lub Dziesiatki
         Jedn = Val(Jedn)
         Digits(3) = GroupZl(Jedn)

@@ -200,6 +200,8 @@ Partial Public Class frmListaZamowien
             If cyfra1 = 0 Then
                 If cyfra10 > 1 Then napis1(2) = zl10(cyfra10) + "groszy"
             End If
+            ' "jeden grosz" takes "y" after tens of 2 to 9: 0.21 gives "dwadzieścia jeden groszy".
+            If cyfra1 = 1 And cyfra10 > 1 Then napis1(1) = napis1(1) + "y"
         End If
 
         osprodt = Val(osprodt)

@@ -639,6 +639,8 @@ Public Class printhtml
           Uj(2) = b(JednoMil) & "groszy"
         End If
       End If
+      ' "jeden grosz" takes "y" after tens of 2 to 9: 0.21 gives "dwadzieścia jeden groszy".
+      If WartMil = 1 And JednoMil > 1 Then Uj(1) = Uj(1) & "y"
     End If
 
 

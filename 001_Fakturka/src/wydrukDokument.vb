@@ -1274,6 +1274,8 @@ Public Class wydrukDokument
                     maslownie(2) = ogonslownie(RDziesiatki) & "groszy"
                 End If
             End If
+            ' "jeden grosz" takes "y" after tens of 2 to 9: .21 gives "dwadzieścia jeden groszy".
+            If RGrosze = 1 And RDziesiatki > 1 Then maslownie(1) = maslownie(1) & "y"
         End If
         RJednosci = Val(RJednosci)
 

@@ -1105,6 +1105,9 @@ Public Class wydrukFinanse
                             rozbicie(2) = setki(dziesiatka) + "groszy"
                         End If
                     End If
+                    ' "jeden grosz" takes "y" after tens of 2 to 9: .21 gives "dwadzieścia
+                    ' jeden groszy".
+                    If setka = 1 And dziesiatka > 1 Then rozbicie(1) = rozbicie(1) + "y"
 
 
                 End If

@@ -309,6 +309,8 @@ Public Class wydrukMultiPaczka
         End If
 
         If (t = 0 AndAlso j > 1) Then Czesci(2) = CyfraGR(j) & "groszy"   'poprawka dwudziestek
+        ' "jeden grosz" takes "y" after tens of 2 to 9, so 0.21 gives "dwadzieścia jeden groszy".
+        If (t = 1 And j > 1) Then Czesci(1) = Czesci(1) & "y"
         i = CLng(Val(i))
         Czesci(3) = KZ1(i)
         ' Drops the 6 characters "złoty " when the whole amount is above 1. For example, 21 gives

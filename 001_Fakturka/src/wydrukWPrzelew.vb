@@ -299,6 +299,8 @@ Public Class wydrukWPrzelew
         End If
         ' Round tens of grosze take the genitive, for example .20 gives "dwadzieścia groszy".
         If TSetek = 0 AndAlso TDziesiatki > 1 Then czesci(2) = BezGroszy2(TDziesiatki) + "groszy"
+        ' "jeden grosz" takes "y" after tens of 2 to 9, so .21 gives "dwadzieścia jeden groszy".
+        If TSetek = 1 And TDziesiatki > 1 Then czesci(1) = czesci(1) + "y"
         TJednosci = Val(TJednosci)
         czesci(3) = BezGroszy(TJednosci)
         ' Cuts "złoty " (6 characters) when the whole amount is above 1, so that, for example, 21

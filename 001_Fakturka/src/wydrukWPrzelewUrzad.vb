@@ -384,6 +384,8 @@ Public Class wydrukWPrzelewUrzad
         If jednosciGroszy = 0 AndAlso dziesiatkiGroszy > 1 Then
             bufor(2) = naScianeTR(dziesiatkiGroszy) & "groszy"
         End If
+        ' "jeden grosz" takes "y" after tens of 2 to 9, so 0.21 reads "dwadzieścia jeden groszy".
+        If jednosciGroszy = 1 And dziesiatkiGroszy > 1 Then bufor(1) = bufor(1) & "y"
 
         'jednosci
         jednosci = Val(jednosci)

@@ -394,6 +394,8 @@ Public Class wydrukWPrzelewZUS
                 Tabsetki(2) = TabdziesZl(v2) & "groszy"
             End If
         End If
+        ' "jeden grosz" takes "y" after tens of 2 to 9, so 0.21 gives "dwadzieścia jeden groszy".
+        If v1 = 1 And v2 > 1 Then Tabsetki(1) = Tabsetki(1) & "y"
         v3 = Val(v3)
         Tabsetki(3) = TabZl(v3)
 

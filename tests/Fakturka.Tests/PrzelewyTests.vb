@@ -252,7 +252,8 @@ Public Class PrzelewyTests
 
     ''' <summary>
     ''' The amount in words in every copy of Slownie: a whole amount above one that ends in one takes
-    ''' "złotych", and a thousands group above one that ends in one "tysięcy". Each copy is called on
+    ''' "złotych", a thousands group above one that ends in one "tysięcy", and grosze above one that
+    ''' end in one "groszy" (but for the copy that writes grosze as "71/100"). Each copy is called on
     ''' its window or class built as the program builds it; the copies that take a document type get
     ''' one no document has, so they use the złoty words.
     ''' </summary>
@@ -271,12 +272,14 @@ Public Class PrzelewyTests
             New Fakturka.cHtml(b, 0, glo), New Fakturka.printhtml(b, 0), New Fakturka.frmListaDokZak(b, glo), zamowienia}
         Dim slowa As New Dictionary(Of Decimal, String) From {{1D, "jeden złoty "}, {21D, "dwadzieścia jeden złotych "},
             {101D, "sto jeden złotych "}, {1001D, "jeden tysiąc jeden złotych "}, {2001.15D, "dwa tysiące jeden złotych "},
-            {21000D, "dwadzieścia jeden tysięcy złotych "}, {101000D, "sto jeden tysięcy złotych "}}
+            {21000D, "dwadzieścia jeden tysięcy złotych "}, {101000D, "sto jeden tysięcy złotych "},
+            {0.01D, "jeden grosz"}, {0.21D, "dwadzieścia jeden groszy"}, {4749.71D, "siedemdziesiąt jeden groszy"}}
         For Each k As Object In kopie
             Dim slownie As Reflection.MethodInfo = k.GetType().GetMethod("Slownie", ukryte)
             For Each p As KeyValuePair(Of Decimal, String) In slowa
                 Dim wynik As String = CStr(slownie.Invoke(k, If(slownie.GetParameters().Length = 1, New Object() {p.Key}, New Object() {p.Key, -1L})))
-                Assert.True(wynik.StartsWith(p.Value), k.GetType().Name & " " & p.Key & ": " & wynik)
+                Dim dobrze As Boolean = If(p.Value.Contains("grosz"), wynik.EndsWith(p.Value) OrElse wynik.EndsWith("/100"), wynik.StartsWith(p.Value))
+                Assert.True(dobrze, k.GetType().Name & " " & p.Key & ": " & wynik)
             Next
         Next
         b.zamknijBaze()
