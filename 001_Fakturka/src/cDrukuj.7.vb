@@ -318,7 +318,7 @@ Partial Public Class cDrukuj
         ' When the thousands units and tens are both zero, the thousands word follows the hundreds
         ' alone, as in 300000.
         If I7 = 0 And I6 = 0 And I8 <> 0 Then
-            wrt(7) = "tysiecy "
+            wrt(7) = "tysięcy "
         End If
         wrt(8) = dx(CInt(I8))
 
@@ -335,7 +335,7 @@ Partial Public Class cDrukuj
             wrt(10) = b(CInt(I10))
 
         End If
-        If I9 = 0 Then wrt(10) = b(CInt(I10)) & "milionow "
+        If I9 = 0 Then wrt(10) = b(CInt(I10)) & "milionów "
 
 Koniec:
         ' Parts are joined from the highest place down. Places past the Koniec jump stay empty

@@ -1242,7 +1242,7 @@ Public Class cDrukujKP
         ' For round hundreds of thousands (e.g. 300 000) slots 6 and 7 would be empty, so slot 7
         ' carries the thousands word.
         If dTys = 0 And jTys = 0 And sTys <> 0 Then
-            jednos_zl(7) = "tysiecy "
+            jednos_zl(7) = "tysięcy "
         End If
         jednos_zl(8) = setki_zl(sTys)
 
@@ -1261,7 +1261,7 @@ Public Class cDrukujKP
             jednos_zl(10) = dziesiatki_gr(dMil)
         End If
         If jMil = 0 Then
-            jednos_zl(10) = dziesiatki_gr(dMil) + "milionow "
+            jednos_zl(10) = dziesiatki_gr(dMil) + "milionów "
         End If
 Pantalyki:
         ' Slots are joined from tens of millions down to grosze, and every word ends in a space,

@@ -1487,7 +1487,7 @@ dalej:
                             ' Round hundreds of thousands, such as 300 000, get their thousands
                             ' word here, because the units and tens of thousands supply none.
                             If TysD = 0 And TysJ = 0 And Not TysS = 0 Then
-                                Digits(7) = "tysiecy "
+                                Digits(7) = "tysięcy "
                             End If
                             Digits(8) = Group4(TysS)
 
@@ -1509,7 +1509,7 @@ dalej:
                                     End If
                                     ' For round tens of millions the ending goes on the tens word.
                                     If MilJ = 0 Then
-                                        Digits(10) = Group3(MilD) & "milionow "
+                                        Digits(10) = Group3(MilD) & "milionów "
                                     End If
                                 End If
                             End If

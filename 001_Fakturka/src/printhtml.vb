@@ -753,7 +753,7 @@ Public Class printhtml
 
               SetkiTys = Val(SetkiTys)
               If DziesiatkiTys = 0 And JednoTys = 0 And Not SetkiTys = 0 Then
-                Uj(7) = "tysiecy "
+                Uj(7) = "tysięcy "
               End If
 
               Uj(8) = mn(SetkiTys)
@@ -779,7 +779,7 @@ Public Class printhtml
                     Uj(10) = b(Jed)
                   End If
                   If Wart = 0 Then ' obsluga liczby 20-99 milionow
-                    Uj(10) = b(Jed) & "milionow "
+                    Uj(10) = b(Jed) & "milionów "
                   End If
 
                 End If

@@ -1210,7 +1210,7 @@ Public Class wydrukFinanse
 
                 ' Whole hundreds of thousands still need the thousands word after the hundreds.
                 If setkii = 0 And dziesiatkii = 0 And Not milionya = 0 Then
-                    rozbicie(7) = "tysiecy "
+                    rozbicie(7) = "tysięcy "
                 End If
 
                 rozbicie(8) = tysiace(milionya)
@@ -1225,7 +1225,7 @@ Public Class wydrukFinanse
                     rozbicie(10) = setki(setkiy)
                 End If
                 If dziesiatkiy = 0 Then
-                    rozbicie(10) = setki(setkiy) + "milionow "
+                    rozbicie(10) = setki(setkiy) + "milionów "
                 End If
 
 

@@ -1029,7 +1029,7 @@ Public Class wydrukKP
         C2 = Val(C2)
         ' Whole hundreds of thousands still need the thousands word after the hundreds.
         If B2 = 0 And A2 = 0 And C2 <> 0 Then
-            maslownie(7) = "tysiecy "
+            maslownie(7) = "tysięcy "
         End If
 
         maslownie(8) = setkislownie(C2)
@@ -1049,7 +1049,7 @@ Public Class wydrukKP
         End If
 
         If D2 = 0 Then
-            maslownie(10) = ogonslownie(RMiliony) & "milionow "
+            maslownie(10) = ogonslownie(RMiliony) & "milionów "
 
         End If
 

@@ -354,7 +354,7 @@ Public Class wydrukMultiPaczka
         w = CLng(Val(w))
         ' Adds the thousands word when only the hundreds of thousands digit is non-zero, as in
         ' 200000.
-        If ((s = 0) And (o = 0) And (w <> 0)) Then Czesci(7) = "tysiecy " 'tysiące
+        If ((s = 0) And (o = 0) And (w <> 0)) Then Czesci(7) = "tysięcy " 'tysiące
         Czesci(8) = KZ2(w)
 
         If (10 = k) Then GoTo Koniec
@@ -369,7 +369,7 @@ Public Class wydrukMultiPaczka
         Else
             Czesci(10) = CyfraGR(y)
         End If
-        If (x = 0) Then Czesci(10) = CyfraGR(y) & "milionow "
+        If (x = 0) Then Czesci(10) = CyfraGR(y) & "milionów "
 Koniec:
         ' Every part ends with a space, so the parts join from highest to lowest.
         Slownie = Czesci(10) & Czesci(9) & Czesci(8) & Czesci(7) & Czesci(6) & Czesci(5) & Czesci(4) & Czesci(3) & Czesci(2) & Czesci(1)

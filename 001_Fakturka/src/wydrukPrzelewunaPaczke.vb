@@ -674,7 +674,7 @@ Public Class wydrukPrzelewunaPaczke
         If u = 0 AndAlso v > 1 Then wynik(7) = dziesiatki(v) & "tysięcy "
         If mult = 9 Then GoTo EndThingy
         U1 = Val(U1)
-        If v = 0 And u = 0 And U1 <> 0 Then wynik(7) = "tysiecy "
+        If v = 0 And u = 0 And U1 <> 0 Then wynik(7) = "tysięcy "
         wynik(8) = setki(U1)
         If mult = 10 Then GoTo EndThingy
         u2 = Val(u2)
@@ -686,7 +686,7 @@ Public Class wydrukPrzelewunaPaczke
         Else
             wynik(10) = dziesiatki(tysi)
         End If
-        If u2 = 0 Then wynik(10) = dziesiatki(tysi) & "milionow "
+        If u2 = 0 Then wynik(10) = dziesiatki(tysi) & "milionów "
 EndThingy:
 NoHundereds:
         ' wynik is filled from the lowest part up, so it is joined in reverse to read from the

@@ -450,7 +450,7 @@ Public Class wydrukWPrzelewUrzad
                             'setki tysiecy
                             setkiTysiecy = Val(setkiTysiecy)
                             If dziesiatkiTysiecy = 0 And jednosciTysiecy = 0 And Not setkiTysiecy = 0 Then
-                                bufor(7) = "tysiecy "
+                                bufor(7) = "tysięcy "
                             End If
                             bufor(8) = naScianeBISR(setkiTysiecy)
 
@@ -468,7 +468,7 @@ Public Class wydrukWPrzelewUrzad
                                         bufor(10) = naScianeTR(dziesiatkiMilionow)
                                     End If
                                     If jednosciMilionow = 0 Then
-                                        bufor(10) = naScianeTR(dziesiatkiMilionow) & "milionow "
+                                        bufor(10) = naScianeTR(dziesiatkiMilionow) & "milionów "
                                     End If
                                 End If
                             End If

@@ -462,7 +462,7 @@ Public Class wydrukWPrzelewZUS
         v8 = Val(v8)
 
         If v7 = 0 And v6 = 0 And v8 <> 0 Then
-            Tabsetki(7) = "tysiecy "
+            Tabsetki(7) = "tysięcy "
         End If
         Tabsetki(8) = TabSto(v8) ' p7 = 1 setki tys
         If l = 10 Then GoTo koniec
@@ -479,7 +479,7 @@ Public Class wydrukWPrzelewZUS
         End If
 
         If v9 = 0 Then
-            Tabsetki(10) = TabdziesZl(v10) & "milionow "
+            Tabsetki(10) = TabdziesZl(v10) & "milionów "
         End If
 
 koniec:

@@ -273,6 +273,7 @@ Public Class PrzelewyTests
         Dim slowa As New Dictionary(Of Decimal, String) From {{1D, "jeden złoty "}, {21D, "dwadzieścia jeden złotych "},
             {101D, "sto jeden złotych "}, {1001D, "jeden tysiąc jeden złotych "}, {2001.15D, "dwa tysiące jeden złotych "},
             {21000D, "dwadzieścia jeden tysięcy złotych "}, {101000D, "sto jeden tysięcy złotych "},
+            {300000D, "trzysta tysięcy złotych "}, {20000000D, "dwadzieścia milionów złotych "},
             {0.01D, "jeden grosz"}, {0.21D, "dwadzieścia jeden groszy"}, {4749.71D, "siedemdziesiąt jeden groszy"}}
         For Each k As Object In kopie
             Dim slownie As Reflection.MethodInfo = k.GetType().GetMethod("Slownie", ukryte)
