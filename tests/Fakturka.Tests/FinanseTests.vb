@@ -135,19 +135,9 @@ Public Class FinanseTests
         Return r.Wartosc(pole)
     End Function
 
-    ''' <summary>
-    ''' The list window, built as frmGlo.ListaFinanse builds it. Mono's DataGrid throws on entering an
-    ''' empty read-only grid, so one bank document of 0 is saved first when the list would be empty.
-    ''' </summary>
+    ''' <summary>The list window, built as frmGlo.ListaFinanse builds it.</summary>
     Private Shared Function ListaFinanse(ByVal b As Fakturka.cBaza) As Fakturka.frmListaFinanse
         Dim glo = Wspolne.Glowne()
-        Dim f As New Fakturka.cFinanse(b)
-        If f.IleDokumentow() = 0 Then
-            f.Nazwa = "BP/0/test"
-            f.Typ = f.JakiTyp("BP")
-            f.Data = Now.Date.AddYears(-1)
-            f.Nowy()
-        End If
         Dim l As New Fakturka.frmListaFinanse(b, glo)
         l.MdiParent = glo
         l.Show()
@@ -317,14 +307,6 @@ Public Class FinanseTests
     Public Sub CorrectionNoteIsIssuedListedAndPrinted()
         Dim b = Baza()
         Dim glo = Wspolne.Glowne()
-        If CLng(Wartosc(b, "select count(*) as ile from nota", "ile")) = 0 Then
-            Dim n As New Fakturka.cNota(b)
-            n.Nazwa = "N/0/test"
-            n.Data = Now.Date
-            n.Sprzedaz = Now.Date
-            n.Wystawienie = Now.Date
-            n.Nowy()
-        End If
         Dim lista As New Fakturka.frmListaNot(b, glo)
         lista.MdiParent = glo
         lista.Show()
