@@ -618,8 +618,6 @@ Partial Public Class frmListaDok
         DA.Fill(myDataSet, RS, "Customers")
 
         Tabelka.SetDataBinding(myDataSet, "Customers")
-        ' Mono's DataGrid opens an editor on entering an empty grid whose list allows new rows, and fails.
-        CType(CType(BindingContext(myDataSet, "Customers"), CurrencyManager).List, DataView).AllowNew = False
         Tabelka.Focus()
     End Sub
 

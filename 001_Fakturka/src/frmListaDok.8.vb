@@ -358,8 +358,6 @@ Partial Public Class frmListaDok
         ' to that same name on the next line, so the two names must stay equal.
         da.Fill(myDataSet, rs, "Customers")
         Tabelka.SetDataBinding(myDataSet, "Customers")
-        ' Mono's DataGrid opens an editor on entering an empty grid whose list allows new rows, and fails.
-        CType(CType(BindingContext(myDataSet, "Customers"), CurrencyManager).List, DataView).AllowNew = False
 
     End Sub
 

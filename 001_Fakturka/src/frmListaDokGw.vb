@@ -55,8 +55,6 @@ Public Class frmListaDokGw
 		objAdoDatasetCommand.Fill(myDataSet, rs, "Customers")
 		Tabelka.Focus()
 		Tabelka.SetDataBinding(myDataSet, "Customers") ' Bind datagrid to "Customers" table
-		' Mono's DataGrid opens an editor on entering an empty grid whose list allows new rows, and fails.
-		CType(CType(BindingContext(myDataSet, "Customers"), CurrencyManager).List, DataView).AllowNew = False
 
 	End Sub
 

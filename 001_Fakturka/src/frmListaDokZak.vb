@@ -108,8 +108,6 @@ Public Class frmListaDokZak
         DaDok.Fill(myDataSet, ReckorDok, "Customers")
         Tabelka.Focus()
         Tabelka.SetDataBinding(myDataSet, "Customers")
-        ' Mono's DataGrid opens an editor on entering an empty grid whose list allows new rows, and fails.
-        CType(CType(BindingContext(myDataSet, "Customers"), CurrencyManager).List, DataView).AllowNew = False
     End Sub
     Private Sub btDrukuj_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btDrukuj.Click
         Dim Lokacja As New Drawing.Point(-20, 42)

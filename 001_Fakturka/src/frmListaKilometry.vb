@@ -69,8 +69,6 @@ Public Class frmListaKilometry
         mad.Fill(myDataSet, rrr, "Customers")
         Tabelka.Focus()
         Tabelka.SetDataBinding(myDataSet, "Customers")
-        ' Mono's DataGrid opens an editor on entering an empty grid whose list allows new rows, and fails.
-        CType(CType(BindingContext(myDataSet, "Customers"), CurrencyManager).List, DataView).AllowNew = False
     End Sub
 
 

@@ -180,8 +180,6 @@ Partial Public Class frmListaZamowien
         ' The table name given to Fill must match the member name passed to SetDataBinding.
         trDa.Fill(myDataSet, trRs, "Customers")
         Tabelka.SetDataBinding(myDataSet, "Customers")
-        ' Mono's DataGrid opens an editor on entering an empty grid whose list allows new rows, and fails.
-        CType(CType(BindingContext(myDataSet, "Customers"), CurrencyManager).List, DataView).AllowNew = False
     End Sub
     Private Sub mnuDrukSer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim lNumer As String, jakaDruk As cDrukuj, l As Long
