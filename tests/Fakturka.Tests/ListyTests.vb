@@ -309,10 +309,6 @@ Public Class ListyTests
         Return w
     End Function
 
-    Private Shared Sub Zdarzenie(ByVal o As Object, ByVal nazwa As String)
-        o.GetType().GetMethod(nazwa, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).Invoke(o, New Object() {Nothing, EventArgs.Empty})
-    End Sub
-
     ''' <summary>
     ''' The order list's "Faktura VAT na podstawie" turns the selected pro forma into a VAT invoice
     ''' with the same customer and items; another kind of document gets a new, empty invoice.

@@ -23,24 +23,6 @@ Public Class PusteListyTests
         Return id
     End Function
 
-    ''' <summary>Picks the row whose first column holds id, as the user's click on it.</summary>
-    Private Shared Sub Wybierz(ByVal g As DataGrid, ByVal id As Long)
-        Dim cm As CurrencyManager = CType(g.BindingContext(g.DataSource, g.DataMember), CurrencyManager)
-        For i As Integer = 0 To cm.Count - 1
-            If CLng(g(i, 0)) = id Then g.CurrentRowIndex = i
-        Next
-    End Sub
-
-    ''' <summary>A field of the form's own.</summary>
-    Private Shared Function Pole(Of T)(ByVal o As Object, ByVal nazwa As String) As T
-        Return CType(o.GetType().GetField(nazwa, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(o), T)
-    End Function
-
-    ''' <summary>Raises a handler of the form's own, as its control's event does.</summary>
-    Private Shared Sub Zdarzenie(ByVal o As Object, ByVal nazwa As String, Optional ByVal e As EventArgs = Nothing)
-        o.GetType().GetMethod(nazwa, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(o, {o, If(e, EventArgs.Empty)})
-    End Sub
-
     ''' <summary>A product never sold: its sales list (Zestawienie) opens empty, and can be entered and left.</summary>
     <Fact>
     Public Sub PustaListaSieOtwiera()

@@ -65,28 +65,6 @@ Public Class SprzedazTests
         Return CLng(b.Wartosc("id", "towar", " where indeks='" & indeks & "'"))
     End Function
 
-    ''' <summary>Picks the row whose first column holds id, as the user's click on it.</summary>
-    Private Shared Sub Wybierz(siatka As DataGrid, id As Long)
-        Dim cm As CurrencyManager = CType(siatka.BindingContext(siatka.DataSource, siatka.DataMember), CurrencyManager)
-        For i As Integer = 0 To cm.Count - 1
-            If Val(siatka.Item(i, 0)) = id Then siatka.CurrentRowIndex = i : Exit For
-        Next
-    End Sub
-
-    ''' <summary>Raises a handler of the form's own, as leaving or entering a field does.</summary>
-    Private Shared Sub Zdarzenie(o As Object, nazwa As String)
-        o.GetType().GetMethod(nazwa, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(o, New Object() {Nothing, EventArgs.Empty})
-    End Sub
-
-    Private Shared Function Pole(Of T)(o As Object, nazwa As String) As T
-        Dim ty As Type = o.GetType()
-        Do
-            Dim f As FieldInfo = ty.GetField(nazwa, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
-            If f IsNot Nothing Then Return CType(f.GetValue(o), T)
-            ty = ty.BaseType
-        Loop
-    End Function
-
     ''' <summary>Opens the kind from the main window's menu item and answers the customer list.</summary>
     Private Shared Function Otworz(menu As String, Optional klient As Boolean = True) As Fakturka.frmDokument
         Dane()

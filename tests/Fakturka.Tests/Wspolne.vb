@@ -51,4 +51,27 @@ Friend Module Wspolne
         Return b
     End Function
 
+    ''' <summary>Picks the row whose first column holds id, as the user's click on it.</summary>
+    Friend Sub Wybierz(siatka As DataGrid, id As Long)
+        Dim cm As CurrencyManager = CType(siatka.BindingContext(siatka.DataSource, siatka.DataMember), CurrencyManager)
+        For i As Integer = 0 To cm.Count - 1
+            If Val(siatka.Item(i, 0)) = id Then siatka.CurrentRowIndex = i : Exit For
+        Next
+    End Sub
+
+    ''' <summary>Raises a handler of the form's own, as its control's event does (leaving or entering a field, a key, a click).</summary>
+    Friend Sub Zdarzenie(o As Object, nazwa As String, Optional e As EventArgs = Nothing)
+        o.GetType().GetMethod(nazwa, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).Invoke(o, New Object() {Nothing, If(e, EventArgs.Empty)})
+    End Sub
+
+    ''' <summary>A field of the form's own, or of a form it inherits.</summary>
+    Friend Function Pole(Of T)(o As Object, nazwa As String) As T
+        Dim ty As Type = o.GetType()
+        Do
+            Dim f As Reflection.FieldInfo = ty.GetField(nazwa, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public)
+            If f IsNot Nothing Then Return CType(f.GetValue(o), T)
+            ty = ty.BaseType
+        Loop
+    End Function
+
 End Module
