@@ -51,6 +51,30 @@ Public Class DataGridLista
         MyBase.SetDataBinding(zrodlo, czlon)
     End Sub
 
+    ''' <summary>A cell the program writes: Mono's grid doesn't paint the row anew, so this one does.</summary>
+    Default Public Overloads Property Item(ByVal rowIndex As Integer, ByVal columnIndex As Integer) As Object
+        Get
+            Return MyBase.Item(rowIndex, columnIndex)
+        End Get
+        Set(ByVal value As Object)
+            MyBase.Item(rowIndex, columnIndex) = value
+            Me.Invalidate()
+        End Set
+    End Property
+
+    ' In an empty list the keys that move to a cell do nothing (Mono's grid fails looking for the
+    ' cell), and Tab or Shift+Tab moves to the next or previous control.
+    Protected Overrides Function ProcessDialogKey(ByVal keyData As Keys) As Boolean
+        If mLista Is Nothing OrElse mLista.Count > 0 Then Return MyBase.ProcessDialogKey(keyData)
+        Select Case keyData And Keys.KeyCode
+            Case Keys.Tab
+                Return Me.FindForm().SelectNextControl(Me, (keyData And Keys.Shift) = 0, True, True, True)
+            Case Keys.Right, Keys.Home, Keys.End, Keys.PageUp, Keys.PageDown
+                Return True
+        End Select
+        Return MyBase.ProcessDialogKey(keyData)
+    End Function
+
     ' An empty list's first row: its rows are built before Mono's grid moves to it.
     Private Sub mLista_PositionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles mLista.PositionChanged
         If Me.VisibleRowCount = 0 AndAlso mLista.Count > 0 Then Odswiez()

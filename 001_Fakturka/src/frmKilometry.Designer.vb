@@ -141,7 +141,6 @@ Partial Class frmKilometry
         'cbSam
         '
         Me.cbSam.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cbSam.ItemHeight = 13
         Me.cbSam.Items.AddRange(New Object() {"samochód do 900 cmm", "samochód powyżej 900 cmm", "motocykl", "motorower"})
         Me.cbSam.Location = New System.Drawing.Point(76, 91)
         Me.cbSam.Name = "cbSam"
@@ -218,7 +217,6 @@ Partial Class frmKilometry
         '
         'cbTrasa
         '
-        Me.cbTrasa.ItemHeight = 13
         Me.cbTrasa.Items.AddRange(New Object() {"samochód do 900 cmm", "samochód powyżej 900 cmm", "motocykl", "motorower"})
         Me.cbTrasa.Location = New System.Drawing.Point(76, 12)
         Me.cbTrasa.Name = "cbTrasa"

@@ -230,7 +230,7 @@ Public Class frmListaKilometry
         ' Apostrophes are doubled so typed text stays inside the quoted literal of the RowFilter
         ' expression. For example, O'Brien becomes 'O''Brien%'. Rows match when dzien or cel
         ' starts with the typed text.
-        Me.myDataSet.Tables("Customers").DefaultView.RowFilter = "dzien like '" & tekst & "%' or cel like '" & tekst & "%'"
+        Me.myDataSet.Tables("Customers").DefaultView.RowFilter = "Convert(dzien, 'System.String') like '" & tekst & "%' or cel like '" & tekst & "%'"
 
 
         ' From here the grid shows the filtered view, so CurrentRowIndex counts rows of the view

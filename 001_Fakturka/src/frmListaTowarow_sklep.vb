@@ -72,7 +72,6 @@ Public Class frmListaTowarow_sklep
             mTowar = New frmTowar(mBaza, Glo)
             mTowar.ShowDialog(Me)
         End Try
-        NoweDane()
         If mTowar.Zapisane Then
             Dim newRow3 As DataRow
             newRow3 = myDataSet.Tables(0).NewRow

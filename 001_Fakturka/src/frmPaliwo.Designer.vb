@@ -159,7 +159,6 @@ Partial Class frmPaliwo
         'cbSam
         '
         Me.cbSam.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cbSam.ItemHeight = 13
         Me.cbSam.Items.AddRange(New Object() {"samochód do 900 cmm", "samochód powyżej 900 cmm", "motocykl", "motorower"})
         Me.cbSam.Location = New System.Drawing.Point(76, 88)
         Me.cbSam.Name = "cbSam"

@@ -212,7 +212,6 @@ Partial Class frmSamochod
         'cbTyp
         '
         Me.cbTyp.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cbTyp.ItemHeight = 13
         Me.cbTyp.Items.AddRange(New Object() {"samochód do 900 cmm", "samochód powyżej 900 cmm", "motocykl", "motorower"})
         Me.cbTyp.Location = New System.Drawing.Point(76, 114)
         Me.cbTyp.Name = "cbTyp"

@@ -33,7 +33,6 @@ Partial Class frmWPaliwa
         'cbSam
         '
         Me.cbSam.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cbSam.ItemHeight = 13
         Me.cbSam.Items.AddRange(New Object() {"samochód do 900 cmm", "samochód powyżej 900 cmm", "motocykl", "motorower"})
         Me.cbSam.Location = New System.Drawing.Point(105, 106)
         Me.cbSam.Name = "cbSam"

@@ -151,7 +151,8 @@ Namespace FastReport
                     If r.RowState = System.Data.DataRowState.Deleted Then Continue For
                     Dim cells(names.Length - 1) As String
                     For c As Integer = 0 To cells.Length - 1
-                        cells(c) = Convert.ToString(r(c))
+                        ' An amount reads as the program's own do, with two decimals.
+                        cells(c) = If(TypeOf r(c) Is Decimal OrElse TypeOf r(c) Is Double, Format(r(c), "##,##0.00"), Convert.ToString(r(c)))
                     Next
                     rows.Add(cells)
                 Next

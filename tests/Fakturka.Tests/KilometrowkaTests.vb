@@ -146,6 +146,13 @@ Public Class KilometrowkaTests
             kilometry.btDodaj.PerformClick()
         Next
         kilometry.Odswierz()
+        ' The search finds trips by the start of their date as the list shows it, and of their goal.
+        For Each szukana As String() In {New String() {New Date(2026, 11, 4).ToShortDateString(), "1"}, New String() {"spotkanie", "2"}}
+            kilometry.lbSzukaj.Text = szukana(0)
+            Zdarzenie(kilometry, "lbSzukaj_KeyUp", New KeyEventArgs(Keys.A))
+            Assert.Equal(CInt(szukana(1)), CType(kilometry.Tabelka.DataSource, DataView).Count)
+        Next
+        kilometry.Odswierz()
 
         ' The mileage report, opened by the list's print button, for the car over November.
         kilometry.btDrukuj.PerformClick()

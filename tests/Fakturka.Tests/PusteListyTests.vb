@@ -23,7 +23,10 @@ Public Class PusteListyTests
         Return id
     End Function
 
-    ''' <summary>A product never sold: its sales list (Zestawienie) opens empty, and can be entered and left.</summary>
+    ''' <summary>
+    ''' A product never sold: its sales list (Zestawienie) opens empty, can be entered and left,
+    ''' and takes the keys that move in a list; Tab and Shift+Tab leave it.
+    ''' </summary>
     <Fact>
     Public Sub PustaListaSieOtwiera()
         Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
@@ -40,6 +43,12 @@ Public Class PusteListyTests
         lista.Tabelka.Focus()
         Application.DoEvents()
         Assert.True(sprzedaz.Visible)
+        Dim klawisz As MethodInfo = GetType(Control).GetMethod("ProcessDialogKey", BindingFlags.Instance Or BindingFlags.NonPublic)
+        For Each k As Keys In {Keys.Right, Keys.Left, Keys.Up, Keys.Down, Keys.Home, Keys.End, Keys.PageUp, Keys.PageDown, Keys.Enter, Keys.Escape, Keys.Tab, Keys.Shift Or Keys.Tab}
+            sprzedaz.Tabelka.Focus()
+            klawisz.Invoke(sprzedaz.Tabelka, {k})
+            Assert.Equal((k And Keys.KeyCode) <> Keys.Tab, sprzedaz.Tabelka.Focused)
+        Next
         sprzedaz.Close()
         lista.Close()
     End Sub
@@ -113,7 +122,7 @@ Public Class PusteListyTests
         lista.Close()
     End Sub
 
-    ''' <summary>The first item added to a new invoice shows in its grid at once.</summary>
+    ''' <summary>The first item added to a new invoice shows in its grid at once, and so does its change (Zmień).</summary>
     <Fact>
     Public Sub DodanyWierszWidacOdRazu()
         Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
@@ -140,8 +149,31 @@ Public Class PusteListyTests
                                                       l.btUzyj.PerformClick()
                                                   End Sub)
         Zdarzenie(dokument, "btDodaj_Click")
-        Assert.Equal(1, Pole(Of DataGrid)(dokument, "_grid").VisibleRowCount)
+        Dim siatka As DataGrid = Pole(Of DataGrid)(dokument, "_grid")
+        Assert.Equal(1, siatka.VisibleRowCount)
+        Dim przed As Byte() = Obraz(siatka, siatka.GetCellBounds(0, 5))
+        Okna.Obsluz(Of Fakturka.frmDodajTowar)(Sub(t)
+                                                    Pole(Of Control)(t, "_txtIlosc").Text = "2"
+                                                    Zdarzenie(t, "txtIlosc_Leave")
+                                                    Zdarzenie(t, "btDodaj_Click")
+                                                End Sub)
+        Zdarzenie(dokument, "btZmien_Click")
+        Assert.Equal(2, CInt(siatka(0, 5)))
+        Assert.NotEqual(przed, Obraz(siatka, siatka.GetCellBounds(0, 5)))
         dokument.Close()
     End Sub
+
+    ''' <summary>A part of the grid as the screen shows it.</summary>
+    Private Shared Function Obraz(ByVal siatka As Control, ByVal obszar As Drawing.Rectangle) As Byte()
+        For i As Integer = 1 To 5
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Next
+        Using b As New Drawing.Bitmap(obszar.Width, obszar.Height), m As New IO.MemoryStream()
+            Drawing.Graphics.FromImage(b).CopyFromScreen(siatka.PointToScreen(obszar.Location), Drawing.Point.Empty, obszar.Size)
+            b.Save(m, Drawing.Imaging.ImageFormat.Bmp)
+            Return m.ToArray()
+        End Using
+    End Function
 
 End Class

@@ -68,7 +68,8 @@ Public Class RaportyTests
     ''' <summary>
     ''' An invoice's values wider than their columns (its number, the amount in words) and the
     ''' buyer's address of several lines come out whole, line by line, in the preview's PDF export
-    ''' as pdftotext reads it.
+    ''' as pdftotext reads it; its VAT summary, summed from items at 23 and 8 per cent, prints each
+    ''' amount with two decimals.
     ''' </summary>
     <Fact>
     Public Sub FakturaWEksporciePdfMaWartosciWCalosciIWierszeAdresu()
@@ -81,13 +82,22 @@ Public Class RaportyTests
         dok.Ulica = "ul. Długa 7" : dok.KodPoczt = "60-100" : dok.Miasto = "Poznań" : dok.Nip = "7770001122"
         dok.Wyst = New Date(2031, 3, 5) : dok.Brutto = 4567.89D
         dok.Nowy()
-        Dim w As New Fakturka.wydrukDokument(baza, CLng(baza.Wartosc("max(id)", "dok", "")), glo, False)
+        Dim id As Long = CLng(baza.Wartosc("max(id)", "dok", ""))
+        For Each p As Decimal() In {New Decimal() {1, 1234.56D, 1518.5088D, 23}, New Decimal() {2, 157.8D, 170.424D, 8}}
+            Dim poz As New Fakturka.cPozycja(baza)
+            poz.NrDok = CStr(id) : poz.Nazwa = "Usluga " & p(3) : poz.Jm = "szt" : poz.Ilosc = p(0)
+            poz.Netto = p(1) : poz.Brutto = p(2) : poz.Vatw = p(3) : poz.NazwaVat = p(3) & "%"
+            poz.Nowy(0, 0, 0)
+        Next
+        Dim w As New Fakturka.wydrukDokument(baza, id, glo, False)
         Dim zegar As Timer = Okna.Odpowiadaj(DialogResult.OK)
         Assert.True(w.Podglad())
         zegar.Stop()
         Dim plik As String = Path.Combine(Path.GetTempPath(), "RaportyTests.pdf")
         w.PreviewControl1.Report.Export(New FastReport.Export.Pdf.PDFExport(), plik)
         Dim tekst As String = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("pdftotext", "-layout " & plik & " -") With {.UseShellExecute = False, .RedirectStandardOutput = True}).StandardOutput.ReadToEnd()
+        Assert.Matches("23%\s+1.234,56\s+283,95\s+1.518,51\s", tekst)
+        Assert.Matches("8%\s+157,80\s+12,62\s+170,42\s", tekst)
         For Each wartosc As String In {"Faktura Nr FV 903/RAP", "Słownie: cztery tysiące pięćset sześćdziesiąt siedem złotych osiemdziesiąt dziewięć groszy",
                                        "ul. Długa 7" & vbLf, "60-100 Poznań" & vbLf, "NIP: 7770001122" & vbLf}
             Assert.Contains(wartosc, tekst)
