@@ -127,6 +127,13 @@ Namespace FastReport
             End Set
         End Property
 
+        ''' <summary>A value as printed: an amount with two decimals, as the program's own read; a
+        ''' quantity, a distance, a rate per km and any other value as it is.</summary>
+        Private Shared Function ValueText(ByVal name As String, ByVal value As Object) As String
+            If TypeOf value Is Decimal AndAlso Not {"ilosc", "ilosc2", "stan", "odleglosc", "stawka"}.Contains(name) Then Return Format(value, "##,##0.00")
+            Return Convert.ToString(value)
+        End Function
+
         ''' <summary>Lays out the parameters (name: value) and then each registered table, its
         ''' column names and its rows, in pages of the first template page's size. A table's
         ''' columns are as wide as their content.</summary>
@@ -135,7 +142,7 @@ Namespace FastReport
             Dim lines As New List(Of FastReport.Preview.PreparedLine)
             Dim usable As Single = page.PaperWidth - page.LeftMargin - page.RightMargin
             For Each p As KeyValuePair(Of String, Object) In _parameters
-                Dim text As String = If(p.Value Is Nothing, "", p.Value.ToString())
+                Dim text As String = ValueText(p.Key, p.Value)
                 Dim parts() As String = text.Replace(vbCr, "").Split(ChrW(10))
                 AddRow(lines, page, False, {p.Key & ": " & String.Join(vbLf & "    ", parts)}, {usable})
             Next
@@ -151,8 +158,7 @@ Namespace FastReport
                     If r.RowState = System.Data.DataRowState.Deleted Then Continue For
                     Dim cells(names.Length - 1) As String
                     For c As Integer = 0 To cells.Length - 1
-                        ' An amount reads as the program's own do, with two decimals.
-                        cells(c) = If(TypeOf r(c) Is Decimal OrElse TypeOf r(c) Is Double, Format(r(c), "##,##0.00"), Convert.ToString(r(c)))
+                        cells(c) = ValueText(names(c), r(c))
                     Next
                     rows.Add(cells)
                 Next

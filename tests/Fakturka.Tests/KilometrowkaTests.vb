@@ -170,6 +170,10 @@ Public Class KilometrowkaTests
         Assert.Equal(2, t.Rows.Count)
         Assert.Equal(240D, Suma(t, "odleglosc"))
         Assert.Equal(2 * Math.Round(120 * 0.8358D, 2), Suma(t, "wartosc"))
+        ' As printed: the value with two decimals, the rate per km and the distance as they are.
+        Dim plik As String = IO.Path.Combine(IO.Path.GetTempPath(), "KilometrowkaTests.html")
+        wk.PreviewControl1.Report.Export(New FastReport.Export.Html.HTMLExport(), plik)
+        Assert.Contains("<td>0,8358</td><td>100,30</td><td>120</td>", IO.File.ReadAllText(plik))
 
         ' The cost report, opened by the costs list's print button, for the car.
         paliwo.btDrukuj.PerformClick()
