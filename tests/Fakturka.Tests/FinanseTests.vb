@@ -111,13 +111,6 @@ Public Class FinanseTests
         f.Controls.Find(nazwa, True)(0).Text = tekst
     End Sub
 
-    Private Shared Sub WybierzWiersz(ByVal g As DataGrid, ByVal id As Long)
-        Dim t As DataTable = DirectCast(g.DataSource, DataSet).Tables(g.DataMember)
-        For i As Integer = 0 To t.Rows.Count - 1
-            If CLng(g.Item(i, 0)) = id Then g.CurrentRowIndex = i
-        Next
-    End Sub
-
     Private Shared Sub Kliknij(ByVal f As Form, ByVal nazwa As String)
         DirectCast(f.Controls.Find(nazwa, True)(0), Button).PerformClick()
     End Sub
@@ -149,10 +142,7 @@ Public Class FinanseTests
     Private Shared Sub WybierzKontrahenta(ByVal idK As Long)
         Okna.Obsluz(Of Fakturka.frmListKontrahentow)(
             Sub(f)
-                Dim dt As DataTable = DirectCast(f.Tabelka.DataSource, DataSet).Tables(f.Tabelka.DataMember)
-                For i As Integer = 0 To dt.Rows.Count - 1
-                    If CLng(f.Tabelka.Item(i, 0)) = idK Then f.Tabelka.CurrentRowIndex = i
-                Next
+                Wybierz(f.Tabelka, idK)
                 f.btUzyj.PerformClick()
             End Sub)
     End Sub
@@ -242,7 +232,7 @@ Public Class FinanseTests
         Assert.Equal("0", Wartosc(b, "select zaplacony from dok where id=" & fv, "zaplacony").ToString())
 
         ' Later it is opened from the list and linked to the invoice.
-        WybierzWiersz(lista.Tabelka, idF)
+        Wybierz(lista.Tabelka, idF)
         Kliknij(lista, "btEdycja")
         Dim edycja = Wspolne.Glowne().mdokumentFinansowy
         Czekaj(Function() edycja.Visible)
@@ -289,7 +279,7 @@ Public Class FinanseTests
 
         ' Every print of the list, then the delete, on the new receipt.
         Dim idKp As Long = CLng(Wartosc(b, "select max(id) as m from dok where idkontr=" & idK, "m"))
-        WybierzWiersz(lista.Tabelka, idKp)
+        Wybierz(lista.Tabelka, idKp)
         Komunikaty.Clear()
         For Each m As MenuItem In {lista.MenuItem1, lista.MenuItem7, lista.MenuItem2, lista.MenuItem3, lista.MenuItem4}
             m.PerformClick()
@@ -297,7 +287,7 @@ Public Class FinanseTests
         Next
         Assert.NotEmpty(Application.OpenForms.OfType(Of Fakturka.wydrukKP)())
         Assert.DoesNotContain(Komunikaty, Function(k) k.Contains("Exception") OrElse k.Contains("Nie można"))
-        WybierzWiersz(lista.Tabelka, idKp)
+        Wybierz(lista.Tabelka, idKp)
         Kliknij(lista, "btUsun")
         Assert.Equal("", CStr(Wartosc(b, "select id from dok where id=" & idKp, "id")))
         lista.Close()
@@ -326,7 +316,7 @@ Public Class FinanseTests
         Dim idN As Long = CLng(Wartosc(b, "select id from nota where nabywca='" & nabywca & "'", "id"))
 
         ' Edited from the list with the date left empty: leaving the field puts today back.
-        WybierzWiersz(lista.Tabelka, idN)
+        Wybierz(lista.Tabelka, idN)
         Okna.Obsluz(Of Fakturka.frmNota)(Sub(f)
                                              Ustaw(f, "txtData", "")
                                              f.GetType().GetMethod("txtData_Leave", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {f, EventArgs.Empty})
@@ -357,7 +347,7 @@ Public Class FinanseTests
         Kliknij(kp, "btZapisz")
         Czekaj(Function() kp.IsDisposed)
         Dim idF As Long = CLng(Wartosc(b, "select max(id) as m from finanse where idkontr=" & idK, "m"))
-        WybierzWiersz(lista.Tabelka, idF)
+        Wybierz(lista.Tabelka, idF)
         Komunikaty.Clear()
         Dim przed As Integer = Application.OpenForms.Count
         For Each m As MenuItem In {lista.MenuItem1, lista.MenuItem7, lista.MenuItem2, lista.MenuItem3, lista.MenuItem4, lista.MenuItem6, lista.MenuItem8, lista.MenuItem9, lista.mnuRaportKasowy}
@@ -375,7 +365,7 @@ Public Class FinanseTests
         Assert.Equal(3, Application.OpenForms.OfType(Of Fakturka.wydrukWPlatnosci)().Count())
 
         ' Deleting the receipt takes it out of the list and of the cash report.
-        WybierzWiersz(lista.Tabelka, idF)
+        Wybierz(lista.Tabelka, idF)
         Kliknij(lista, "btUsun")
         Assert.Equal("", CStr(Wartosc(b, "select id from finanse where id=" & idF, "id")))
         lista.Close()

@@ -221,11 +221,6 @@ Public Class KilometrowkaTests
         Dim h As New Fakturka.cHandlowiec(baza)
         h.CzyJest(skrot)
         Assert.True(h.Id > 0)
-        ' Mono's grid shows a row added to an open list only once the list is opened anew.
-        handlowcy.Odswierz()
-        handlowcy.Close()
-        Menu(glo, "MenuItem17_Click")
-        handlowcy = glo.mListaHandlowcow
 
         ' Two saved documents credited to him, as saving a sale with a salesman does; only the
         ' first is paid.
@@ -245,10 +240,7 @@ Public Class KilometrowkaTests
         Next
 
         ' Both reports open from the list's menu for the chosen salesman.
-        Dim t As DataTable = CType(handlowcy.Tabelka.DataSource, DataSet).Tables("Customers")
-        For i As Integer = 0 To t.Rows.Count - 1
-            If Val(handlowcy.Tabelka(i, 0)) = h.Id Then handlowcy.Tabelka.CurrentRowIndex = i
-        Next
+        Wybierz(handlowcy.Tabelka, h.Id)
         Assert.Equal(h.Id, CLng(Val(handlowcy.Tabelka(handlowcy.Tabelka.CurrentRowIndex, 0))))
 
         ' Sales: every document credited to him, with (net - cost) x rate.
