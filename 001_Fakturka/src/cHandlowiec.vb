@@ -90,7 +90,7 @@ Public Class cHandlowiec
         sqlOne = sqlOne + ",skrot"
         sqlTwo = sqlTwo + ",'" + mSkrot + "'"
         sqlOne = sqlOne + ",procent"
-        sqlTwo = sqlTwo & "," & mProcent & ""
+        sqlTwo = sqlTwo & ",'" & mProcent & "'"
         Me.mBaza.wykonajSQL(sqlOne + sqlTwo + ")")
     End Sub
     Public Sub Popraw(ByVal Id As Long)
@@ -98,7 +98,7 @@ Public Class cHandlowiec
         Dim sql As String
         sql = "update handlowiec set nazwa='" + mNazwa + "' "
         sql = sql + ",skrot='" + mSkrot + "' "
-        sql = sql & ",procent=" & mProcent & " "
+        sql = sql & ",procent='" & mProcent & "' "
         sql = sql & " where id=" & Id
         Me.mBaza.wykonajSQL(sql)
     End Sub

@@ -207,7 +207,7 @@ Public Class KilometrowkaTests
         Dim komunikat As Odpowiedz = Nothing
         Okna.Obsluz(Of Fakturka.frmHandlowiec)(Sub(f)
                                                    f.txtSkrot.Text = skrot
-                                                   f.txtProcent.Text = "5"
+                                                   f.txtProcent.Text = "2,5"
                                                    Opusc(f, "txtProcent_Leave")
                                                    komunikat = New Odpowiedz()
                                                    f.btZapisz.PerformClick()
@@ -221,6 +221,20 @@ Public Class KilometrowkaTests
         Dim h As New Fakturka.cHandlowiec(baza)
         h.CzyJest(skrot)
         Assert.True(h.Id > 0)
+        Assert.Equal(2.5D, h.Procent)
+
+        ' Edytuj shows the stored percent and saves a new one with decimals.
+        Wybierz(handlowcy.Tabelka, h.Id)
+        Dim pokazany As String = Nothing
+        Okna.Obsluz(Of Fakturka.frmHandlowiec)(Sub(f)
+                                                   pokazany = f.txtProcent.Text
+                                                   f.txtProcent.Text = "7,5"
+                                                   f.btZapisz.PerformClick()
+                                               End Sub)
+        handlowcy.btEdycja.PerformClick()
+        Assert.Equal("2,5", pokazany)
+        h.CzyJest(skrot)
+        Assert.Equal(7.5D, h.Procent)
 
         ' Two saved documents credited to him, as saving a sale with a salesman does; only the
         ' first is paid.
@@ -232,7 +246,7 @@ Public Class KilometrowkaTests
             dh.idHand = h.Id
             dh.Wartosc = netto
             dh.Koszt = If(netto = 1000D, 200D, 0D)
-            dh.Procent = h.Procent
+            dh.Procent = 5 ' a document keeps a whole percent (cDokHand.Procent is a Long)
             dh.DataSP = New Date(2026, 11, 10)
             dh.DataZP = If(netto = 1000D, New Date(2026, 11, 20), CDate("00:00:00"))
             dh.DataRoz = CDate("00:00:00")
@@ -240,7 +254,6 @@ Public Class KilometrowkaTests
         Next
 
         ' Both reports open from the list's menu for the chosen salesman.
-        Wybierz(handlowcy.Tabelka, h.Id)
         Assert.Equal(h.Id, CLng(Val(handlowcy.Tabelka(handlowcy.Tabelka.CurrentRowIndex, 0))))
 
         ' Sales: every document credited to him, with (net - cost) x rate.
