@@ -27,7 +27,7 @@ Partial Public Class cDrukuj
             ' Chr(10) & Chr(13) breaks the title, putting the cash-method note on a second centred
             ' line.
             centerText(ee.Graphics, Dok.Nazwa_dok & " Nr " & Dok.Nazwa & Chr(10) & Chr(13) & "metoda kasowa", F, _defaultBrush, rect)
-        ElseIf Typ.Skrot = "WDT" Or Typ.Skrot = "WDT" Then
+        ElseIf Typ.Skrot = "WDT" Or Typ.Skrot = "KWDT" Then
             If Typ.Nazwa = "" Then
                 Select Case Typ.Skrot
                     Case "WDT"
@@ -61,6 +61,7 @@ Partial Public Class cDrukuj
         Else
             centerText(ee.Graphics, Dok.Nazwa_dok & " Nr " & Dok.Nazwa, F, _defaultBrush, rect)
         End If
+        F.Dispose()
     End Sub
     ''' <summary>
     ''' Same title box as Faktura, but placed to the right of a first box of width x2 with a 3-unit
@@ -82,7 +83,7 @@ Partial Public Class cDrukuj
         Dim marza As String
         If mDanePodstawowe.MetodaKasowa And (Typ.Skrot = "FV" Or Typ.Skrot = "KFV") Then
             centerText(ee.Graphics, Dok.Nazwa_dok & " Nr " & Dok.Nazwa & Chr(10) & Chr(13) & "metoda kasowa", F, _defaultBrush, rect)
-        ElseIf Typ.Skrot = "WDT" Or Typ.Skrot = "WDT" Then
+        ElseIf Typ.Skrot = "WDT" Or Typ.Skrot = "KWDT" Then
             If Typ.Nazwa = "" Then
                 Select Case Typ.Skrot
                     Case "WDT"
@@ -113,6 +114,7 @@ Partial Public Class cDrukuj
         Else
             centerText(ee.Graphics, Dok.Nazwa_dok & " Nr " & Dok.Nazwa, F, _defaultBrush, rect)
         End If
+        F.Dispose()
     End Sub
 #End Region
     Private Sub logo(ByVal x2 As Long, ByVal y2 As Long)
@@ -128,13 +130,14 @@ Partial Public Class cDrukuj
         ' Any failure to load or draw the logo is swallowed, so the page still prints with an
         ' empty framed box.
         Try
-            Dim Im As Image = Image.FromFile(Firma.Logo)
+            Using Im As Image = Image.FromFile(Firma.Logo)
             ' Converts the logo's pixel size to points (72 / dpi), scales it by 1.357 and halves
             ' the leftover width to centre it. Example: 200 px at 96 dpi gives 150 pt, times 1.357
             ' is about 203.6, so in a 300-wide box l is about 48.2.
             Dim l As Double = (x2 - Im.Size.Width * 72 / Im.HorizontalResolution * 1.357) / 2
-            Dim t As Double = (y2 - Im.Size.Height * 72 / Im.HorizontalResolution * 1.375) / 2
+            Dim t As Double = (y2 - Im.Size.Height * 72 / Im.VerticalResolution * 1.357) / 2
             drawLogo(ee.Graphics, bodyR.Left + l, currentY + t, Im)
+            End Using
         Catch
         End Try
     End Sub
