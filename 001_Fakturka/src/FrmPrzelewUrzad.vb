@@ -341,6 +341,7 @@ Public Class frmPrzelewUrzad
         _tabelkaX = 5.03
         _tabelkaY = 5.2
 
+        _tabelkaPen.Dispose()
         _tabelkaPen = New Pen(Brushes.Black, 3)
         Prostokat(ee.Graphics, _defaultPen, tx, ty + przes, 136, _tabelkaY, True, _brush)
         ' 26 dividers after the left edge make 27 cells of 5.03 each (135.81, inside the 136-wide
@@ -544,6 +545,7 @@ Public Class frmPrzelewUrzad
         _r = New RectangleF(144.3, (140 + przes) * 3.9, 269.1, 6.24)
         centerText(ee.Graphics, "14.data,pieczęć, podpis zobowiązanego", _smallFont, _defaultBrush, _r)
         '************
+        _tabelkaPen.Dispose()
         _tabelkaPen = New Pen(Brushes.Black, 2)
 
         ' The 2-unit pen frames row 03, the seven continuation cells of row 04 (7 * 5.03 = 35.21)
@@ -555,6 +557,7 @@ Public Class frmPrzelewUrzad
         '**********************************************************************************
         '************** tekst **************
         'tabelka
+        _tabelkaPen.Dispose()
         _tabelkaPen = New Pen(Brushes.Black, 2)
         Linia(_tabelkaPen, 35, 42 + przes, 8, 0)
         Linia(_tabelkaPen, 35, 42 + przes, 0, 8)
@@ -780,6 +783,9 @@ Public Class frmPrzelewUrzad
         LeftText(ee.Graphics, "typ identyfikatora: N-NIP," & vbLf & "R-Regon, P-Pesel," & vbLf & "1-dowód osobisty, 2-paszport", _smallFont, Brushes.Black, _r)
         _r = New RectangleF(604.5, (139 + przes) * 3.9, 89.7, 39)
         LeftText(ee.Graphics, "typ okresu: np. M-miesiąc," & vbLf & "p-półrocze,R-rok," & vbLf & "K-kwartał, D-dekada", _smallFont, Brushes.Black, _r)
+        _bpen.Dispose()
+        _tabelkaPen.Dispose()
+        _tabPen.Dispose()
 
     End Sub
 
@@ -927,11 +933,12 @@ Public Class frmPrzelewUrzad
             ' When WyborDrukarki is set, the printer is chosen first, and the page setup dialog
             ' can then no longer change it.
             If WyborDrukarki Then
-                Dim pd As PrintDialog = New PrintDialog()
+                pd = New PrintDialog()
                 pd.Document = _PDoc
 
                 pd.AllowPrintToFile = False
                 Dim _buttonDruk As DialogResult = pd.ShowDialog()
+                pd.Dispose()
                 If _buttonDruk = Windows.Forms.DialogResult.Cancel Then
                     ' Cancelling either dialog skips printing, but Nowy has already saved the
                     ' record.
@@ -1154,7 +1161,7 @@ _drukWplat:
             ' order of cbSymbol.Items. A code not listed here leaves the current selection
             ' unchanged.
             Select Case mPrzelew.Symbol
-                Case "AKC "
+                Case "AKC ", "AKC"
                     cbSymbol.SelectedIndex = 0 'AKC - podatek akcyzowy
                 Case "AKC2A"
                     cbSymbol.SelectedIndex = 1 'AKC2A - podatek akcyzowy dla wyrobów spirytusowych
@@ -1337,6 +1344,7 @@ _drukWplat:
             txtNrOdbiorca.Text = k.Nr
             k = Nothing
         End If
+        l.Dispose()
         l = Nothing
     End Sub
     Private Sub txtRok_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtRok.KeyPress
