@@ -78,13 +78,14 @@ Public Class Settings
 			' A missing or unreadable file leaves Items empty.
 			oDoc.Load(FileName)
 
-			' Each root child is cast to an element. A non-element child or a repeated name
-			' throws, and the empty Catch keeps only the entries read before it.
-			oNode = CType(oDoc.DocumentElement.FirstChild, System.Xml.XmlElement)
-			Do While Not IsNothing(oNode)
-				m_oItems.Add(oNode.Name, oNode.InnerText)
-				oNode = CType(oNode.NextSibling, System.Xml.XmlElement)
-			Loop
+			' Only element children of the root are read; non-element children are skipped
+			' and a repeated name keeps the last value.
+			For Each oChild As System.Xml.XmlNode In oDoc.DocumentElement.ChildNodes
+				oNode = TryCast(oChild, System.Xml.XmlElement)
+				If Not IsNothing(oNode) Then
+					m_oItems(oNode.Name) = oNode.InnerText
+				End If
+			Next
 		Catch ex As Exception
 		Finally
 			oDoc = Nothing
