@@ -73,6 +73,7 @@ Friend Class WatekZip
     Sub Unzip(ByVal plik As String, ByVal sciezka As String)
         ' DeCompress the File
         Dim s As New ZipInputStream(File.OpenRead(plik))
+        Try
 
         Dim theEntry As ZipEntry
         Dim nazwaPliku As String
@@ -89,9 +90,7 @@ Friend Class WatekZip
             ' Read uncompressed size 
             size = theEntry.Size
             ' Define working data array 
-            ReDim data(size)
-            ' Read from zip into data array size bytes 
-            size = s.Read(data, 0, data.Length)
+            ReDim data(2047)
 
             ' Get File and Directory Names from Archive 
             nazwaPliku = theEntry.Name.ToString()
@@ -100,7 +99,7 @@ Friend Class WatekZip
             un = nazwaPliku.LastIndexOf("/")
 
             Dim un2 As Long
-            un2 = nazwaPliku.LastIndexOf("\\")
+            un2 = nazwaPliku.LastIndexOf("\")
 
             If un <> -1 Or un2 <> -1 Then
                 Dim directory2 As String
@@ -123,15 +122,25 @@ Friend Class WatekZip
                 ' Write the data to the pathname 
                 Dim strmWriter As FileStream = File.Create(SciezkaDocelowa(sciezka, nazwaPliku))
                 Dim binaryWriter As New BinaryWriter(strmWriter)
-                binaryWriter.Write(data, 0, data.Length)
-                ' Close the Writer object and output stream
-                binaryWriter.Close()
-                strmWriter.Close()
+                Try
+                    ' Read from zip into data array and write each chunk 
+                    size = s.Read(data, 0, data.Length)
+                    Do While size > 0
+                        binaryWriter.Write(data, 0, CInt(size))
+                        size = s.Read(data, 0, data.Length)
+                    Loop
+                Finally
+                    ' Close the Writer object and output stream
+                    binaryWriter.Close()
+                    strmWriter.Close()
+                End Try
             End If
 
             theEntry = s.GetNextEntry()
         Loop
-        s.Close()
+        Finally
+            s.Close()
+        End Try
 
     End Sub
 
