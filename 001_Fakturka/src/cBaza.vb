@@ -12,7 +12,7 @@ Public Class cBaza
     ''' <summary>
     ''' Appends to bledy.log in the startup folder using file number 1, which is closed again before
     ''' returning. If opening in Append mode throws, the write is retried once in Binary mode, and
-    ''' an exception there reaches the caller.
+    ''' a failure there is dropped.
     ''' </summary>
     Public Sub Blad(ByVal b As String)
         Try
@@ -22,9 +22,15 @@ Public Class cBaza
             WriteLine(1, vbCr & Now & ":" & b)
             FileClose(1)
         Catch
-            FileOpen(1, Application.StartupPath & "/bledy.log", OpenMode.Binary)
-            WriteLine(1, vbCr & Now & ":" & b)
-            FileClose(1)
+            Try
+                FileOpen(1, Application.StartupPath & "/bledy.log", OpenMode.Binary)
+                Try
+                    WriteLine(1, vbCr & Now & ":" & b)
+                Finally
+                    FileClose(1)
+                End Try
+            Catch
+            End Try
         End Try
     End Sub
 
@@ -297,13 +303,13 @@ Public Class cBaza
         Try
             'Create an instance of the Jet Replication Object.
             Dim JRO As JRO.JetEngine = New JRO.JetEngine()
-            ' Replace is case sensitive, so c:\dane\f.mdb becomes c:\dane\f_new.mdb. A leftover
+            ' Replace ignores case here, so c:\dane\f.mdb becomes c:\dane\f_new.mdb. A leftover
             ' target is removed because CompactDatabase needs a destination that does not exist.
-            If Dir(Replace(m_nazwaBazy, ".mdb", "_new.mdb")) <> "" Then
-                Kill(Replace(m_nazwaBazy, ".mdb", "_new.mdb"))
+            If Dir(Replace(m_nazwaBazy, ".mdb", "_new.mdb", , , CompareMethod.Text)) <> "" Then
+                Kill(Replace(m_nazwaBazy, ".mdb", "_new.mdb", , , CompareMethod.Text))
             End If
             ' Engine Type=5 writes the Jet 4.0 format.
-            JRO.CompactDatabase("Provider=microsoft.jet.oledb.4.0;Data Source=" & m_nazwaBazy, "Provider=microsoft.jet.oledb.4.0;Data Source=" & Replace(m_nazwaBazy, ".mdb", "_new.mdb") & ";Jet OLEDB:Engine Type=5")
+            JRO.CompactDatabase("Provider=microsoft.jet.oledb.4.0;Data Source=" & m_nazwaBazy, "Provider=microsoft.jet.oledb.4.0;Data Source=" & Replace(m_nazwaBazy, ".mdb", "_new.mdb", , , CompareMethod.Text) & ";Jet OLEDB:Engine Type=5")
 
             If Not IO.Directory.Exists(Application.StartupPath & "/archiwum") Then
                 IO.Directory.CreateDirectory(Application.StartupPath & "/archiwum")
@@ -311,12 +317,12 @@ Public Class cBaza
             ' The archive holds the file before compaction, named fakturka yyyyMMdd HHmmss.mdb, so
             ' two runs in the same second overwrite one archive.
             IO.File.Copy(m_nazwaBazy, Application.StartupPath & "/archiwum/fakturka " & Format(Now, "yyyyMMdd HHmmss") & ".mdb", overwrite:=True)
-            If Dir(Replace(m_nazwaBazy, ".mdb", "_new.mdb")) <> "" Then
+            If Dir(Replace(m_nazwaBazy, ".mdb", "_new.mdb", , , CompareMethod.Text)) <> "" Then
                 ' The original is replaced only when compaction produced a file.
-                My.Computer.FileSystem.CopyFile(Replace(m_nazwaBazy, ".mdb", "_new.mdb"), m_nazwaBazy, True)
+                My.Computer.FileSystem.CopyFile(Replace(m_nazwaBazy, ".mdb", "_new.mdb", , , CompareMethod.Text), m_nazwaBazy, True)
             End If
-            If Dir(Replace(m_nazwaBazy, ".mdb", "_new.mdb")) <> "" Then
-                Kill(Replace(m_nazwaBazy, ".mdb", "_new.mdb"))
+            If Dir(Replace(m_nazwaBazy, ".mdb", "_new.mdb", , , CompareMethod.Text)) <> "" Then
+                Kill(Replace(m_nazwaBazy, ".mdb", "_new.mdb", , , CompareMethod.Text))
             End If
             otworzBaze()
         Catch ex As Exception
