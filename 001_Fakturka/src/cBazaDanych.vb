@@ -121,9 +121,9 @@ Public Class cBazaDanych
             dt = New System.Data.DataTable
             da.Fill(dt, rs)
             kolumna = dt.Columns.IndexOf(nazwaKolumny)
-            ' IndexOf gives -1 when the column is absent and 0 for the first column. Only a
-            ' positive index takes the ALTER path, and everything else tries ADD.
-            If kolumna > 0 Then
+            ' IndexOf gives -1 when the column is absent and 0 for the first column. Any
+            ' non-negative index takes the ALTER path, and -1 tries ADD.
+            If kolumna >= 0 Then
                 rs.Close()
                 dt.Clear()
                 da = Nothing
@@ -150,7 +150,7 @@ Public Class cBazaDanych
                         Case TypZnaku.taknie
                             sql = sql & " bit ;"
                         Case TypZnaku.zmiennoporzcinkowa
-                            sql = sql & " Decimal ;"
+                            sql = sql & " Double ;"
                         Case TypZnaku.automatyczny
                             sql = sql & " autonumber   ;"
                     End Select
@@ -185,7 +185,7 @@ Public Class cBazaDanych
                 Case TypZnaku.taknie
                     sql = sql & " bit ;"
                 Case TypZnaku.zmiennoporzcinkowa
-                    ' A new floating column is Double, but the ALTER path sets Decimal.
+                    ' A new floating column is Double, and the ALTER path sets Double too.
                     sql = sql & " Double ;"
                 Case TypZnaku.automatyczny
                     sql = sql & " autonumber  ;"
