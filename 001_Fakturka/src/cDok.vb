@@ -998,6 +998,7 @@ Public Class cDok
             pom = pom & ",vat='" & mVat & "' "
             pom = pom & ",brutto='" & mBrutto & "' "
             pom = pom & ",netto_zakup='" & mNetto_zakup & "' "
+            pom = pom & ",vat_zakup='" & mVat_zakup & "' "
             pom = pom & ",brutto_zakup='" & mBrutto_zakup & "' "
             pom = pom & ",marza='" & mMarza & "' "
             If mKurs > 0 Then
