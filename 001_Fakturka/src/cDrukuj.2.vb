@@ -92,7 +92,7 @@ Partial Public Class cDrukuj
             ' Once the printer has been chosen here, the page setup dialog must not offer to
             ' change it again.
             If WyborDrukarki = True Then
-                Dim pd As New PrintDialog
+                pd = New PrintDialog
                 pd.Document = _PDoc
                 pd.AllowPrintToFile = False
                 Dim res As DialogResult
@@ -211,7 +211,7 @@ Partial Public Class cDrukuj
             _PDoc.DefaultPageSettings.Margins = margines
 
             If WyborDrukarki = True Then
-                Dim pd As New PrintDialog
+                pd = New PrintDialog
                 pd.Document = _PDoc
                 pd.AllowPrintToFile = False
                 Dim res As DialogResult
@@ -323,7 +323,7 @@ Partial Public Class cDrukuj
             _PDoc.DefaultPageSettings.Margins = margines
 
             If WyborDrukarki = True Then
-                Dim pd As New PrintDialog
+                pd = New PrintDialog
                 pd.Document = _PDoc
                 pd.AllowPrintToFile = False
                 Dim res As DialogResult
