@@ -372,9 +372,9 @@ Partial Public Class cDrukuj
             If Dluzsza > 0 Then
                 ' Only the lines beyond the first are added. For example, a name 220 wide in a 100
                 ' wide column: CLng(2.2 + 0.51) = 3, so 2 extra lines.
-                currentLine = currentLine + (CLng((Dluzsza / SzerokoscNazwy) + 0.51) - 1)
+                currentLine = currentLine + (Math.Max(CLng((Dluzsza / SzerokoscNazwy) + 0.51), CLng(DodatkowaPrzestrzen / bodyFontHeight)) - 1)
             Else
-                currentLine = currentLine + 1
+                currentLine = currentLine + Math.Max(1, CLng(DodatkowaPrzestrzen / bodyFontHeight) - 1)
             End If
 
         End If
