@@ -72,9 +72,11 @@ Partial Public Class cDrukuj
                 wysokoscKom = bodyFontHeight * 2
             End If
         End If
-        ' The row height is the measured height rounded up to whole body lines, e.g. 30 with a
-        ' font height of 12 gives 3 lines, so 36.
-        wysokoscKom = Math.Ceiling(wysoszerNazwaTowar / bodyFontHeight) * bodyFontHeight
+        ' The row height is the larger of the estimate above and the measured height rounded up
+        ' to whole body lines, e.g. 30 with a font height of 12 gives 3 lines, so 36.
+        If Math.Ceiling(wysoszerNazwaTowar / bodyFontHeight) * bodyFontHeight > wysokoscKom Then
+            wysokoscKom = Math.Ceiling(wysoszerNazwaTowar / bodyFontHeight) * bodyFontHeight
+        End If
         currentY = getCurrentY(currentLine, topMargin, bodyFontHeight)
         sY = szLp
         Ramka(CStr(j), _tabelkaFont, bodyR.Left + sX, currentY, sY, wysokoscKom, -1, False)
@@ -293,13 +295,13 @@ Partial Public Class cDrukuj
                 End If
             End If
         End If
-        ' Only the wrapped lines beyond the first are added, using the same estimate as the row
-        ' height above, e.g. 3 lines adds 2.
+        ' Only the wrapped lines beyond the first are added, taken from the row height above,
+        ' e.g. 3 lines adds 2.
         If cWysokoscKomorki = True Then '21/07/2017
             If il_waRabat > 0 Then '21/07/2017
-                currentLine = currentLine + (CLng((il_waRabat / szerLacznaKolumn) + 0.51) - 1) '21/07/2017
+                currentLine = currentLine + (CLng(wysokoscKom / bodyFontHeight) - 1) '21/07/2017
             Else
-                currentLine = currentLine + 1
+                currentLine = currentLine + (CLng(wysokoscKom / bodyFontHeight) - 1)
             End If
         End If
     End Sub
