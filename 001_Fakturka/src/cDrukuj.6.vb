@@ -34,6 +34,7 @@ Partial Public Class cDrukuj
         Catch
             bFont = New Font("New Currier", 18, FontStyle.Bold)
         End Try
+        bFont.Dispose()
 
         newlinerect = New RectangleF(bodyR.Left + Convert.ToSingle(tmp) + 1, Convert.ToSingle(currentY), Convert.ToSingle(width - 2), Convert.ToSingle(bodyLineHeight))
 
@@ -202,6 +203,7 @@ Partial Public Class cDrukuj
         ' id.
         Dim TypFPV As Long = mTypDokFPV.Id
 
+        r.Dispose()
         Try
             r = New Font("Arial", 10, FontStyle.Bold)
         Catch
@@ -265,6 +267,7 @@ Partial Public Class cDrukuj
         currentLine += intNumerLini
         currentY = Me.getCurrentY(currentLine, Me.topMargin, Me.bodyFontHeight)
 
+        r.Dispose()
         Try
             r = New Font("Arial", 10)
         Catch
@@ -284,18 +287,18 @@ Partial Public Class cDrukuj
                 End If
             Else
                 If Dok.Typ = Typ4 Or Dok.Typ = Typ5 Then
-                    ee.Graphics.DrawString("Zwrócono: " & Format(Dok.Zaplacono / Kurs, "##,##0.00 " & Dok.Waluta) & " (" & Format(Dok.Zaplacono, "##,##0.00 zł") & ")", r, _defaultBrush, bodyR.Left, Convert.ToSingle(currentY))
+                    ee.Graphics.DrawString("Zwrócono: " & Format(-Dok.Zaplacono / Kurs, "##,##0.00 " & Dok.Waluta) & " (" & Format(-Dok.Zaplacono, "##,##0.00 zł") & ")", r, _defaultBrush, bodyR.Left, Convert.ToSingle(currentY))
                 ElseIf Dok.Typ = Me.TypFVW Or Dok.Typ = Me.TypKFVW Then
-                    ee.Graphics.DrawString("Zwrócono: " & Format(Dok.Zaplacono / Kurs, "##,##0.00 " & Dok.Waluta) & "", r, _defaultBrush, bodyR.Left, Convert.ToSingle(currentY))
+                    ee.Graphics.DrawString("Zwrócono: " & Format(-Dok.Zaplacono / Kurs, "##,##0.00 " & Dok.Waluta) & "", r, _defaultBrush, bodyR.Left, Convert.ToSingle(currentY))
                 Else
-                    ee.Graphics.DrawString("Zwrócono: " & Format(Dok.Zaplacono / Kurs, "##,##0.00 zł"), r, _defaultBrush, bodyR.Left, Convert.ToSingle(currentY))
+                    ee.Graphics.DrawString("Zwrócono: " & Format(-Dok.Zaplacono / Kurs, "##,##0.00 zł"), r, _defaultBrush, bodyR.Left, Convert.ToSingle(currentY))
                 End If
             End If
             currentLine += 1
             currentY = Me.getCurrentY(currentLine, Me.topMargin, Me.bodyFontHeight)
-            ' The sign of the paid amount decides the wording. The outstanding amount is gross
-            ' minus paid, negated in the refund case.
-            If Dok.Zaplacono >= 0 Then
+            ' The sign of the outstanding amount, gross minus paid, decides the wording; it is
+            ' negated in the refund case.
+            If Dok.Brutto - Dok.Zaplacono >= 0 Then
                 If Dok.Typ = Typ4 Or Dok.Typ = Typ5 Then
                     ee.Graphics.DrawString("Pozostało do zapłaty: " & Format(Dok.Brutto / Kurs - Dok.Zaplacono / Kurs, "##,##0.00 " & Dok.Waluta) & " (" & Format(Dok.Brutto - Dok.Zaplacono, "##,##0.00 zł") & ")", r, _defaultBrush, bodyR.Left, Convert.ToSingle(currentY))
                 ElseIf Dok.Typ = Me.TypFVW Or Dok.Typ = Me.TypKFVW Then
@@ -319,6 +322,7 @@ Partial Public Class cDrukuj
 
         ' Leaves two empty lines after the totals section.
         currentLine += 2
+        r.Dispose()
 
     End Sub
 
