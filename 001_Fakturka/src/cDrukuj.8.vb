@@ -148,7 +148,7 @@ Partial Public Class cDrukuj
 
 
             ' The recipient name box is sized the same way as the buyer name box.
-            Dim licznikWierszyBoxOdbiorca As Object = Val(sizeLoc.Width / x2 + 0.6)
+            Dim licznikWierszyBoxOdbiorca As Long = Val(sizeLoc.Width / x2 + 0.6)
             Dim rec2 As New RectangleF(bodyR.Left + x2 + 3 + 10, currentY, x2, bodyFontHeight * licznikWierszyBoxOdbiorca)
 
             LeftText(ee.Graphics, "Odbiorca: " & Dok.Odbiorca, VFont, _defaultBrush, rec2)
@@ -160,6 +160,7 @@ Partial Public Class cDrukuj
             LicznikLiniInfo = LicznikLiniInfo + 1
             currentY = getCurrentY(currentLine + licznikWierszyBoxNabywca + licznikWierszyBoxOdbiorca + LicznikLiniInfo, topMargin, bodyFontHeight)
             ee.Graphics.DrawString(Dok.KodPocztowyOd & " " & Dok.MiejscowoscOd, _bodySmallFont, _defaultBrush, bodyR.Left + x2 + 3 + 10, currentY)
+            LicznikLiniInfo = LicznikLiniInfo + licznikWierszyBoxOdbiorca + 1
 
         Else
 
@@ -256,9 +257,10 @@ Partial Public Class cDrukuj
 
         End If
 
-        ' The result is the buyer name rows plus the info lines. The "+ 1" start of
+        ' The result is the buyer name rows plus the info lines, which include any recipient rows. The "+ 1" start of
         ' LicznikLiniInfo covers the line the block begins below.
         Nabywca = licznikWierszyBoxNabywca + LicznikLiniInfo
+        VFont.Dispose()
 
     End Function
 
@@ -408,6 +410,7 @@ Partial Public Class cDrukuj
         ee.Graphics.DrawString(telefon, _bodySmallFont, _defaultBrush, bodyR.Left + 10, currentY)
         ' The extra 1 leaves a spacing line under the block.
         Sprzedawca = licznikWierszyBoxSprzedawca + 1
+        VFont.Dispose()
 
 
     End Function
