@@ -223,7 +223,7 @@ Partial Public Class cDrukuj
         ' With Mc set, the date after the number is also printed as month and year, so the month
         ' can appear twice on this line.
         If Dokk.Mc = False Then
-            ee.Graphics.DrawString("Numer i data dokumentu korygowanego:  " & Dokk.Nazwa & ", " & Dokk.Sprz & Temp, _bodyFont, _defaultBrush, bodyR.Left + 10, Convert.ToSingle(currentY))
+            ee.Graphics.DrawString("Numer i data dokumentu korygowanego:  " & Dokk.Nazwa & ", " & CStr(Dokk.Wyst) & Temp, _bodyFont, _defaultBrush, bodyR.Left + 10, Convert.ToSingle(currentY))
         Else
             ee.Graphics.DrawString("Numer i data dokumentu korygowanego:  " & Dokk.Nazwa & ", " & Format(Dokk.Sprz, "MMMM yyyy") & Temp, _bodyFont, _defaultBrush, bodyR.Left + 10, Convert.ToSingle(currentY))
         End If
