@@ -315,8 +315,14 @@ Partial Public Class cDrukuj
                 d.Skrot = "KRA"
                 d.CzyJest()
                 Dim tkra As Long = d.Id
-                ' This batch check covers fewer correction codes than the Long constructor does.
-                If (Dok.Typ = tkfv Or Dok.Typ = tkfvmp Or Dok.Typ = kfvwdt Or Dok.Typ = tkfvw Or Dok.Typ = tkru Or Dok.Typ = tkra) Then
+                d.Skrot = "KFM"
+                d.CzyJest()
+                Dim tkfm As Long = d.Id
+                d.Skrot = "KPA"
+                d.CzyJest()
+                Dim tkpa As Long = d.Id
+                ' This batch check covers the same correction codes as the Long constructor does.
+                If (Dok.Typ = tkfv Or Dok.Typ = tkfvmp Or Dok.Typ = kfvwdt Or Dok.Typ = tkfvw Or Dok.Typ = tkru Or Dok.Typ = tkra Or Dok.Typ = tkfm Or Dok.Typ = tkpa) Then
                     Dokk = New cDok(mBaza)
                     Pozk = New cPozycja(mBaza)
                     Dokk.CzyJest(Dok.Skorygowany)
