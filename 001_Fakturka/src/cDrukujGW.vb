@@ -482,7 +482,7 @@ Partial Public Class cDrukujGW
             wysokosOpisu = bodyFontHeight
             Try
                 pp = ee.Graphics.MeasureString(daneOpisu(i), fn).Width
-                If pp > pageWidth Then
+                If pp > pageWidth - 20 Then
                     pp = ee.Graphics.MeasureString(daneOpisu(i), fn).Width
                     czyOjinak = True
                 Else
@@ -492,8 +492,8 @@ Partial Public Class cDrukujGW
             End Try
             If czyOjinak Then
                 If pp > 0 Then
-                    ' Example: text 1.7 times pageWidth gives CLng(2.21) = 2 lines.
-                    wysokosOpisu = bodyFontHeight * CLng(pp / pageWidth + 0.51)
+                    ' Example: text 1.7 times the box width gives CLng(2.21) = 2 lines.
+                    wysokosOpisu = bodyFontHeight * CLng(pp / (pageWidth - 20) + 0.51)
                 Else
                     wysokosOpisu = bodyFontHeight * 2
                 End If
@@ -502,6 +502,7 @@ Partial Public Class cDrukujGW
 
             Ramka2(daneOpisu(i), fn, bodyR.Left + 10, currentY, pageWidth - 20, wysokosOpisu, -1)
             currentLine = currentLine + CLng(wysokosOpisu / bodyFontHeight)
+            fn.Dispose()
         End If
     End Sub
 
@@ -768,12 +769,13 @@ Partial Public Class cDrukujGW
         currentY = getCurrentY(currentLine, topMargin, bodyFontHeight)
         drawRect(ee.Graphics, _defaultPen, bodyR.Left, currentY + 6, x2, y2 - 3)
         Try
-            Dim img As Image = Image.FromFile(Firma.Logo)
+            Using img As Image = Image.FromFile(Firma.Logo)
             ' The image size is converted to points (72 per inch divided by the image's
             ' resolution) before scaling, and half of the space left over sets the offset.
             Dim l As Double = (x2 - img.Size.Width * 72 / img.HorizontalResolution * 1.357) / 2
             Dim t As Double = (y2 - img.Size.Height * 72 / img.HorizontalResolution * 1.375) / 2
             drawLogo(ee.Graphics, bodyR.Left + l, currentY + t, img)
+            End Using
         Catch
         End Try
 
