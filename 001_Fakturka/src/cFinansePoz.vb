@@ -385,6 +385,9 @@ Public Class cFinansePoz
     Public Sub Popraw(ByVal Id As Long)
         If mNazwa = "" Then Exit Sub
         Dim sSQL As String
+        Dim RsStara As New cRekord(mBaza)
+        RsStara.otworzRs("select poz_rozliczono from finanse_poz where id=" & Id)
+        Dim staraRozliczono As Decimal = CDec(Format(RsStara.WartoscS("poz_rozliczono"), "0.00"))
         sSQL = "update finanse_poz set nazwa='" & mNazwa & "' "
         sSQL = sSQL & ",poz_f_id='" & mPoz_f_id & "'"
         sSQL = sSQL & ",dok_id='" & mDok_id & "'"
@@ -405,7 +408,7 @@ Public Class cFinansePoz
         If mDok_id > 0 Then
             sSQL = "select zaplacono from dok where id=" & mDok_id & ""
             RsPoz.otworzRs(sSQL)
-            sSQL = "update dok set zaplacono= '" & CDec(Format(RsPoz.WartoscS("zaplacono"), "0.00")) + (mRozliczono) & "'"
+            sSQL = "update dok set zaplacono= '" & CDec(Format(RsPoz.WartoscS("zaplacono"), "0.00")) - staraRozliczono + (mRozliczono) & "'"
             sSQL = sSQL & " where id = " & mDok_id
             mBaza.wykonajSQL(sSQL)
             sSQL = "select brutto-zaplacono as rozliczono from dok where id=" & mDok_id & ""
@@ -431,9 +434,13 @@ Public Class cFinansePoz
         End If
         ''aktualizacja koszt:zaplacono
         If mKoszt_id > 0 Then
-            sSQL = "select zaplacono from dok where id=" & mKoszt_id & ""
+            sSQL = "select zaplacono,brutto from dok where id=" & mKoszt_id & ""
             RsPoz.otworzRs(sSQL)
-            sSQL = "update dok set zaplacono= '" & RsPoz.WartoscS("zaplacono") + mRozliczono & "'"
+            If CDec(Format(RsPoz.WartoscS("brutto"), "0.00")) > 0 Then
+                sSQL = "update dok set zaplacono= '" & CDec(Format(RsPoz.WartoscS("zaplacono"), "0.00")) - Math.Abs(staraRozliczono) + Math.Abs(mRozliczono) & "'"
+            Else
+                sSQL = "update dok set zaplacono= '" & CDec(Format(RsPoz.WartoscS("zaplacono"), "0.00")) + Math.Abs(staraRozliczono) - Math.Abs(mRozliczono) & "'"
+            End If
             sSQL = sSQL & " where id = " & mKoszt_id
             mBaza.wykonajSQL(sSQL)
             sSQL = "select brutto-zaplacono as rozliczono from dok where id=" & mKoszt_id & ""
