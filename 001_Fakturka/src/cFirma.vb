@@ -645,7 +645,7 @@ Public Class cFirma
             encrypted = aes.CreateEncryptor
 
             'Encrypt the string 'input'
-            encrypt_value = Encoding.ASCII.GetBytes(input)
+            encrypt_value = Encoding.UTF8.GetBytes(input)
             hash_value = Convert.ToBase64String(encrypted.TransformFinalBlock(encrypt_value, 0, encrypt_value.Length))
 
             Return hash_value
@@ -681,7 +681,7 @@ Public Class cFirma
 
             'Decrypt the string 'input'
             decrypt_value = Convert.FromBase64String(input)
-            hash_value = Encoding.ASCII.GetString(decrypted.TransformFinalBlock(decrypt_value, 0, decrypt_value.Length))
+            hash_value = Encoding.UTF8.GetString(decrypted.TransformFinalBlock(decrypt_value, 0, decrypt_value.Length))
 
             Return hash_value
 
