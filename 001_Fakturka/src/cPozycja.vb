@@ -356,6 +356,7 @@ Public Class cPozycja
     End Sub
     Sub Nowy(Rodzaj As Integer, Stan As Integer, Skorygowany As Integer)
         Dim sql As String
+        If mNazwa = "" Then Exit Sub
         If Stan = 1 Then
 
             If Rodzaj = 0 Then
@@ -390,7 +391,6 @@ Public Class cPozycja
             sql = sql & " where id = " & mIdTow
             mBaza.wykonajSQL(sql)
         End If
-        If mNazwa = "" Then Exit Sub
         sql = "insert into dane("
         Dim Wart As String = ") values("
 
