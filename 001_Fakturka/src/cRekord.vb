@@ -97,7 +97,7 @@ Public Class cRekord
         Try
             With m_rs
                 If .Fields.Count > 0 Then
-                    m_rs.MoveNext()
+                    m_rs.MoveLast()
                 End If
             End With
         Catch ex As Exception
@@ -302,6 +302,9 @@ Public Class cRekord
             If (mBaza.podajBaze().State <> 1) Then
                 mBaza.podajBaze().Open()
 
+            End If
+            If m_rs IsNot Nothing AndAlso m_rs.State <> 0 Then
+                m_rs.Close()
             End If
             m_rs = mBaza.podajBaze().Execute(sql)
             Return m_rs

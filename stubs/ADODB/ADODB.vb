@@ -223,6 +223,12 @@ Namespace ADODB
             End Get
         End Property
 
+        Public ReadOnly Property State As Integer
+            Get
+                Return If(m_open, ObjectStateEnum.adStateOpen, ObjectStateEnum.adStateClosed)
+            End Get
+        End Property
+
         Public ReadOnly Property BOF As Boolean
             Get
                 CheckOpen()
@@ -241,6 +247,12 @@ Namespace ADODB
             CheckOpen()
             If m_rows.Count = 0 Then Throw New InvalidOperationException("Either BOF or EOF is True, or the current record has been deleted.")
             m_pos = 0
+        End Sub
+
+        Public Sub MoveLast()
+            CheckOpen()
+            If m_rows.Count = 0 Then Throw New InvalidOperationException("Either BOF or EOF is True, or the current record has been deleted.")
+            m_pos = m_rows.Count - 1
         End Sub
 
         Public Sub MoveNext()
