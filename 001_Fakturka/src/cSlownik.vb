@@ -110,6 +110,7 @@ Public Class cSlownik
         Dim SQL As String
         SQL = "select * from slownik where id=" & id
         rs.otworzRs(SQL)
+        If rs.czyKoniec = False Then CzyJest = rs.WartoscI("id")
     End Function
 
     Public Function CzyJest(ByVal kod As String, ByVal mSubTyp As String) As Long
@@ -117,6 +118,7 @@ Public Class cSlownik
         Dim SQL As String
         SQL = "select * from slownik where kod='" & KonwersjaSql(kod) & "' and subtyp=" & mSubTyp
         rs.otworzRs(SQL)
+        If rs.czyKoniec = False Then CzyJest = rs.WartoscI("id")
     End Function
 
     Public Overloads Sub Usun(ByVal Id As Long)
