@@ -176,6 +176,11 @@ Public Class cUzytkownik
     Public Function CzyJest(ByVal id As Long) As Long
         Dim sql As String = "select * from uzytkownik where id=" & id
         rs.otworzRs(sql)
+        If rs.czyKoniec Then
+            Return 0
+        Else
+            Return rs.WartoscI("id")
+        End If
     End Function
     Public Overloads Function Usun(ByVal Id As Long) As Boolean
         Dim sql As String = "select * from uzytkownik where id=" & Id
