@@ -110,7 +110,7 @@ Public Class cVat
     Sub Odswierz()
         Dim stSQL As String
 
-        stSQL = "SELECT * FROM trasy order by opis;"
+        stSQL = "SELECT * FROM vat order by vatw;"
         rs.otworzRs(stSQL)
     End Sub
 
