@@ -81,10 +81,10 @@ Public Class cZapiszVat
                             End If
                         Else
                             If mRekord.WartoscI("nettoczybrutto") = 0 Then
-                                ' On FM documents the purchase VAT, worked out from brutto_zakup,
-                                ' is taken off the net.
-                                nettoT(Zmienna) = CDbl(nettoT(Zmienna)) + Format(mRekord3.WartoscS("netto") - IIf(TypDok.Skrot = "FM", CDec(Format((CDec(Format(mRekord3.WartoscS("brutto_zakup") / (1 + vatw(Zmienna)), "0.00")) * vatw(Zmienna)), "0.00")), 0), "0.00")
-                                bruttoT(Zmienna) = CDbl(bruttoT(Zmienna)) + Format((mRekord3.WartoscS("netto") * vatw(Zmienna) - IIf(TypDok.Skrot = "FM", CDec(Format(mRekord3.WartoscS("brutto_zakup") / (1 + vatw(Zmienna)), "0.00")), 0)), "0.00")
+                                ' On FM documents the purchase net, worked out from brutto_zakup,
+                                ' is taken off the net and its VAT off the VAT.
+                                nettoT(Zmienna) = CDbl(nettoT(Zmienna)) + Format(mRekord3.WartoscS("netto") - IIf(TypDok.Skrot = "FM", CDec(Format(mRekord3.WartoscS("brutto_zakup") / (1 + vatw(Zmienna)), "0.00")), 0), "0.00")
+                                bruttoT(Zmienna) = CDbl(bruttoT(Zmienna)) + Format((mRekord3.WartoscS("netto") * vatw(Zmienna) - IIf(TypDok.Skrot = "FM", CDec(Format((CDec(Format(mRekord3.WartoscS("brutto_zakup") / (1 + vatw(Zmienna)), "0.00")) * vatw(Zmienna)), "0.00")), 0)), "0.00")
                                 'sumujemy cala sprzedaz
                                 vzatT(Zmienna) = CDbl(vzatT(Zmienna)) + Format((mRekord3.WartoscS("netto")) * (1 + vatw(Zmienna)) - IIf(TypDok.Skrot = "FM", mRekord3.WartoscS("brutto_zakup"), 0), "0.00")
 
@@ -150,8 +150,8 @@ Public Class cZapiszVat
                                 End If
                             Else
                                 If mRekord.WartoscI("nettoczybrutto") = 0 Then
-                                    nettoT(Zmienna) = CDbl(nettoT(Zmienna)) - Format(mRekord3.WartoscS("netto") - IIf(TypDok.Skrot = "FM", CDec(Format((CDec(Format(mRekord3.WartoscS("brutto_zakup") / (1 + vatw(Zmienna)), "0.00")) * vatw(Zmienna)), "0.00")), 0), "0.00")
-                                    bruttoT(Zmienna) = CDbl(bruttoT(Zmienna)) - Format((mRekord3.WartoscS("netto") * vatw(Zmienna) - IIf(TypDok.Skrot = "FM", CDec(Format(mRekord3.WartoscS("brutto_zakup") / (1 + vatw(Zmienna)), "0.00")), 0)), "0.00")
+                                    nettoT(Zmienna) = CDbl(nettoT(Zmienna)) - Format(mRekord3.WartoscS("netto") - IIf(TypDok.Skrot = "FM", CDec(Format(mRekord3.WartoscS("brutto_zakup") / (1 + vatw(Zmienna)), "0.00")), 0), "0.00")
+                                    bruttoT(Zmienna) = CDbl(bruttoT(Zmienna)) - Format((mRekord3.WartoscS("netto") * vatw(Zmienna) - IIf(TypDok.Skrot = "FM", CDec(Format((CDec(Format(mRekord3.WartoscS("brutto_zakup") / (1 + vatw(Zmienna)), "0.00")) * vatw(Zmienna)), "0.00")), 0)), "0.00")
                                     'sumujemy cala sprzedaz
                                     vzatT(Zmienna) = CDbl(vzatT(Zmienna)) - Format((mRekord3.WartoscS("netto")) * (1 + vatw(Zmienna)) - IIf(TypDok.Skrot = "FM", mRekord3.WartoscS("brutto_zakup"), 0), "0.00")
 
@@ -321,9 +321,15 @@ Public Class cZapiszVat
                 vzat1(Zmienna) = bruttoZ(Zmienna) - Math.Round(bruttoZ(Zmienna) / (1 + vatw(Zmienna)), 2)
                 netto1(Zmienna) = Math.Round(bruttoZ(Zmienna) / (1 + vatw(Zmienna)), 2)
 
-                ' The currency amounts are the remaining order amounts scaled by the same share.
-                nettoT(Zmienna) = nettoT(Zmienna) * netto(Zmienna)
-                vzatT(Zmienna) = vzatT(Zmienna) * netto(Zmienna)
+                ' The currency amounts are the remaining order amounts scaled by the advance's part
+                ' of the remaining gross.
+                If vatdok <> 0 Then
+                    nettoT(Zmienna) = nettoT(Zmienna) * Zaliczka / vatdok
+                    vzatT(Zmienna) = vzatT(Zmienna) * Zaliczka / vatdok
+                Else
+                    nettoT(Zmienna) = nettoT(Zmienna) * netto(Zmienna)
+                    vzatT(Zmienna) = vzatT(Zmienna) * netto(Zmienna)
+                End If
 
                 nettodok = nettodok + bruttoZ(Zmienna)
 
@@ -331,11 +337,11 @@ Public Class cZapiszVat
 
         Next
 
-        ' Rounding each rate can leave the split a few cents below Zaliczka. The shortfall goes to
+        ' Rounding each rate can leave the split a few cents off Zaliczka. The difference goes to
         ' slot 0, which holds the highest rate because of the vatw desc order. Example: three
         ' equal shares of 100.00 round to 33.33 each, so slot 0 becomes 33.34. A sum above
-        ' Zaliczka is left unchanged.
-        If Zaliczka > nettodok Then
+        ' Zaliczka is reduced in slot 0 the same way.
+        If Zaliczka <> nettodok Then
             bruttoZ(0) = bruttoZ(0) + Zaliczka - nettodok
             vzat1(0) = bruttoZ(0) - Math.Round(bruttoZ(0) / (1 + vatw(0)), 2)
             netto1(0) = Math.Round(bruttoZ(0) / (1 + vatw(0)), 2)
