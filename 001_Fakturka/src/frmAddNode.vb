@@ -23,7 +23,7 @@ Public Class frmAddNode
             bValidated = False
         End If
 
-        If Len(sNewText) >= 50 Then
+        If Len(sNewText) > 50 Then
             iResult = MsgBox("Nazwa jest za długa." + vbCrLf + _
                 "Czy skrócić ją do 50 znaków?", _
                 MsgBoxStyle.Question Or MsgBoxStyle.YesNo)
@@ -49,7 +49,7 @@ Public Class frmAddNode
             frmKategorie.g_bState_NodesPresent = True
             frmKategorie.g_bState_NodeSelected = True
             Me.Close()
-        Else
+        ElseIf bValidated = True Then
             MsgBox("Wcześniej musisz wybrać kategorie do której" + vbCrLf + _
             "dodajesz nową.  ", MsgBoxStyle.Information)
             Me.Close()
