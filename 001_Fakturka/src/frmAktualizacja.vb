@@ -41,7 +41,7 @@ Public Class frmAktualizacja
     End Sub
     Private Sub btZatrzymaj_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btZatrzymaj.Click
         Try
-            oThread.Suspend()
+            oThread.Abort()
             oThread = Nothing
             otter = Nothing
             oWatekZip = Nothing
@@ -83,9 +83,10 @@ Public Class frmAktualizacja
             Dim Polaczenie As String = Environment.GetEnvironmentVariable("TEMP") + "/new.txt"
             FileOpen(1, Polaczenie, OpenMode.Input)
             Input(1, Nowy)
-            FileClose(1)
         Catch ex As Exception
 
+        Finally
+            FileClose(1)
         End Try
         If Dir(Temp & "new.txt") <> "" Then Kill(Temp & "new.txt")
         Nowy = Trim(Nowy)
