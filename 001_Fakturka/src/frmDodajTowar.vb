@@ -346,6 +346,7 @@ Public Class frmDodajTowar
         Cena = CType(0, Decimal)
         Cenab = CType(0, Decimal)
         Sprzedaz = CType(0, Decimal)
+        Sprzedazb = CType(0, Decimal)
         V = CType(0, Decimal)
         Vat = ""
         Pkwiu = ""
@@ -355,10 +356,10 @@ Public Class frmDodajTowar
         txtNazwa.Text = Nazwa
         If czyBrutto Then
             txtCena.Text = Format(mCenab, mDanePodstawowe.Maska)
-            txtSprzedaz.Text = Format(mSprzedaz, mDanePodstawowe.Maska)
+            txtSprzedaz.Text = Format(mSprzedazb, mDanePodstawowe.Maska)
         Else
             txtCena.Text = Format(mCena, mDanePodstawowe.Maska)
-            txtSprzedaz.Text = Format(mSprzedazb, mDanePodstawowe.Maska)
+            txtSprzedaz.Text = Format(mSprzedaz, mDanePodstawowe.Maska)
         End If
         txtIlosc.Text = CType(1, String)
         lblCZ.Text = mDanePodstawowe.Maska
@@ -380,7 +381,7 @@ Public Class frmDodajTowar
         mV = n.StawkaVAT
         mCena = Format(n.Cena, mDanePodstawowe.Maska)
         mCenab = Format(n.Cenab, mDanePodstawowe.Maska)
-        mSprzedaz = mCenab
+        mSprzedazb = mCenab
         mSprzedaz = mCena
         Vat = n.NazwaVat
         Pkwiu = n.Pkwiu
@@ -552,7 +553,11 @@ Public Class frmDodajTowar
             Case 1
                 'ilość się zmienia 
                 If txtIlosc.Text <> "" Then
-                    Ilosc = CType(txtIlosc.Text, Decimal)
+                    Try
+                        Ilosc = CType(txtIlosc.Text, Decimal)
+                    Catch
+                        Ilosc = 0
+                    End Try
                 Else
                     ' An empty quantity counts as 0.
                     Ilosc = 0
@@ -561,17 +566,22 @@ Public Class frmDodajTowar
                 'cena sprzedaży się zmienia
 
                 If txtSprzedaz.Text <> "" Then
-                    Sprzedaz = CType(txtSprzedaz.Text, Decimal)
-                    mSprzedaz = Format(mSprzedaz, mDanePodstawowe.Maska)
-                    mSprzedazb = Format(mSprzedazb, mDanePodstawowe.Maska)
+                    Try
+                        Sprzedaz = CType(txtSprzedaz.Text, Decimal)
+                        mSprzedaz = Format(mSprzedaz, mDanePodstawowe.Maska)
+                        mSprzedazb = Format(mSprzedazb, mDanePodstawowe.Maska)
 
-                    If czyBrutto = False Then
-                        Sprzedaz = Convert.ToDecimal(Convert.ToDecimal(txtSprzedaz.Text).ToString(mDanePodstawowe.Maska))
-                        mSprzedazb = Convert.ToDecimal((mSprzedazb * (1 + V)).ToString(mDanePodstawowe.Maska))
-                    Else
-                        Sprzedazb = Convert.ToDecimal(Convert.ToDecimal(txtSprzedaz.Text).ToString(mDanePodstawowe.Maska))
-                        mSprzedaz = Convert.ToDecimal((mSprzedaz / (1 + V)).ToString(mDanePodstawowe.Maska))
-                    End If
+                        If czyBrutto = False Then
+                            Sprzedaz = Convert.ToDecimal(Convert.ToDecimal(txtSprzedaz.Text).ToString(mDanePodstawowe.Maska))
+                            mSprzedazb = Convert.ToDecimal((mSprzedaz * (1 + V)).ToString(mDanePodstawowe.Maska))
+                        Else
+                            Sprzedazb = Convert.ToDecimal(Convert.ToDecimal(txtSprzedaz.Text).ToString(mDanePodstawowe.Maska))
+                            mSprzedaz = Convert.ToDecimal((mSprzedaz / (1 + V)).ToString(mDanePodstawowe.Maska))
+                        End If
+                    Catch
+                        mSprzedaz = 0
+                        mSprzedazb = 0
+                    End Try
                 Else
                     ' An empty sale price zeroes both net and gross sale prices.
                     mSprzedaz = 0
@@ -581,10 +591,10 @@ Public Class frmDodajTowar
                 If czyBrutto = False Then
                     ' The discount is derived from the sale price against the list price. List
                     ' 10.00 and sale 9.00 give 10.0000.
-                    Rabat = Format((1 - (mSprzedaz / mCena)) * 100, "0.0000")
+                    If mCena <> 0 Then Rabat = Format((1 - (mSprzedaz / mCena)) * 100, "0.0000")
                 Else
 
-                    Rabat = Format((1 - (mSprzedazb / mCenab)) * 100, "0.0000")
+                    If mCenab <> 0 Then Rabat = Format((1 - (mSprzedazb / mCenab)) * 100, "0.0000")
                 End If
                 txtRabat.Text = Format(Rabat, "0.0000")
             Case 3
