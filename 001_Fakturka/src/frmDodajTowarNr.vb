@@ -192,6 +192,9 @@ Public Class frmDodajTowarNr
     ''' </summary>
     Private Sub btDodaj_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btDodaj.Click
         Nazwa = txtNazwa.Text
+        If IsNumeric(txtIlosc.Text) Then
+            Ilosc = CDec(txtIlosc.Text)
+        End If
         NrSeryjny = txtNrSeryjny.Text
         Gw = txtGw.Text
         mZapisane = True
