@@ -336,10 +336,11 @@ Public Class frmDodajTowar_waluta
         Cena = 0
         Cenab = 0
         Sprzedaz = 0
+        Sprzedazb = 0
         V = 0
         Vat = ""
         Pkwiu = ""
-        Ilosc = 0
+        Ilosc = 1
         JM = ""
         txtKod.Text = Kod
         txtNazwa.Text = Nazwa
@@ -545,32 +546,41 @@ Public Class frmDodajTowar_waluta
         Select Case co
             Case 1  'Zmiana ilości
                 If txtIlosc.Text <> "" Then
-                    Ilosc = CDec(txtIlosc.Text)
+                    Try
+                        Ilosc = CDec(txtIlosc.Text)
+                    Catch
+                        Ilosc = 0
+                    End Try
                 Else
                     Ilosc = 0
                 End If
             Case 2  'Zmiana ceny
                 If txtSprzedaz.Text <> "" Then
-                    If Not (czyBrutto) Then
-                        ' The typed price is rounded with Maska first, and the other price is
-                        ' derived from it with the current rate.
-                        Sprzedaz = Convert.ToDecimal(Convert.ToDecimal(Me.txtSprzedaz.Text).ToString(Maska))
-                        mSprzedazb = Convert.ToDecimal((mSprzedaz * (1 + V)).ToString(Maska))
-                    Else
-                        Sprzedazb = Convert.ToDecimal(Convert.ToDecimal(Me.txtSprzedaz.Text).ToString(Maska))
-                        mSprzedaz = Convert.ToDecimal((mSprzedazb / (1 + V)).ToString(Maska))
-                    End If
+                    Try
+                        If Not (czyBrutto) Then
+                            ' The typed price is rounded with Maska first, and the other price is
+                            ' derived from it with the current rate.
+                            Sprzedaz = Convert.ToDecimal(Convert.ToDecimal(Me.txtSprzedaz.Text).ToString(Maska))
+                            mSprzedazb = Convert.ToDecimal((mSprzedaz * (1 + V)).ToString(Maska))
+                        Else
+                            Sprzedazb = Convert.ToDecimal(Convert.ToDecimal(Me.txtSprzedaz.Text).ToString(Maska))
+                            mSprzedaz = Convert.ToDecimal((mSprzedazb / (1 + V)).ToString(Maska))
+                        End If
+                    Catch
+                        mSprzedaz = 0
+                        mSprzedazb = 0
+                    End Try
                 Else
                     mSprzedaz = 0
                     mSprzedazb = 0
                 End If
                 If Not (czyBrutto) Then
                     ' The discount is read back from the typed price: a list price of 20 and a
-                    ' sale price of 18 give 10.0000. This needs a non-zero list price in the
-                    ' current mode.
-                    Rabat = Format((1 - (mSprzedaz / mCena)) * 100, "0.0000")
+                    ' sale price of 18 give 10.0000. A zero list price in the current mode
+                    ' gives a discount of 0.
+                    If mCena <> 0 Then Rabat = Format((1 - (mSprzedaz / mCena)) * 100, "0.0000") Else Rabat = 0
                 Else
-                    Rabat = Format((1 - (mSprzedazb / mCenab)) * 100, "0.0000")
+                    If mCenab <> 0 Then Rabat = Format((1 - (mSprzedazb / mCenab)) * 100, "0.0000") Else Rabat = 0
                 End If
                 txtRabat.Text = Format(Rabat, "0.0000")
             Case 3  'Zmiana rabatu
@@ -801,6 +811,7 @@ Public Class frmDodajTowar_waluta
             If zm = 1 Then
                 mV = mSlownik.Wartosc
                 Vat = cbVat.Text
+                txtCena_Leave(sender, e)
                 Przelicz()
             End If
         Catch
