@@ -314,6 +314,7 @@ Public Class frmDokHand
             frmlh.ShowDialog(Me)
         End Try
         mIdHand = frmlh.mId_
+        frmlh.Dispose()
         hand = New cHandlowiec(mBaza)
         hand.Id = mIdHand
         hand.CzyJest()
