@@ -29,6 +29,7 @@ Partial Public Class frmDokument
                     Towar.DomyslnyRabat = mRabat
                 End If
             Else
+                Towar.Dispose()
                 Towar = Nothing
                 If mCzyMarza Then
                     Towar = New frmDodajTowar_marza(mBaza, Glo)
@@ -47,7 +48,7 @@ Partial Public Class frmDokument
             Towar.czyBrutto = IIf(cbCzyBrutto.SelectedIndex = 0, False, True)
             Towar.ShowDialog(Me)
             Towar.Focus()
-        Catch
+        Catch When Towar Is Nothing
             If mCzyMarza Then
                 Towar = New frmDodajTowar_marza(mBaza, Glo)
                 Towar.DomyslnyRabat = mRabat
