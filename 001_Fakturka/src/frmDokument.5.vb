@@ -33,6 +33,7 @@ Partial Public Class frmDokument
                     End If
                 End If
             Else
+                Towar.Dispose()
                 Towar = Nothing
                 If mCzyMarza Then
                     Towar = New frmDodajTowar_marza(mBaza, Glo)
@@ -75,7 +76,7 @@ Partial Public Class frmDokument
             Towar.czyBrutto = IIf(cbCzyBrutto.SelectedIndex = 0, False, True)
             Towar.ShowDialog(Me)
             Towar.Focus()
-        Catch
+        Catch When Towar Is Nothing
             If mCzyMarza Then
                 Towar = New frmDodajTowar_marza(mBaza, Glo)
             Else
