@@ -217,6 +217,7 @@ Partial Public Class frmDokument
                 txtZaplacono.Text = L.txtZaplacono.Text
               End If
             End If
+            L.Dispose()
 
             Call ZapiszNowy()
 
@@ -252,7 +253,10 @@ Partial Public Class frmDokument
           Me.Close()
 
           ' The calling list is refreshed after closing, so it shows the saved document.
-          mWywolanie.Odswierz()
+          Try
+            mWywolanie.Odswierz()
+          Catch
+          End Try
 
         End If
 
@@ -260,8 +264,8 @@ Partial Public Class frmDokument
         MsgBox(TresBledu, vbInformation)
       End If
 
-    Catch
-
+    Catch ex As Exception
+      MsgBox(ex.Message, vbCritical)
     End Try
 
   End Sub
