@@ -226,7 +226,7 @@ Partial Public Class frmDokument
         If lblHandlowiec.Text > 0 And o.Typ_Dok = 0 And o.Rodzaj = 0 And o.Finanse = 1 Then
             Dim dh As New cDokHand(mBaza)
             dh.IdDok = d.Id
-            dh.Wartosc = txtNetto.Text
+            dh.Wartosc = d.Netto
             Dim b As Decimal
             If mCzyWalutowy = True Then
                 b = Replace(txtBrutto.Text, " " & txtWaluta.Text, "") * CDec(txtKurs.Text)
@@ -235,7 +235,7 @@ Partial Public Class frmDokument
             End If
             ' A sale date is stored only when the paid amount equals the converted gross.
             ' Otherwise "00:00:00" is stored, as for DataRoz.
-            If txtZaplacono.Text = b Then
+            If If(mCzyWalutowy, CDec(txtZaplacono.Text) * CDec(txtKurs.Text), CDec(txtZaplacono.Text)) = b Then
                 dh.DataZP = txtDataSp.Text
             Else
                 dh.DataZP = "00:00:00"
