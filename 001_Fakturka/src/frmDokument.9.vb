@@ -84,11 +84,13 @@ Partial Public Class frmDokument
         Dokument.MiejscowoscOd = mMiejscowoscOd
         Dokument.Wystawil = cbWystawiajacy.Text
         Dokument.Zaplacony = cbZaplacone.Checked
+        Dim zapl As Decimal
+        Decimal.TryParse(txtZaplacono.Text, zapl)
         If mCzyWalutowy Then
             ' The paid amount is converted to PLN and rounded to two decimals before storing.
-            Dokument.Zaplacono = CDec(Format(CDbl(txtZaplacono.Text) * CDbl(txtKurs.Text), "0.00"))
+            Dokument.Zaplacono = CDec(Format(CDbl(zapl) * CDbl(txtKurs.Text), "0.00"))
         Else
-            Dokument.Zaplacono = CDec(txtZaplacono.Text)
+            Dokument.Zaplacono = zapl
         End If
         ' The update time is overwritten on every save.
         Dokument.Aktualizacja = Now
@@ -268,15 +270,15 @@ Partial Public Class frmDokument
         Dim rs As New cRekord(mBaza)
         Select Case PoCzym
             Case 1
-                sql = "select id,indeks,nazwa,nip from Klienci  WHERE indeks like '" & rs.KonwersjaSql(Me.txtKod.Text) & "*' order by indeks ; "
+                sql = "select id,indeks,nazwa,nip,osoba from Klienci  WHERE indeks like '" & rs.KonwersjaSql(Me.txtKod.Text) & "*' order by indeks ; "
                 szuk = txtKod.Text
                 pole = Me.txtKod
             Case 2
-                sql = "select id,indeks,nazwa,nip from Klienci where nazwa like '" & rs.KonwersjaSql(Me.txtNazwa.Text) & "*' order by nazwa;"
+                sql = "select id,indeks,nazwa,nip,osoba from Klienci where nazwa like '" & rs.KonwersjaSql(Me.txtNazwa.Text) & "*' order by nazwa;"
                 szuk = txtNazwa.Text
                 pole = txtNazwa
             Case 0
-                sql = "select id,indeks,nazwa,nip from Klienci where nip like'" & rs.KonwersjaSql(Me.txtNip.Text) & "*' order by nip;"
+                sql = "select id,indeks,nazwa,nip,osoba from Klienci where nip like'" & rs.KonwersjaSql(Me.txtNip.Text) & "*' order by nip;"
                 szuk = txtNip.Text
                 pole = txtNip
         End Select
