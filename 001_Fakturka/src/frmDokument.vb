@@ -109,8 +109,8 @@ Partial Public Class frmDokument
             Me.cbPlatnosc.ValueMember = "ShortName"
 
 
-        Catch
-
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
 
         End Try
 
