@@ -479,7 +479,7 @@ Public Class frmDokumentFinansowy
         Try
 
             ' A negative remainder blocks saving. A non-numeric remainder throws here, and the
-            ' Catch ends the save with no message.
+            ' Catch ends the save and shows the error message.
             If CDbl(txtDoRoliczenia.Text) >= 0 Then
                 Dim mess As String, Temp As New cTypDok(mBaza)
                 Temp.CzyJest(Me.Typ)
@@ -524,7 +524,8 @@ Public Class frmDokumentFinansowy
                 MsgBox("Niepoprawne rozliczenie dokumentów. Nie może być wartości pozostało do rozliczenia mniejszej niż 0.", MsgBoxStyle.Information)
             End If
 
-        Catch
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Information)
         End Try
     End Sub
 
@@ -705,16 +706,17 @@ Public Class frmDokumentFinansowy
         f.Typ = Me.Typ
         f.SubTyp = t.Rejestr
         f.Wystawil = cbWystawiajacy.Text
-        f.Popraw(Me.ID)
-        ' All existing lines of this document are deleted and rebuilt from the grid, so the grid
-        ' is the only source for the lines saved here.
-        fin.Usun(Me.ID)
+        Dim pozycje As New System.Collections.Generic.List(Of cFinansePoz)
 
         For i As Long = 0 To tTabela.Rows.Count - 1
+            Dim wybrana As Boolean = False
             Try
-                ' Only rows that are ticked and have a positive settled amount become lines. Any
-                ' error in a row is swallowed and that row is skipped.
+                ' Only rows that are ticked and have a positive settled amount become lines. A row
+                ' whose check fails is skipped, but a selected row that cannot be converted stops
+                ' the save before anything is written.
                 If Tabelka.Rows(i).Cells("rozliczono").Value > 0 And Tabelka.Rows(i).Cells("id2").Value = True Then
+                    wybrana = True
+                    fin = New cFinansePoz(mBaza)
                     Dim Suma_odesetki As Decimal
                     Suma_odesetki = 0
                     '======================
@@ -744,11 +746,20 @@ Public Class frmDokumentFinansowy
 
 
                     '==============
-                    fin.Nowy()
+                    pozycje.Add(fin)
                     '========================
                 End If
             Catch
+                If wybrana Then Throw
             End Try
+        Next
+        f.Popraw(Me.ID)
+        ' All existing lines of this document are deleted and rebuilt from the grid, so the grid
+        ' is the only source for the lines saved here.
+        Dim finUsun As New cFinansePoz(mBaza)
+        finUsun.Usun(Me.ID)
+        For Each poz As cFinansePoz In pozycje
+            poz.Nowy()
         Next
     End Sub
 
@@ -980,6 +991,7 @@ Public Class frmDokumentFinansowy
                 ' Only right-aligned cells get the key filter. CheckCell further limits it to the
                 ' rozliczono column. The handler is removed when a cell that is not right-aligned
                 ' starts editing.
+                RemoveHandler e.Control.KeyPress, AddressOf CheckCell
                 AddHandler e.Control.KeyPress, AddressOf CheckCell
             Else
 
@@ -1024,7 +1036,7 @@ Public Class frmDokumentFinansowy
 
     Private Sub Tabelka_CellMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles Tabelka.CellMouseDown
         ' Column 1 is the id2 tick column. It is read-only, so it changes only here.
-        If e.ColumnIndex = 1 Then
+        If e.ColumnIndex = 1 AndAlso e.RowIndex >= 0 Then
             If Tabelka(1, e.RowIndex).Value = False Then
                 ' Ticking fills the row with the smaller of the remainder and the outstanding
                 ' amount. For example, a remainder of 200 against 350 outstanding gives 200. When
