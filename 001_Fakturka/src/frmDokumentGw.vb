@@ -621,7 +621,8 @@ Public Class frmDokumentGw
 
             End If
 
-        Catch
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
     ''' <summary>
@@ -911,11 +912,11 @@ Public Class frmDokumentGw
             ' - 2 = 4. Further typing then replaces the completed tail. With an empty field DluA
             ' is 0, so the first row always matches.
             If LCase(Mid(szu, 1, DluA)) = LCase(NazwaTXT.Text) Then
+                idK = mBazaRekordow.WartoscI("id")
+                Przepisz()
                 txtNazwa.Text = mBazaRekordow.Wartosc("nazwa")
                 txtNip.Text = mBazaRekordow.Wartosc("nip")
                 txtKod.Text = mBazaRekordow.Wartosc("indeks")
-                txtOsoba.Text = mBazaRekordow.Wartosc("Osoba")
-                idK = mBazaRekordow.WartoscI("id")
                 zmiana = 0
                 NazwaTXT.SelectionStart = DluA
 
