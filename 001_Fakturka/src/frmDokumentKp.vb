@@ -539,9 +539,13 @@ Public Class frmDokumentKp
                 ' The form closes before the caller is refreshed. Wywolanie is late bound, so a
                 ' caller without Odswierz raises an error, and the empty Catch swallows it.
                 Me.Close()
-                mWywolanie.Odswierz()
+                Try
+                    mWywolanie.Odswierz()
+                Catch
+                End Try
             End If
-        Catch
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
     Public Sub ZPRO()
@@ -717,18 +721,18 @@ Public Class frmDokumentKp
         ' PoCzym 0 searches by NIP, 1 by code and 2 by name.
         Select Case PoCzym
             Case 1
-                mSQL = "select id,indeks,nazwa,nip from Klienci " & _
+                mSQL = "select id,indeks,nazwa,nip,osoba from Klienci " & _
                 " " & _
                "WHERE indeks like '" & Rekord.KonwersjaSql(txtKod.Text) & "*' order by indeks ; "
                 mPomoc2 = txtKod.Text
                 text = txtKod
             Case 2
-                mSQL = "select id,indeks,nazwa,nip from Klienci " & _
+                mSQL = "select id,indeks,nazwa,nip,osoba from Klienci " & _
                 "where nazwa like '" & Rekord.KonwersjaSql(txtNazwa.Text) & "*' order by nazwa;"
                 mPomoc2 = txtNazwa.Text
                 text = txtNazwa
             Case 0
-                mSQL = "select id,indeks,nazwa,nip from Klienci " & _
+                mSQL = "select id,indeks,nazwa,nip,osoba from Klienci " & _
                           "where nip like'" & Rekord.KonwersjaSql(txtNip.Text) & "*' order by nip;"
                 mPomoc2 = txtNip.Text
                 text = txtNip
@@ -750,11 +754,12 @@ Public Class frmDokumentKp
             ' The first row is matched case-insensitively against the typed prefix. The query's
             ' wildcard match alone is not trusted.
             If LCase(Mid(mPomoc, 1, mDlugosc)) = LCase(text.Text) Then
+                idK = Rekord.WartoscI("id")
+                Przepisz()
                 txtNazwa.Text = Rekord.Wartosc("nazwa")
                 txtNip.Text = Rekord.Wartosc("nip")
                 txtKod.Text = Rekord.Wartosc("indeks")
                 txtOsoba.Text = Rekord.Wartosc("Osoba")
-                idK = Rekord.WartoscI("id")
                 Pole = 0
                 ' The completed tail stays selected so further typing replaces it. For example,
                 ' typing "Kow" against "Kowalski" selects from 3 with length 5.
