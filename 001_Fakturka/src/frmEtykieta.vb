@@ -174,7 +174,7 @@ Public Class frmEtykieta
             If mParametry.CzyJest("druket", idUzytkownik) <> "" Then
                 _PDoc.PrinterSettings.PrinterName = mParametry.CzyJest("druket", idUzytkownik)
             End If
-            _PDoc.DefaultPageSettings.Landscape = mParametry.CzyJest("druketlandscape", 0)
+            _PDoc.DefaultPageSettings.Landscape = mParametry.CzyJest("druketlandscape", idUzytkownik)
             ' Zero is PaperKind.Custom, so a custom size is never looked up. If the printer offers
             ' no size of the stored Kind, the printer's default size stays.
             If mParametry.CzyJest("druketPaperSize", idUzytkownik) <> 0 Then
@@ -274,7 +274,7 @@ Public Class frmEtykieta
             If mParametry.CzyJest("druket", idUzytkownik) <> "" Then
                 _PDoc.PrinterSettings.PrinterName = mParametry.CzyJest("druket", idUzytkownik)
             End If
-            _PDoc.DefaultPageSettings.Landscape = mParametry.CzyJest("druketlandscape", 0)
+            _PDoc.DefaultPageSettings.Landscape = mParametry.CzyJest("druketlandscape", idUzytkownik)
             If mParametry.CzyJest("druketPaperSize", idUzytkownik) <> 0 Then
                 For Each p As PaperSize In _PDoc.PrinterSettings.PaperSizes
                     If p.Kind = mParametry.CzyJest("druketPaperSize", idUzytkownik) Then
@@ -398,6 +398,8 @@ Public Class frmEtykieta
         _bodySmallFont.Dispose()
         _tabelkaFont.Dispose()
         _SmallFont.Dispose()
+        _bigFont.Dispose()
+        _Font.Dispose()
     End Sub
 
     Private Function getCurrentY(ByVal currentLine As Long, ByVal topMargin As Decimal, ByVal fontHeight As Decimal) As Decimal
@@ -446,6 +448,7 @@ Public Class frmEtykieta
            txtUlO.Text & vbLf & _
            txtKodPocztowyO.Text & " " & txtMiastoO.Text, ff, Brushes.Black, ReportheaderR)
 
+        ff.Dispose()
         ' The label always prints as a single page.
         ev.HasMorePages = False
 
