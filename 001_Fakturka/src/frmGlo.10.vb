@@ -289,6 +289,9 @@ Partial Public Class frmGlo
                     End If
                     oKontrahentObcy.Nastepny()
                 Loop
+                oKontrahentMojInsert.Close()
+                oKontrahentMoj.Close()
+                oKontrahentObcy.Close()
                 MsgBox("Zakończono synchronizacje")
             Else
                 MsgBox("Niezgodne wersje baz danych. Aktualna to : " & oWersjaMoja.Nazwa & " zdalna : " & oWersjaZdalna.Nazwa)
