@@ -249,8 +249,9 @@ Partial Public Class frmGlo
             Dim Sciezka2 As String = Environment.GetEnvironmentVariable("TEMP") & "/new.txt"
             FileOpen(1, Sciezka2, OpenMode.Input)
             Input(1, gg)
-            FileClose(1)
         Catch ex As Exception
+        Finally
+            FileClose(1)
 
         End Try
 
@@ -261,10 +262,7 @@ Partial Public Class frmGlo
             = CType(sender, System.ComponentModel.BackgroundWorker)
 
         Try
-            aktualna_wersja = Convert.ToInt16(Replace(s, ".", ""))
-            aktualna = Convert.ToInt16(Replace(gg, ".", ""))
-
-            If aktualna_wersja < aktualna Then
+            If New Version(s).CompareTo(New Version(gg)) < 0 Then
                 e.Result = gg
             Else
                 e.Cancel = True
@@ -272,7 +270,7 @@ Partial Public Class frmGlo
 
         Catch ex As Exception
             ' wystapil blad przy sprawdzani nowej wersji
-            MsgBox(ex.Message)
+            Console.WriteLine(ex.Message)
             e.Cancel = True
             Exit Sub
         End Try
@@ -324,6 +322,8 @@ Partial Public Class frmGlo
         openMDB.FileName = CScierzka
         If openMDB.ShowDialog() = DialogResult.OK Then
             CScierzka = openMDB.FileName
+        Else
+            Exit Sub
         End If
         If CScierzka = "" Then Exit Sub
         oSettings.Items("sciezka") = CScierzka
@@ -579,7 +579,7 @@ Partial Public Class frmGlo
     Private Sub mnuFaktZaliczkowa_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFaktZaliczkowa.Click
         'Pomoc
         HelpPro.HelpNamespace = Application.StartupPath & "/fakturka.chm"
-        Help.ShowHelp(Me, HelpPro.HelpNamespace, HelpNavigator.TopicId, "Wystawienie faktury zaliczkowej")
+        Help.ShowHelp(Me, HelpPro.HelpNamespace, HelpNavigator.KeywordIndex, "Wystawienie faktury zaliczkowej")
 
     End Sub
 
