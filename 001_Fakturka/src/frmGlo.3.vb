@@ -879,7 +879,7 @@ Partial Public Class frmGlo
         '
         'btKilometrowka
         '
-        Me.btKilometrowka.ContextMenu = Me.conPrzelewy
+        Me.btKilometrowka.ContextMenu = Me.conKilometrowka
         Me.btKilometrowka.Enabled = False
         Me.btKilometrowka.FlatAppearance.BorderSize = 0
         Me.btKilometrowka.Image = My.Resources.Resources.icon_kilometrowka
