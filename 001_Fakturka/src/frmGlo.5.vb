@@ -118,12 +118,12 @@ Partial Public Class frmGlo
             nazwa2 = Split(wrs.Nazwa, ".")
             Dim wf As String = wrs.Nazwa
             ' With fewer than four parts, indexing throws and the partial sum is kept, so "1.2"
-            ' gives 1200. With an empty name, wer stays 0 and counts as older than the program.
+            ' counts as 1.2.0.0. With an empty name, wer stays 0 and counts as older than the program.
             Try
-                wer = Val(nazwa2(0)) * 1000
-                wer = wer + Val(nazwa2(1)) * 100
-                wer = wer + Val(nazwa2(2)) * 10
-                wer = wer + Val(nazwa2(3))
+                wer = CLng(Val(nazwa2(0))) * 1000000000000000L
+                wer = wer + CLng(Val(nazwa2(1))) * 10000000000L
+                wer = wer + CLng(Val(nazwa2(2))) * 100000L
+                wer = wer + CLng(Val(nazwa2(3)))
 
             Catch
 
@@ -131,10 +131,10 @@ Partial Public Class frmGlo
             Dim nazwa3 As String()
             nazwa3 = Split(Application.ProductVersion, ".")
             Try
-                wer2 = Val(nazwa3(0)) * 1000
-                wer2 = wer2 + Val(nazwa3(1)) * 100
-                wer2 = wer2 + Val(nazwa3(2)) * 10
-                wer2 = wer2 + Val(nazwa3(3))
+                wer2 = CLng(Val(nazwa3(0))) * 1000000000000000L
+                wer2 = wer2 + CLng(Val(nazwa3(1))) * 10000000000L
+                wer2 = wer2 + CLng(Val(nazwa3(2))) * 100000L
+                wer2 = wer2 + CLng(Val(nazwa3(3)))
             Catch
             End Try
             ' An older database is compacted and then brought up to date by SprawdzBaze, which
