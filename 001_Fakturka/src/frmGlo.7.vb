@@ -118,6 +118,7 @@ Partial Public Class frmGlo
         ' methods, parameters, document types and the admin account.
         If sl.CzyJest > 0 Then
             sl.Close()
+            progr.Close()
             Exit Sub
         End If
         progr.Step()
