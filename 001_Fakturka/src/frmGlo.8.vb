@@ -1225,7 +1225,7 @@ Partial Public Class frmGlo
             While Not rek.czyKoniec
                 Dim ilosc As Decimal
                 ilosc = rek.WartoscS("ilosc")
-                sql = "update towar set stan=stan -" & ilosc & ""
+                sql = "update towar set stan=stan -" & ilosc.ToString(System.Globalization.CultureInfo.InvariantCulture) & ""
                 sql = sql & " where id = " & rek.WartoscI("idtow")
                 mBaza.wykonajSQL(sql)
                 rek.Nastepny()
@@ -1441,8 +1441,8 @@ Partial Public Class frmGlo
                                 If dok.WartoscI("nettoczybrutto") = 0 Then
                                     ' For FM and KFM, brutto_zakup is removed from the base before
                                     ' the rate is applied. Every other type subtracts 0.
-                                    netto(lp) = netto(lp) + Format(rvat.WartoscS("netto") - IIf(typ.Skrot = "FM" Or typ.Skrot = "KFM", CDec(Format(CDec(Format(rvat.WartoscS("brutto_zakup") / (1 + vatw(lp)), "0.00")) * vatw(lp), "0.00")), 0), "0.00")
-                                    kwota_vat(lp) = kwota_vat(lp) + Format(rvat.WartoscS("netto") * vatw(lp) - IIf(typ.Skrot = "FM" Or typ.Skrot = "KFM", CDec(Format(rvat.WartoscS("brutto_zakup") / (1 + vatw(lp)), "0.00")), 0), "0.00")
+                                    netto(lp) = netto(lp) + Format(rvat.WartoscS("netto") - IIf(typ.Skrot = "FM" Or typ.Skrot = "KFM", CDec(Format(rvat.WartoscS("brutto_zakup") / (1 + vatw(lp)), "0.00")), 0), "0.00")
+                                    kwota_vat(lp) = kwota_vat(lp) + Format(rvat.WartoscS("netto") * vatw(lp) - IIf(typ.Skrot = "FM" Or typ.Skrot = "KFM", CDec(Format(CDec(Format(rvat.WartoscS("brutto_zakup") / (1 + vatw(lp)), "0.00")) * vatw(lp), "0.00")), 0), "0.00")
                                     brutto(lp) = brutto(lp) + Format(rvat.WartoscS("netto") * (1 + vatw(lp)) - IIf(typ.Skrot = "FM" Or typ.Skrot = "KFM", rvat.WartoscS("brutto_zakup"), 0), "0.00")
                                 Else
                                     ' Gross mode for FM/KFM: brutto 150, brutto_zakup 100 and vatw
@@ -1498,8 +1498,8 @@ Partial Public Class frmGlo
                                     End If
                                 Else
                                     If dok.WartoscI("nettoczybrutto") = 0 Then
-                                        netto(lp) = netto(lp) - Format(rvat.WartoscS("netto") - IIf(typ.Skrot = "FM" Or typ.Skrot = "KFM", CDec(Format(CDec(Format(rvat.WartoscS("brutto_zakup") / (1 + vatw(lp)), "0.00")) * vatw(lp), "0.00")), 0), "0.00")
-                                        kwota_vat(lp) = kwota_vat(lp) - Format(rvat.WartoscS("netto") * vatw(lp) - IIf(typ.Skrot = "FM" Or typ.Skrot = "KFM", CDec(Format(rvat.WartoscS("brutto_zakup") / (1 + vatw(lp)), "0.00")), 0), "0.00")
+                                        netto(lp) = netto(lp) - Format(rvat.WartoscS("netto") - IIf(typ.Skrot = "FM" Or typ.Skrot = "KFM", CDec(Format(rvat.WartoscS("brutto_zakup") / (1 + vatw(lp)), "0.00")), 0), "0.00")
+                                        kwota_vat(lp) = kwota_vat(lp) - Format(rvat.WartoscS("netto") * vatw(lp) - IIf(typ.Skrot = "FM" Or typ.Skrot = "KFM", CDec(Format(CDec(Format(rvat.WartoscS("brutto_zakup") / (1 + vatw(lp)), "0.00")) * vatw(lp), "0.00")), 0), "0.00")
                                         brutto(lp) = brutto(lp) - Format(rvat.WartoscS("netto") * (1 + vatw(lp)) - IIf(typ.Skrot = "FM" Or typ.Skrot = "KFM", rvat.WartoscS("brutto_zakup"), 0), "0.00")
                                     Else
                                         netto(lp) = netto(lp) - CDec(Format((rvat.WartoscS("brutto") - IIf(typ.Skrot = "FM" Or typ.Skrot = "KFM", rvat.WartoscS("brutto_zakup"), 0)) / (1 + vatw(lp)), "0.00"))
@@ -1556,8 +1556,8 @@ nastepny1:
                                 End If
                             Else
                                 If dok.WartoscI("nettoczybrutto") = 0 Then
-                                    netto(lp) = netto(lp) + (rvat.WartoscS("netto") - IIf(typ.Skrot = "FM" Or typ.Skrot = "KFM", CDec(Format(CDec(Format(rvat.WartoscS("brutto_zakup") / (1 + vatw(lp)), "0.00")) * vatw(lp), "0.00")), 0))
-                                    kwota_vat(lp) = kwota_vat(lp) + (rvat.WartoscS("netto") * vatw(lp) - IIf(typ.Skrot = "FM" Or typ.Skrot = "KFM", CDec(Format(rvat.WartoscS("brutto_zakup") / (1 + vatw(lp)), "0.00")), 0))
+                                    netto(lp) = netto(lp) + (rvat.WartoscS("netto") - IIf(typ.Skrot = "FM" Or typ.Skrot = "KFM", CDec(Format(rvat.WartoscS("brutto_zakup") / (1 + vatw(lp)), "0.00")), 0))
+                                    kwota_vat(lp) = kwota_vat(lp) + (rvat.WartoscS("netto") * vatw(lp) - IIf(typ.Skrot = "FM" Or typ.Skrot = "KFM", CDec(Format(CDec(Format(rvat.WartoscS("brutto_zakup") / (1 + vatw(lp)), "0.00")) * vatw(lp), "0.00")), 0))
                                     brutto(lp) = brutto(lp) + (rvat.WartoscS("netto") * (1 + vatw(lp)) - IIf(typ.Skrot = "FM" Or typ.Skrot = "KFM", rvat.WartoscS("brutto_zakup"), 0))
                                 Else
                                     netto(lp) = netto(lp) + CDec(Format((rvat.WartoscS("brutto") - IIf(typ.Skrot = "FM" Or typ.Skrot = "KFM", rvat.WartoscS("brutto_zakup"), 0)) / (1 + vatw(lp)), "0.00"))
@@ -1606,8 +1606,8 @@ nastepny1:
                                     End If
                                 Else
                                     If dok.WartoscI("nettoczybrutto") = 0 Then
-                                        netto(lp) = netto(lp) - (rvat.WartoscS("netto") - IIf(typ.Skrot = "FM" Or typ.Skrot = "KFM", CDec(Format(CDec(Format(rvat.WartoscS("brutto_zakup") / (1 + vatw(lp)), "0.00")) * vatw(lp), "0.00")), 0))
-                                        kwota_vat(lp) = kwota_vat(lp) - (rvat.WartoscS("netto") * vatw(lp) - IIf(typ.Skrot = "FM" Or typ.Skrot = "KFM", CDec(Format(rvat.WartoscS("brutto_zakup") / (1 + vatw(lp)), "0.00")), 0))
+                                        netto(lp) = netto(lp) - (rvat.WartoscS("netto") - IIf(typ.Skrot = "FM" Or typ.Skrot = "KFM", CDec(Format(rvat.WartoscS("brutto_zakup") / (1 + vatw(lp)), "0.00")), 0))
+                                        kwota_vat(lp) = kwota_vat(lp) - (rvat.WartoscS("netto") * vatw(lp) - IIf(typ.Skrot = "FM" Or typ.Skrot = "KFM", CDec(Format(CDec(Format(rvat.WartoscS("brutto_zakup") / (1 + vatw(lp)), "0.00")) * vatw(lp), "0.00")), 0))
                                         brutto(lp) = brutto(lp) - (rvat.WartoscS("netto") * (1 + vatw(lp)) - IIf(typ.Skrot = "FM" Or typ.Skrot = "KFM", rvat.WartoscS("brutto_zakup"), 0))
                                     Else
                                         netto(lp) = netto(lp) - CDec(Format((rvat.WartoscS("brutto") - IIf(typ.Skrot = "FM" Or typ.Skrot = "KFM", rvat.WartoscS("brutto_zakup"), 0)) / (1 + vatw(lp)), "0.00"))
@@ -1708,7 +1708,7 @@ nastepny:
                 End If
 
                 If t.CzyJest("KFZ") Then
-                    rek.otworzRs("select id,brutto from dok where brutto<0 and typ=" & t.Id)
+                    rek.otworzRs("select count(id) as l from dok where brutto<0 and typ=" & t.Id)
                     pr.SetValue(0)
                     pr.SetMax(rek.WartoscI("l") + 5)
                     rek.otworzRs("select id,brutto from dok where brutto<0 and typ=" & t.Id)
