@@ -20,12 +20,14 @@ Partial Public Class frmGlo
         mTowar = New frmTowar(mBaza, Me)
         ' The owner here is mDanePodstawowe._MDI, not Me as in the other dialogs.
         mTowar.ShowDialog(mDanePodstawowe._MDI)
+        mTowar.Dispose()
     End Sub
 
     Private Sub mnuKontrahent_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuKontrahent.Click
         Dim mKontrahenci As frmKontrahent
         mKontrahenci = New frmKontrahent(mBaza, Me)
         mKontrahenci.ShowDialog(Me)
+        mKontrahenci.Dispose()
     End Sub
 
     Private Sub mnuListaKon_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuListaKon.Click
@@ -482,6 +484,7 @@ Partial Public Class frmGlo
         End Try
         Request.Abort()
         Response.Close()
+        Return True
 
     End Function
 
@@ -524,16 +527,24 @@ Partial Public Class frmGlo
                 mListaTowarow = Nothing
                 GC.Collect()
                 GC.WaitForPendingFinalizers()
-                ' This button always builds frmListaTowarow, whatever the value of
-                ' mDanePodstawowe.Sklep.
-                mListaTowarow = New frmListaTowarow(mBaza, Me)
+                ' mDanePodstawowe.Sklep decides which goods list class this button builds,
+                ' as in the menu and toolbar.
+                If mDanePodstawowe.Sklep = 0 Then
+                    mListaTowarow = New frmListaTowarow(mBaza, Me)
+                Else
+                    mListaTowarow = New frmListaTowarow_sklep(mBaza, Me)
+                End If
                 mListaTowarow.MdiParent = Me
                 mListaTowarow.Show()
             End If
             mListaTowarow.Show()
             mListaTowarow.Focus()
         Catch
-            mListaTowarow = New frmListaTowarow(mBaza, Me)
+            If mDanePodstawowe.Sklep = 0 Then
+                mListaTowarow = New frmListaTowarow(mBaza, Me)
+            Else
+                mListaTowarow = New frmListaTowarow_sklep(mBaza, Me)
+            End If
             mListaTowarow.MdiParent = Me
             mListaTowarow.Show()
         End Try
