@@ -185,6 +185,6 @@ Partial Public Class frmGlo
     ''' Nothing as lpString deletes the key, and passing Nothing as lpKeyName deletes the whole
     ''' section. If the file named in lpFileName does not exist, the call creates it.
     ''' </summary>
-    Public Declare Ansi Function WritePrivateProfileString Lib "kernel32" Alias "WritePrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpString As String, ByVal lpFileName As String) As Long
+    Public Declare Ansi Function WritePrivateProfileString Lib "kernel32" Alias "WritePrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpString As String, ByVal lpFileName As String) As Integer
 
 End Class
