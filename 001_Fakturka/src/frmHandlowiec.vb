@@ -122,6 +122,7 @@ Public Class frmHandlowiec
                     Handlowiec.Nowy()
                     Me.Close()
                 Else
+                    Zapisane = False
                     MsgBox("Handlowiec o skrócie: '" + txtSkrot.Text + "' istniej w bazie. Podaj inny.", MsgBoxStyle.Information)
                     txtSkrot.Focus()
                 End If
@@ -155,6 +156,8 @@ Public Class frmHandlowiec
         ElseIf Asc(e.KeyChar) = 13 Then
             e.Handled = True
             btZapisz.Focus()
+        Else
+            e.Handled = True
         End If
     End Sub
 
