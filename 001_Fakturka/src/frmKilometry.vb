@@ -16,7 +16,7 @@ Public Class frmKilometry
     Dim Glo
 
     ''' <summary>
-    ''' Fills the vehicle and route lists. If loading fails, the empty Catch leaves that list empty
+    ''' Fills the vehicle and route lists. If loading fails, the Catch leaves that list empty
     ''' and the dialog still opens. ID starts at 0, which means a new record.
     ''' </summary>
     Public Sub New(ByVal Baza As cBaza, ByVal gl As Object)
@@ -51,6 +51,8 @@ Public Class frmKilometry
             cbSam.ValueMember = "ShortName"
 
         Catch
+            cbSam.DataSource = Nothing
+            cbSam.Items.Clear()
         End Try
 
 
@@ -72,6 +74,8 @@ Public Class frmKilometry
             cbTrasa.DisplayMember = "LongName"
             cbTrasa.ValueMember = "ShortName"
         Catch
+            cbTrasa.DataSource = Nothing
+            cbTrasa.Items.Clear()
         End Try
         'dla kolejnej listy - kierowcy nie ma bo on jest tylko jeden.
         ID = 0
@@ -246,6 +250,7 @@ Public Class frmKilometry
     Private Sub btZapisz_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btZapisz.Click
         ' Saving is allowed only when the last check left no messages. lblOpis holds those
         ' messages.
+        przepiszOpis()
         If lblOpis.Text = "" Then
             Zapisane = True
 
