@@ -354,7 +354,9 @@ Public Class frmKontrahent
             ' The key filter on txtRabat accepts only digits, one minus sign and one Przecinek
             ' character, so the text here is limited to those.
             If Me.txtRabat.Text <> "" Then
-                Kontrahent.Rabat = CDec(Me.txtRabat.Text)
+                Dim dRabat As Decimal
+                If Not Decimal.TryParse(Me.txtRabat.Text, dRabat) Then dRabat = 0
+                Kontrahent.Rabat = dRabat
             Else
                 Kontrahent.Rabat = 0
             End If
@@ -380,6 +382,7 @@ Public Class frmKontrahent
                     mId_insert = Kontrahent.Id_insert
                     Me.Close()
                 Else
+                    Me.Zapisane = False
                     MsgBox("Kontrahent o kodzie: '" & Me.txtKod.Text & "' istniej w bazie. Podaj inny.", MsgBoxStyle.Information)
                     Me.txtKod.Focus()
                 End If
