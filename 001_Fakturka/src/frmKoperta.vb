@@ -245,6 +245,7 @@ Public Class frmKoperta
             ' printer button so it cannot be changed twice.
             If WyborDrukarki Then
                 PrintDialog2 = New PrintDialog
+                pd = PrintDialog2
                 PrintDialog2.Document = _PDoc
                 PrintDialog2.AllowPrintToFile = False
                 ' Cancel here or in page setup leaves without saving any setting or printing.
@@ -381,6 +382,7 @@ Public Class frmKoperta
             Dim PrintDialog2 As PrintDialog
             If WyborDrukarki Then
                 PrintDialog2 = New PrintDialog
+                pd = PrintDialog2
                 PrintDialog2.Document = _PDoc
                 PrintDialog2.AllowPrintToFile = False
                 Select Case PrintDialog2.ShowDialog
@@ -520,6 +522,8 @@ Public Class frmKoperta
         _bodySmallFont.Dispose()
         _tabelkaFont.Dispose()
         _SmallFont.Dispose()
+        _bigFont.Dispose()
+        _Font.Dispose()
     End Sub
   
 
