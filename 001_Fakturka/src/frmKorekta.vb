@@ -245,27 +245,27 @@ Public Class frmKorekta
                 If mCzyWalutowy = True Then
                     If cbCzyBrutto.SelectedIndex = 1 Then
                         grid.Item(licznik, 14) = CDec(Format(grid.Item(licznik, 12) * grid.Item(licznik, 5), "0.00"))
-                        grid.Item(licznik, 13) = grid.Item(licznik, 14) - CDec(Format(grid.Item(licznik, 14) * CDec(txtKurs.Text) - (grid.Item(licznik, 14) * CDec(txtKurs.Text)) / (1 + grid.Item(licznik, 1)), "0.00"))
+                        grid.Item(licznik, 13) = grid.Item(licznik, 14) - CDec(Format(CDec(Format(grid.Item(licznik, 14) * CDec(txtKurs.Text) - (grid.Item(licznik, 14) * CDec(txtKurs.Text)) / (1 + grid.Item(licznik, 1)), "0.00")) / CDec(txtKurs.Text), "0.00"))
                         Vat = Vat - CDec(Format(grid.Item(licznik, 14) * CDec(txtKurs.Text) - (grid.Item(licznik, 14) * CDec(txtKurs.Text)) / (1 + grid.Item(licznik, 1)), "0.00"))
-                        Netto = Netto - (grid.Item(licznik, 14) - CDec(Format(grid.Item(licznik, 14) * CDec(txtKurs.Text) - (grid.Item(licznik, 14) * CDec(txtKurs.Text)) / (1 + grid.Item(licznik, 1)), "0.00")))
+                        Netto = Netto - (grid.Item(licznik, 14) - CDec(Format(CDec(Format(grid.Item(licznik, 14) * CDec(txtKurs.Text) - (grid.Item(licznik, 14) * CDec(txtKurs.Text)) / (1 + grid.Item(licznik, 1)), "0.00")) / CDec(txtKurs.Text), "0.00")))
                         Brutto = Brutto - grid.Item(licznik, 14)
-                        grid.Item(licznik, 13) = grid.Item(licznik, 14) - CDec(Format(grid.Item(licznik, 14) * CDec(txtKurs.Text) - (grid.Item(licznik, 14) * CDec(txtKurs.Text)) / (1 + grid.Item(licznik, 1)), "0.00"))
+                        grid.Item(licznik, 13) = grid.Item(licznik, 14) - CDec(Format(CDec(Format(grid.Item(licznik, 14) * CDec(txtKurs.Text) - (grid.Item(licznik, 14) * CDec(txtKurs.Text)) / (1 + grid.Item(licznik, 1)), "0.00")) / CDec(txtKurs.Text), "0.00"))
                     Else
                         grid.Item(licznik, 13) = CDec(Format(grid.Item(licznik, 11) * grid.Item(licznik, 5), "0.00"))
-                        grid.Item(licznik, 14) = grid.Item(licznik, 13) + CDec(Format(grid.Item(licznik, 13) * grid.Item(licznik, 1) * CDec(txtKurs.Text), "0.00"))
+                        grid.Item(licznik, 14) = grid.Item(licznik, 13) + CDec(Format(CDec(Format(grid.Item(licznik, 13) * grid.Item(licznik, 1) * CDec(txtKurs.Text), "0.00")) / CDec(txtKurs.Text), "0.00"))
                         Vat = Vat - CDec(Format(grid.Item(licznik, 13) * grid.Item(licznik, 1) * CDec(txtKurs.Text), "0.00"))
                         Netto = Netto - grid.Item(licznik, 13)
-                        Brutto = Brutto - (grid.Item(licznik, 13) + CDec(Format(grid.Item(licznik, 13) * grid.Item(licznik, 1) * CDec(txtKurs.Text), "0.00")))
-                        grid.Item(licznik, 14) = grid.Item(licznik, 13) + CDec(Format(grid.Item(licznik, 13) * grid.Item(licznik, 1) * CDec(txtKurs.Text), "0.00"))
+                        Brutto = Brutto - (grid.Item(licznik, 13) + CDec(Format(CDec(Format(grid.Item(licznik, 13) * grid.Item(licznik, 1) * CDec(txtKurs.Text), "0.00")) / CDec(txtKurs.Text), "0.00")))
+                        grid.Item(licznik, 14) = grid.Item(licznik, 13) + CDec(Format(CDec(Format(grid.Item(licznik, 13) * grid.Item(licznik, 1) * CDec(txtKurs.Text), "0.00")) / CDec(txtKurs.Text), "0.00"))
                     End If
                 Else
                     If cbCzyBrutto.SelectedIndex = 1 Then
-                        grid.Item(licznik, 13) = CDec(Format(grid.Item(licznik, 11) * grid.Item(licznik, 5), "0.00"))
-                        grid.Item(licznik, 14) = grid.Item(licznik, 13) + CDec(Format(grid.Item(licznik, 13) * grid.Item(licznik, 1), "0.00"))
-                        Vat = Vat - CDec(Format(grid.Item(licznik, 13) * grid.Item(licznik, 1), "0.00"))
-                        Netto = Netto - grid.Item(licznik, 13)
-                        Brutto = Brutto - (grid.Item(licznik, 13) + CDec(Format(grid.Item(licznik, 13) * grid.Item(licznik, 1), "0.00")))
-                        grid.Item(licznik, 14) = grid.Item(licznik, 13) + CDec(Format(grid.Item(licznik, 13) * grid.Item(licznik, 1), "0.00"))
+                        grid.Item(licznik, 14) = CDec(Format(grid.Item(licznik, 12) * grid.Item(licznik, 5), "0.00"))
+                        grid.Item(licznik, 13) = grid.Item(licznik, 14) - CDec(Format(grid.Item(licznik, 14) - (grid.Item(licznik, 14) / (1 + grid.Item(licznik, 1))), "0.00"))
+                        Vat = Vat - CDec(Format(grid.Item(licznik, 14) - (grid.Item(licznik, 14) / (1 + grid.Item(licznik, 1))), "0.00"))
+                        Netto = Netto - (grid.Item(licznik, 14) - CDec(Format(grid.Item(licznik, 14) - (grid.Item(licznik, 14) / (1 + grid.Item(licznik, 1))), "0.00")))
+                        Brutto = Brutto - grid.Item(licznik, 14)
+                        grid.Item(licznik, 13) = grid.Item(licznik, 14) - CDec(Format(grid.Item(licznik, 14) - (grid.Item(licznik, 14) / (1 + grid.Item(licznik, 1))), "0.00"))
                     Else
                         grid.Item(licznik, 13) = CDec(Format(grid.Item(licznik, 11) * grid.Item(licznik, 5), "0.00"))
                         grid.Item(licznik, 14) = grid.Item(licznik, 13) + CDec(Format(grid.Item(licznik, 13) * grid.Item(licznik, 1), "0.00"))
