@@ -26,9 +26,9 @@ Partial Public Class frmListaDok
                 End If
                 Glo.mDokument.Wywolanie = Me
                 Glo.mDokument.MdiParent = _MDI
-                ' An open document window that already has a nonzero ID keeps it. The selected row
-                ' is used only when the window's ID is 0.
-                If Glo.mDokument.ID = 0 Then Glo.mDokument.ID = Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))
+                ' The document window always takes the ID of the selected row, even if it already
+                ' has another document loaded.
+                Glo.mDokument.ID = Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))
                 Glo.mDokument.Show()
                 Glo.mDokument.Odpal()
                 Glo.mDokument.Dok_na_RUP()
@@ -69,9 +69,7 @@ Partial Public Class frmListaDok
                 End If
                 Glo.mDokument.Wywolanie = Me
                 Glo.mDokument.MdiParent = _MDI
-                If Glo.mDokument.ID = 0 Then
-                    Glo.mDokument.ID = Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))
-                End If
+                Glo.mDokument.ID = Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))
                 Glo.mDokument.Show()
                 Glo.mDokument.Odpal()
                 Glo.mDokument.Dok_na_fm()
@@ -92,8 +90,7 @@ Partial Public Class frmListaDok
 
     ''' <summary>
     ''' Opens the shared document window on the selected row's document, as the "na podstawie"
-    ''' menus above do before turning it into another kind. A window that already has a nonzero ID
-    ''' keeps it.
+    ''' menus above do before turning it into another kind.
     ''' </summary>
     Private Sub OtworzNaPodstawie()
         Try
@@ -104,7 +101,7 @@ Partial Public Class frmListaDok
             End If
             Glo.mDokument.Wywolanie = Me
             Glo.mDokument.MdiParent = _MDI
-            If Glo.mDokument.ID = 0 Then Glo.mDokument.ID = Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))
+            Glo.mDokument.ID = Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))
             Glo.mDokument.Show()
             Glo.mDokument.Odpal()
         Catch
@@ -401,12 +398,14 @@ Partial Public Class frmListaDok
         If typD.Skrot = "ZAM" Then
             Dim oplac As New frmZaliczka(mBaza, Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0)), 0)
             oplac.ShowDialog()
+            oplac.Dispose()
             ' ShowDialog blocks until the payment window closes, so the grid reloads only after
             ' the payment is stored.
             Odswierz()
         Else
             Dim oplac As New frmOplac(mBaza, CLng(Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))), Glo)
             oplac.ShowDialog()
+            oplac.Dispose()
             Odswierz()
         End If
 
