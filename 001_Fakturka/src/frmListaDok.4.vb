@@ -139,14 +139,14 @@ Partial Public Class frmListaDok
             Dim dok As New cDok(mBaza)
             dok.CzyJest(Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0)))
             ' The document being deleted is itself a correction. The original's korekta field is
-            ' cleared first, so the original no longer counts as corrected.
+            ' cleared once the correction is deleted, so the original no longer counts as corrected.
             If dok.Skorygowany <> 0 Then
                 Dim mSql1 As String
                 mSql1 = "update dok set korekta='" & 0 & "' "
                 mSql1 = mSql1 & " where id=" & dok.Skorygowany
-                ' This update runs before Usun. It is not undone if Usun returns False.
-                mBaza.wykonajSQL(mSql1)
+                ' This update runs only when Usun returns True.
                 If dok.Usun(Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))) Then
+                    mBaza.wykonajSQL(mSql1)
                     NoweDane()
                 End If
             Else
@@ -241,9 +241,7 @@ Partial Public Class frmListaDok
                 End If
                 korekta.Wywolanie = Me
                 korekta.MdiParent = mDanePodstawowe._MDI
-                ' The ID is assigned only when zero. A correction form that is already open keeps
-                ' its current document instead of switching to the selected row.
-                If korekta.ID = 0 Then korekta.ID = Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))
+                korekta.ID = Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))
                 korekta.Show()
                 korekta.Odpal()
                 korekta.Focus()
@@ -264,8 +262,7 @@ Partial Public Class frmListaDok
                 End If
                 Glo.mDokument.Wywolanie = Me
                 Glo.mDokument.MdiParent = mDanePodstawowe._MDI
-                ' As above, an already-open document form keeps the document it was showing.
-                If Glo.mdokument.id = 0 Then Glo.mDokument.ID = Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))
+                Glo.mDokument.ID = Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))
                 Glo.mDokument.Show()
                 Glo.mdokument.odpal()
                 Glo.mDokument.Focus()
@@ -332,9 +329,9 @@ Partial Public Class frmListaDok
         If e.KeyCode = Keys.Up And _
             Tabelka.CurrentRowIndex = 0 _
         Then Tabelka.Select(0)
-        If e.KeyCode = Keys.Down And _
-            Tabelka.CurrentRowIndex = myDataSet.Tables.Count - 1 _
-         Then Tabelka.Select(myDataSet.Tables.Count - 1)
+        If e.KeyCode = Keys.Down And Tabelka.CurrentRowIndex >= 0 And _
+            Tabelka.CurrentRowIndex = Tabelka.BindingContext(Tabelka.DataSource, Tabelka.DataMember).Count - 1 _
+         Then Tabelka.Select(Tabelka.BindingContext(Tabelka.DataSource, Tabelka.DataMember).Count - 1)
 
     End Sub
 #End Region
