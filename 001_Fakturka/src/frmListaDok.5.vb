@@ -157,9 +157,9 @@ Partial Public Class frmListaDok
             korekta.Wywolanie = Me
 
             korekta.MdiParent = _MDI
-            ' The ID is only set while it is still 0, so a reused correction window keeps the
-            ' document it already holds. The Catch path always sets it from the selected row.
-            If korekta.ID = 0 Then korekta.ID = Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))
+            ' The ID is always set from the selected row, so a reused correction window loads the
+            ' selected document. The Catch path also sets it from the selected row.
+            korekta.ID = Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))
             korekta.Show()
             ' Skorygowany is used as a condition here, so any nonzero value counts as True.
             If MKorekta.Skorygowany Then
