@@ -298,9 +298,9 @@ Partial Public Class frmListaDok
                 End If
                 Glo.mDokument.Wywolanie = Me
                 Glo.mDokument.MdiParent = mDanePodstawowe._MDI
-                ' The selected row's id is used only when the form has no id yet; an already
-                ' loaded form keeps its own.
-                If Glo.mDokument.ID = 0 Then Glo.mDokument.ID = Val(Tabelka(Tabelka.CurrentRowIndex, 0))
+                ' The selected row's id is always loaded, replacing any document already open in
+                ' the form.
+                Glo.mDokument.ID = Val(Tabelka(Tabelka.CurrentRowIndex, 0))
                 Glo.mDokument.Show()
                 Glo.mDokument.Odpal()
                 Glo.mDokument.Dok_na_FV()
