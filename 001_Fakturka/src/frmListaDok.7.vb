@@ -23,9 +23,9 @@ Partial Public Class frmListaDok
             End If
             Glo.mDokumentGw.Wywolanie = Me
             Glo.mDokumentGw.MdiParent = mDanePodstawowe._MDI
-            ' A form that is still open keeps the document it already shows. ID is taken from the
-            ' row only while it is still 0.
-            If Glo.mDokumentGw.ID = 0 Then
+            ' A form that is still open is switched to the selected row's document. ID is taken
+            ' from the row whenever it differs.
+            If Glo.mDokumentGw.ID <> Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0)) Then
                 Glo.mDokumentGw.ID = Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))
             End If
             Glo.mDokumentGw.Show()
@@ -115,8 +115,9 @@ Partial Public Class frmListaDok
                         Me.mnuFakturaKoncowa.Visible = True
                     End If
                 Else
-                    ' Restores the label that a previous ZAM row may have changed.
+                    ' Restores the label and visibility that a previous ZAM row may have changed.
                     Me.mnuFakturaKoncowa.Visible = False
+                    Me.mnuOplac.Visible = True
                     Me.mnuOplac.Text = "Opłać"
                 End If
             End If
