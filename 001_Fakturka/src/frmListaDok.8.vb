@@ -252,11 +252,11 @@ Partial Public Class frmListaDok
                 rs.Open("select id,nazwa,wyst as data,termin,nazwak as kontrahent, nip,brutto,IIf(IsNull([zaplacony]), 'Nie',IIf(([zaplacony]=1), 'Tak','Nie' ) ) as rozl,korekta,skorygowany,pesel,indeks,typ,iskoncowa from dok " & _
                             " where typ in (" & wkvID & ") " & sql2 & " order by wyst desc,id desc, nr desc  ", Glo.conect)
 
-            ' zaplacony=0 does not match NULL, so rows whose zaplacony is NULL are not listed
-            ' here, even though the rozl column would show them as 'Nie'.
+            ' Rows whose zaplacony is NULL are listed here too, as the rozl column shows them
+            ' as 'Nie'.
             Case "Nierozliczone"
                 rs.Open("select id,nazwa,wyst as data,termin,nazwak as kontrahent, nip,brutto,IIf(IsNull([zaplacony]), 'Nie',IIf(([zaplacony]=1), 'Tak','Nie' ) ) as rozl,korekta,skorygowany,pesel,indeks,typ,iskoncowa from dok " & _
-                        " where typ in (select id from typdok where rodzaj=0) and zaplacony=0 " & sql2 & " order by wyst desc,id desc, nr desc  ", Glo.conect)
+                        " where typ in (select id from typdok where rodzaj=0) and (zaplacony=0 or zaplacony is null) " & sql2 & " order by wyst desc,id desc, nr desc  ", Glo.conect)
 
             ' Only rows whose wyst equals today's date literal exactly are matched.
             Case "Dzisiaj"
