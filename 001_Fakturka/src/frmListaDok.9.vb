@@ -269,6 +269,8 @@ Partial Public Class frmListaDok
         _bodySmallFont.Dispose()
         _tabelkaFont.Dispose()
         _SmallFont.Dispose()
+        _bigFont.Dispose()
+        _Font.Dispose()
     End Sub
 
     Private Function getCurrentY(ByVal currentLine As Long, ByVal topMargin As Decimal, ByVal fontHeight As Decimal) As Decimal
@@ -282,6 +284,7 @@ Partial Public Class frmListaDok
         fmt.Alignment = StringAlignment.Center
         fmt.LineAlignment = StringAlignment.Center
         g.DrawString(t, f, b, rect, fmt)
+        fmt.Dispose()
     End Sub
 
 
@@ -291,6 +294,7 @@ Partial Public Class frmListaDok
         fmt.Alignment = StringAlignment.Near
         fmt.LineAlignment = StringAlignment.Near
         g.DrawString(t, f, b, rect, fmt)
+        fmt.Dispose()
     End Sub
 
 
@@ -319,9 +323,8 @@ Partial Public Class frmListaDok
 
                 Glo.mDokument.Wywolanie = Me
                 Glo.mDokument.MdiParent = mDanePodstawowe._MDI
-                ' A window that already has a document keeps its own ID; only an empty one takes
-                ' the selected row's id.
-                If Glo.mDokument.ID = 0 Then Glo.mDokument.ID = Val(Me.Tabelka.Item(Me.Tabelka.CurrentRowIndex, 0))
+                ' The window always takes the selected row's id.
+                Glo.mDokument.ID = Val(Me.Tabelka.Item(Me.Tabelka.CurrentRowIndex, 0))
 
                 Glo.mDokument.Show()
                 Glo.mDokument.Odpal()
