@@ -148,11 +148,7 @@ Public Class frmListaDokGw
 			Glo.mDokumentgw.Wywolanie = Me
 			Glo.mDokumentgw.MdiParent = mDanePodstawowe._MDI
 
-			' An editor that already holds a document keeps it. A new one gets the selected id
-			' from the check above, and otherwise here.
-			If (Glo.mdokumentgw.id = 0) Then
-				Glo.mDokumentgw.ID = Val(Tabelka(Tabelka.CurrentRowIndex, 0))
-			End If
+			Glo.mDokumentgw.ID = Val(Tabelka(Tabelka.CurrentRowIndex, 0))
 
 			Glo.mDokumentgw.Show()
 			Glo.mdokumentgw.odpal()
@@ -197,8 +193,8 @@ Public Class frmListaDokGw
 			End If
 		End If
 		If e.KeyCode = System.Windows.Forms.Keys.Down Then
-			If Tabelka.CurrentRowIndex = myDataSet.Tables.Count - 1 Then
-				Tabelka.Select(myDataSet.Tables.Count - 1)
+			If Tabelka.CurrentRowIndex >= 0 And Tabelka.CurrentRowIndex = myDataSet.Tables("Customers").DefaultView.Count - 1 Then
+				Tabelka.Select(myDataSet.Tables("Customers").DefaultView.Count - 1)
 			End If
 		End If
 	End Sub
@@ -209,11 +205,23 @@ Public Class frmListaDokGw
 		' Single quotes are doubled so the text stays inside the RowFilter string literal. For
 		' example, O'Neil becomes O''Neil. nip and nazwa match as prefixes, and kontrahent matches
 		' anywhere in the text.
-		Dim szukanyTekst As String = Replace(lbSzukaj.Text, "'", "''")
+		Dim szukanyTekst As String = Replace(WzorLike(lbSzukaj.Text), "'", "''")
 		myDataSet.Tables("Customers").DefaultView.RowFilter = "nip like '" & szukanyTekst & "%' or nazwa like '" & szukanyTekst & "%' or kontrahent like '%" & szukanyTekst & "%'"
 
 		Tabelka.DataSource = myDataSet.Tables("Customers").DefaultView
 	End Sub
+
+	Private Function WzorLike(ByVal tekst As String) As String
+		Dim wynik As New System.Text.StringBuilder
+		For Each c As Char In tekst
+			If c = "*"c OrElse c = "%"c OrElse c = "["c OrElse c = "]"c Then
+				wynik.Append("[").Append(c).Append("]")
+			Else
+				wynik.Append(c)
+			End If
+		Next
+		Return wynik.ToString()
+	End Function
 
 
 	Private Sub Tabelka_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Tabelka.DoubleClick
@@ -231,8 +239,7 @@ Public Class frmListaDokGw
 			End If
 			Glo.mDokumentgw.Wywolanie = Me
 			Glo.mDokumentgw.MdiParent = mDanePodstawowe._MDI
-			' Unlike EdytujC, double-click always loads the selected row's id into the shared
-			' editor.
+			' Double-click always loads the selected row's id into the shared editor.
 			Glo.mDokumentgw.ID = Val(Tabelka(Tabelka.CurrentRowIndex, 0))
 			Glo.mDokumentgw.Show()
 			Glo.mDokumentGw.Focus()
@@ -360,11 +367,11 @@ Public Class frmListaDokGw
 		dok.CzyJest(Val(Tabelka(Tabelka.CurrentRowIndex, 0)))
 		If dok.Zaplacony = True Then
 			s = "update dok set zaplacony='" & 0 & "' "
-			Tabelka(Tabelka.CurrentRowIndex, 7) = 0
+			If Tabelka.TableStyles(0).GridColumnStyles.Count > 7 Then Tabelka(Tabelka.CurrentRowIndex, 7) = 0
 			s &= " where id=" & dok.Id
 		Else
 			s = "update dok set zaplacony='" & 1 & "' "
-			Tabelka(Tabelka.CurrentRowIndex, 7) = 1
+			If Tabelka.TableStyles(0).GridColumnStyles.Count > 7 Then Tabelka(Tabelka.CurrentRowIndex, 7) = 1
 			s &= " where id=" & dok.Id
 		End If
 		mBaza.wykonajSQL(s)
@@ -699,12 +706,14 @@ Public Class frmListaDokGw
 		Html &= "</td>"
 		Html &= "</tr>"
 		Dim i As Long
+		Dim wTym As Boolean
 		For i = 1 To suma.Length
 			If suma(i - 1) <> 0 Then
 				Html &= "<tr>"
 				Html &= "<td colspan=8 align=right>"
-				If i = 1 Then
+				If Not wTym Then
 					Html &= "W tym"
+					wTym = True
 				End If
 				Html &= "</td>"
 				Html &= "<td align=right>" & Format(suma(i - 1), "##,##0.00") & "</td>"
@@ -735,7 +744,7 @@ Public Class frmListaDokGw
 		Html &= "</tr>"
 		Html &= "<tr>"
 		Html &= "<td colspan=2><font class=text_opis>"
-		If dok.Zaplacono >= 0 Then
+		If dok.Brutto - dok.Zaplacono >= 0 Then
 			Html &= "Pozostało do zapłaty: </font>" & Format(dok.Brutto - dok.Zaplacono, "##,##0.00 zł")
 		Else
 			Html &= "Pozostało do zwrotu: </font>" & Format(-(dok.Brutto - dok.Zaplacono), "##,##0.00 zł")
@@ -807,7 +816,7 @@ Public Class frmListaDokGw
 		' Gross is netto plus the VAT already rounded to two decimals. This keeps each row's gross
 		' equal to its printed netto plus printed VAT. For example, a VAT of 2.3115 prints as 2.31
 		' and adds 2.31.
-		Html &= "<td width=10% style=border:0; align=right>" & Format(Convert.ToSingle(Poz.Netto) + CSng(Format((Poz.Vatw * Poz.Netto), "0.00")), "##,##0.00") & "</td>"
+		Html &= "<td width=10% style=border:0; align=right>" & Format(Convert.ToDecimal(Poz.Netto) + CDec(Format((Poz.Vatw * Poz.Netto), "0.00")), "##,##0.00") & "</td>"
 		Dim j As Long
 		Dim jest As Boolean
 		' Looks for an existing total for this VAT rate name. If none matches, the loop ends with
@@ -852,7 +861,7 @@ Public Class frmListaDokGw
 		Html &= "<td width=7% style=border:0; align=center>" & Pozk.NazwaVat & "</td>"
 		Html &= "<td width=9% style=border:0; align=right>" & Format((Pozk.Vatw * Pozk.Netto), "##,##0.00") & " </td>"
 
-		Html &= "<td width=10% style=border:0; align=right>" & Format(Convert.ToSingle(Pozk.Netto) + CSng(Format((Pozk.Vatw * Pozk.Netto), "0.00")), "##,##0.00") & "</td>"
+		Html &= "<td width=10% style=border:0; align=right>" & Format(Convert.ToDecimal(Pozk.Netto) + CDec(Format((Pozk.Vatw * Pozk.Netto), "0.00")), "##,##0.00") & "</td>"
 		Dim j As Long
 		Dim jest As Boolean
 		' Subtracts the corrected document's positions from the per-rate totals. Pozk is printed
