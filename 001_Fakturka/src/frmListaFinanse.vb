@@ -184,11 +184,7 @@ Handles btUsun.Click
             End If
             Glo.mdokumentFinansowy.Wywolanie = Me
             Glo.mdokumentFinansowy.MdiParent = mDanePodstawowe._MDI
-            ' An open window that already holds a document keeps its ID here. The ID is written
-            ' only when it holds none.
-            If Glo.mdokumentFinansowy.id = 0 Then
-                Glo.mdokumentFinansowy.ID = Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))
-            End If
+            Glo.mdokumentFinansowy.ID = Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))
 
             Glo.mdokumentFinansowy.Show()
             Glo.mdokumentFinansowy.odpal()
@@ -240,8 +236,8 @@ Handles btUsun.Click
         If e.KeyCode = Keys.Up And Tabelka.CurrentRowIndex = 0 Then
             Tabelka.Select(0)
         End If
-        If e.KeyCode = Keys.Down And Tabelka.CurrentRowIndex = myDataSet.Tables.Count - 1 Then
-            Tabelka.Select(myDataSet.Tables.Count - 1)
+        If e.KeyCode = Keys.Down And Tabelka.CurrentRowIndex = myDataSet.Tables("Customers").DefaultView.Count - 1 Then
+            Tabelka.Select(myDataSet.Tables("Customers").DefaultView.Count - 1)
         End If
     End Sub
 
@@ -250,7 +246,7 @@ Handles btUsun.Click
 
         Dim pol As String = "nazwa"
         ' Quotes are doubled so a ' typed by the user does not break the filter expression.
-        Dim tekst As String = Replace(lbSzukaj.Text, "'", "''")
+        Dim tekst As String = Replace(EscapeLike(lbSzukaj.Text), "'", "''")
         ' Number and description match from the start, while the contractor matches anywhere. For
         ' example, "ab" finds number "ab12" and contractor "xaby".
         myDataSet.Tables("Customers").DefaultView.RowFilter = "opis like '" & tekst & "%' or nazwa like '" & tekst & "%' or kontrahent like '%" & tekst & "%'"
@@ -258,6 +254,18 @@ Handles btUsun.Click
         Tabelka.DataSource = myDataSet.Tables("Customers").DefaultView
 
     End Sub
+
+    Private Function EscapeLike(ByVal s As String) As String
+        Dim sb As New System.Text.StringBuilder
+        For Each c As Char In s
+            If c = "*"c Or c = "%"c Or c = "["c Or c = "]"c Then
+                sb.Append("[").Append(c).Append("]")
+            Else
+                sb.Append(c)
+            End If
+        Next
+        Return sb.ToString()
+    End Function
 
     Private Sub Tabelka_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Tabelka.DoubleClick
         If Tabelka.CurrentRowIndex < 0 Then Exit Sub
@@ -277,8 +285,7 @@ Handles btUsun.Click
             End If
             Glo.mdokumentFinansowy.Wywolanie = Me
             Glo.mdokumentFinansowy.MdiParent = mDanePodstawowe._MDI
-            ' Unlike EdytujC, the double-click always loads the clicked document into the shared
-            ' window.
+            ' The double-click always loads the clicked document into the shared window.
             Glo.mdokumentFinansowy.ID = Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))
 
             Glo.mdokumentFinansowy.Show()
