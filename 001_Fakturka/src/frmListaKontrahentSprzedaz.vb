@@ -144,7 +144,8 @@ Public Class frmListaKontrahentSprzedaz
             DataAdapter2.Fill(myDataSet, rs, "Customers")
             Tabelka.Focus()
             Tabelka.SetDataBinding(myDataSet, "Customers")
-        Catch
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub
@@ -192,8 +193,8 @@ Public Class frmListaKontrahentSprzedaz
                     Tabelka.Select(0)
                 End If
             Case Keys.Down
-                If Tabelka.CurrentRowIndex = myDataSet.Tables.Count - 1 Then
-                    Tabelka.Select(myDataSet.Tables.Count - 1)
+                If Tabelka.CurrentRowIndex = myDataSet.Tables(0).Rows.Count - 1 Then
+                    Tabelka.Select(myDataSet.Tables(0).Rows.Count - 1)
                 End If
             Case Else
         End Select
