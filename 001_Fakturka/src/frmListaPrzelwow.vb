@@ -532,9 +532,7 @@ Public Class frmListaPrzelwow
                         mPrzelew = Nothing
                         mPrzelew = New frmPrzelew(mBaza, Glo)
                     End If
-                    If mPrzelew.ID = 0 Then
-                        mPrzelew.ID = Val(Tabelka(Tabelka.CurrentRowIndex, 0))
-                    End If
+                    mPrzelew.ID = Val(Tabelka(Tabelka.CurrentRowIndex, 0))
                     mPrzelew.ShowDialog(Me)
                 Catch
                     mPrzelew = New frmPrzelew(mBaza, Glo)
@@ -557,9 +555,7 @@ Public Class frmListaPrzelwow
                         mPrzelewUrzad = Nothing
                         mPrzelewUrzad = New frmPrzelewUrzad(mBaza, Glo)
                     End If
-                    If mPrzelewUrzad.ID = 0 Then
-                        mPrzelewUrzad.ID = Val(Tabelka(Tabelka.CurrentRowIndex, 0))
-                    End If
+                    mPrzelewUrzad.ID = Val(Tabelka(Tabelka.CurrentRowIndex, 0))
                     mPrzelewUrzad.ShowDialog(Me)
                 Catch
                     mPrzelewUrzad = New frmPrzelewUrzad(mBaza, Glo)
@@ -584,9 +580,7 @@ Public Class frmListaPrzelwow
                         mPrzelewZUS = Nothing
                         mPrzelewZUS = New frmPrzelewZus(mBaza, Glo)
                     End If
-                    If mPrzelewZUS.ID = 0 Then
-                        mPrzelewZUS.ID = Val(Tabelka(Tabelka.CurrentRowIndex, 0))
-                    End If
+                    mPrzelewZUS.ID = Val(Tabelka(Tabelka.CurrentRowIndex, 0))
                     mPrzelewZUS.ShowDialog(Me)
                 Catch
                     mPrzelewZUS = New frmPrzelewZus(mBaza, Glo)
@@ -595,11 +589,11 @@ Public Class frmListaPrzelwow
                 End Try
                 If mPrzelewZUS.Zapisane Then
                     Tabelka(Tabelka.CurrentRowIndex, 1) = mPrzelewZUS.Data
-                    Tabelka(Tabelka.CurrentRowIndex, 6) = Format(mPrzelewZUS.Kwota, "0.00")
+                    Tabelka(Tabelka.CurrentRowIndex, 5) = Format(mPrzelewZUS.Kwota, "0.00")
                     Tabelka(Tabelka.CurrentRowIndex, 2) = mPrzelewZUS.Rachunek
                     Tabelka(Tabelka.CurrentRowIndex, 3) = mPrzelewZUS.Deklaracja
                     Tabelka(Tabelka.CurrentRowIndex, 4) = mPrzelewZUS.Nr
-                    Tabelka(Tabelka.CurrentRowIndex, 5) = mPrzelewZUS.Rodzaj
+                    Tabelka(Tabelka.CurrentRowIndex, 6) = mPrzelewZUS.Rodzaj
                     Tabelka(Tabelka.CurrentRowIndex, 7) = mPrzelewZUS.TypWplaty
                 End If
         End Select
@@ -635,7 +629,7 @@ Public Class frmListaPrzelwow
             ' The record is deleted from the database first, while the grid row still exists to
             ' supply its id. Only then is the row removed from the table.
             p.Usun(Val(Tabelka(Tabelka.CurrentRowIndex, 0)))
-            tTabela.Rows.RemoveAt(Tabelka.CurrentRowIndex)
+            tTabela.Rows.Remove(CType(Tabelka.BindingContext(Tabelka.DataSource, Tabelka.DataMember).Current, DataRowView).Row)
         End If
     End Sub
 
@@ -670,9 +664,7 @@ Public Class frmListaPrzelwow
                         mPrzelewUrzad = Nothing
                         mPrzelewUrzad = New frmPrzelewUrzad(mBaza, Glo)
                     End If
-                    If mPrzelewUrzad.ID = 0 Then
-                        mPrzelewUrzad.ID = Val(Tabelka(Tabelka.CurrentRowIndex, 0))
-                    End If
+                    mPrzelewUrzad.ID = Val(Tabelka(Tabelka.CurrentRowIndex, 0))
                     mPrzelewUrzad.ShowDialog(Me)
                 Catch
                     mPrzelewUrzad = New frmPrzelewUrzad(mBaza, Glo)
@@ -695,9 +687,7 @@ Public Class frmListaPrzelwow
                         mPrzelewZUS = Nothing
                         mPrzelewZUS = New frmPrzelewZus(mBaza, Glo)
                     End If
-                    If mPrzelewZUS.ID = 0 Then
-                        mPrzelewZUS.ID = Val(Tabelka(Tabelka.CurrentRowIndex, 0))
-                    End If
+                    mPrzelewZUS.ID = Val(Tabelka(Tabelka.CurrentRowIndex, 0))
                     mPrzelewZUS.ShowDialog(Me)
                 Catch
                     mPrzelewZUS = New frmPrzelewZus(mBaza, Glo)
@@ -706,11 +696,11 @@ Public Class frmListaPrzelwow
                 End Try
                 If mPrzelewZUS.Zapisane Then
                     Tabelka(Tabelka.CurrentRowIndex, 1) = mPrzelewZUS.Data
-                    Tabelka(Tabelka.CurrentRowIndex, 6) = Format(mPrzelewZUS.Kwota, "0.00")
+                    Tabelka(Tabelka.CurrentRowIndex, 5) = Format(mPrzelewZUS.Kwota, "0.00")
                     Tabelka(Tabelka.CurrentRowIndex, 2) = mPrzelewZUS.Rachunek
                     Tabelka(Tabelka.CurrentRowIndex, 3) = mPrzelewZUS.Deklaracja
                     Tabelka(Tabelka.CurrentRowIndex, 4) = mPrzelewZUS.Nr
-                    Tabelka(Tabelka.CurrentRowIndex, 5) = mPrzelewZUS.Rodzaj
+                    Tabelka(Tabelka.CurrentRowIndex, 6) = mPrzelewZUS.Rodzaj
                     Tabelka(Tabelka.CurrentRowIndex, 7) = mPrzelewZUS.TypWplaty
                 End If
         End Select
