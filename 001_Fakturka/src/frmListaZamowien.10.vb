@@ -103,6 +103,8 @@ Partial Public Class frmListaZamowien
         _bodySmallFont.Dispose()
         _tabelkaFont.Dispose()
         _SmallFont.Dispose()
+        _bigFont.Dispose()
+        _Font.Dispose()
     End Sub
 
 
@@ -115,19 +117,21 @@ Partial Public Class frmListaZamowien
     ''' Centres the text both across and down inside rect.
     ''' </summary>
     Private Sub centerText(ByVal g As System.Drawing.Graphics, ByVal t As String, ByVal f As System.Drawing.Font, ByVal b As System.Drawing.Brush, ByVal rect As System.Drawing.RectangleF)
-        Dim sf As New StringFormat
+        Using sf As New StringFormat
         sf.Alignment = StringAlignment.Center
         sf.LineAlignment = StringAlignment.Center
         g.DrawString(t, f, b, rect, sf)
+        End Using
     End Sub
     ''' <summary>
     ''' Draws the text from the top left corner of rect.
     ''' </summary>
     Friend Sub LeftText(ByVal g As System.Drawing.Graphics, ByVal t As String, ByVal f As System.Drawing.Font, ByVal b As System.Drawing.Brush, ByVal rect As System.Drawing.RectangleF)
-        Dim sf As New StringFormat
+        Using sf As New StringFormat
         sf.Alignment = StringAlignment.Near
         sf.LineAlignment = StringAlignment.Near
         g.DrawString(t, f, b, rect, sf)
+        End Using
     End Sub
 
 
@@ -168,9 +172,9 @@ Partial Public Class frmListaZamowien
                 Glo.mDokument.Wywolanie = Me
 
                 Glo.mDokument.MdiParent = mDanePodstawowe._MDI
-                ' A form that already holds a document keeps its ID. Only an empty form takes the
-                ' selected row.
-                If Glo.mDokument.ID = 0 Then Glo.mDokument.ID = Val(Tabelka(Tabelka.CurrentRowIndex, 0))
+                ' The form always takes the selected row's ID, even when it already holds a
+                ' document.
+                Glo.mDokument.ID = Val(Tabelka(Tabelka.CurrentRowIndex, 0))
                 Glo.mDokument.Show()
                 Glo.mDokument.Odpal()
                 Glo.mDokument.Dok_na_pro()
