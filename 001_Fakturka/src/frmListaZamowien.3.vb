@@ -285,7 +285,7 @@ Partial Public Class frmListaZamowien
         If myDataSet.Tables.Count < 1 Then Exit Sub
 
         If e.KeyCode = Keys.Up Then If Tabelka.CurrentRowIndex = 0 Then Tabelka.Select(0)
-        If e.KeyCode = Keys.Down Then If Tabelka.CurrentRowIndex = myDataSet.Tables.Count - 1 Then Tabelka.Select(myDataSet.Tables.Count - 1)
+        If e.KeyCode = Keys.Down Then If Tabelka.CurrentRowIndex >= 0 AndAlso Tabelka.CurrentRowIndex = Me.BindingContext(Tabelka.DataSource, Tabelka.DataMember).Count - 1 Then Tabelka.Select(Tabelka.CurrentRowIndex)
     End Sub
 
     Private Sub Szukaj()
