@@ -179,7 +179,7 @@ Partial Public Class frmListaZamowien
                 End If
                 Glo.mDokument.Wywolanie = Me
                 Glo.mDokument.MdiParent = _MDI
-                If Glo.mDokument.ID = 0 Then
+                If Glo.mDokument.ID <> Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0)) Then
                     Glo.mDokument.ID = Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))
                 End If
 
@@ -283,10 +283,11 @@ Partial Public Class frmListaZamowien
         body = Kont.Email
         mydoc = Application.StartupPath & "/tmp/" & fn
         temat = "Witam. W zalaczniku przesylamy dokument:" & TypDokumentu.Nazwa & ". Pozdrawiam. " & Firma.Nazwa
-        subject = Application.StartupPath & "/smf.exe #222#" & body & "#" & mydoc & "#" & TypDokumentu.Nazwa & "#" & temat & "#1#"
+        subject = """" & Application.StartupPath & "/smf.exe"" #222#" & body & "#" & mydoc & "#" & TypDokumentu.Nazwa & "#" & temat & "#1#"
         Try
             Id = Shell(subject, AppWinStyle.NormalFocus)
-        Catch
+        Catch ex As Exception
+            MsgBox("Nie udało się uruchomić programu pocztowego: " & ex.Message, MsgBoxStyle.Exclamation)
         End Try
     End Sub
 
