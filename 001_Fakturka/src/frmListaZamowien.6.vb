@@ -310,9 +310,9 @@ Partial Public Class frmListaZamowien
 
         'dla faktur korygujących
         If dok.Typ = KFV Or dok.Typ = KFVMP Or dok.Typ = KWDT Then
-            ' This checks Poz, the lines after correction, not Pozk. When Poz is empty, no
-            ' heading, table or reset is written, but the Pozk loop below still runs.
-            If Not Poz.CzyKoniec Then
+            ' This checks Poz, the lines after correction, and Pozk. When both are empty, no
+            ' heading, table or reset is written.
+            If Not Poz.CzyKoniec OrElse Not Pozk.CzyKoniec Then
                 PrintLine(1, "<tr >")
                 PrintLine(1, "<td width=""100%"" class=""ramka"">Powód korekty: " & Dokk.Przyczyna & "</td>")
                 PrintLine(1, "</TR>")
@@ -504,9 +504,9 @@ Partial Public Class frmListaZamowien
             PrintLine(1, "<tr>")
             PrintLine(1, "<td colspan=""2""><font class=""text_opis"">")
 
-            ' The wording follows the sign of Zaplacono, not the sign of the difference. Example:
+            ' The wording follows the sign of the difference between Brutto and Zaplacono. Example:
             ' Brutto 100.00 and Zaplacono 30.00 give 70.00 to pay.
-            If dok.Zaplacono >= 0 Then
+            If dok.Brutto - dok.Zaplacono >= 0 Then
                 If dok.Typ = WDT Or dok.Typ = KWDT Then
                     PrintLine(1, "Pozostało do zapłaty: " & Format((dok.Brutto / Kurs - dok.Zaplacono / Kurs), "##,##0.00 " & dok.Waluta) & " (" & Format((dok.Brutto - dok.Zaplacono), "##,##0.00 zł") & ")")
                 Else
