@@ -211,7 +211,7 @@ Partial Public Class frmListaZamowien
             ' A final one takes the plural after a nonzero hundreds digit, and in złoty in any
             ' whole amount above 1: the 6-character "złoty " is cut off, so 21 reads "dwadzieścia
             ' jeden złotych".
-            If osprodt = 1 And Val(tys1) > 0 Then napis1(3) = Strings.Left(napis1(3), Len(napis1(3)) - 6) & dok.Waluta & " "
+            If osprodt = 1 And Val(tys1) > 0 Then napis1(3) = Strings.Left(napis1(3), Len(napis1(3)) - Len(dok.Waluta) - 1) & dok.Waluta & " "
         Else
             If osprodt = 1 And Int(r) > 1 Then napis1(3) = Strings.Left(napis1(3), Len(napis1(3)) - 6) & "złotych "
         End If
@@ -412,6 +412,7 @@ PoNapisach:
     End Sub
 
     Private Sub MenuItem23_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        If Tabelka.CurrentRowIndex < 0 Then Exit Sub
         Try
             ' The first use throws on Nothing and lands in Catch, which creates the window.
             If mDokHand.IsDisposed = True Then
