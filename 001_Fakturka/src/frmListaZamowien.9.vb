@@ -78,13 +78,13 @@ Partial Public Class frmListaZamowien
                  "from dok " & _
                  " where typ in (" & poprId & ") order by wyst desc, nr desc  ", Glo.conect)
             Case Is = "Nierozliczone"
-                ' The test zaplacony=0 leaves out rows where zaplacony is null, even though the
-                ' grid would show those rows as 'Nie'.
+                ' The test also takes rows where zaplacony is null, which the
+                ' grid shows as 'Nie'.
                 trRs.Open("select id,nazwa,wyst as data,termin,nazwak as kontrahent, nip,brutto,IIf(IsNull([zaplacony])," & _
                " 'Nie',IIf(([zaplacony]=1)," & _
                    " 'Tak','Nie' ) ) as rozl,korekta,skorygowany " & _
                "from dok " & _
-               " where typ in (select id from typdok where rodzaj=0) and zaplacony=0 order by wyst desc, nr desc  ", Glo.conect)
+               " where typ in (select id from typdok where rodzaj=0) and (zaplacony=0 or zaplacony is null) order by wyst desc, nr desc  ", Glo.conect)
             Case Is = "Dzisiaj"
                 Dim dzien As Date = Now.Date
                 trRs.Open("select id,nazwa,wyst as data,termin,nazwak as kontrahent,nip,brutto,IIf(IsNull([zaplacony])," & _
