@@ -67,7 +67,8 @@ Public Class frmLogowanie
                 MsgBox("Proszę podać użytkownika", vbCritical, "Logowanie Mega Fakturka")
                 txtUzytkownik.Focus()
             End If
-        Catch
+        Catch ex As Exception
+            MsgBox("Błąd logowania: " & ex.Message, vbCritical, "Logowanie Mega Fakturka")
         End Try
 
     End Sub
