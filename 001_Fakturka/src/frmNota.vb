@@ -418,6 +418,7 @@ Public Class frmNota
         End If
         yy = yy + 1
         drawRect(ee.Graphics, _defaultPen, bodyR.Left, h + 6, x2, getCurrentY(8, 0, bodyFontHeight) - 3)
+        f.Dispose()
     End Sub
 
     ''' <summary>
@@ -453,6 +454,7 @@ Public Class frmNota
         ij = ij + 1
         currentY = getCurrentY(currentLine + hl2 + ij, topMargin, bodyFontHeight)
         ee.Graphics.DrawString("NIP:  " & txtNipS.Text, _bodySmallFont, _defaultBrush, bodyR.Left + x2 + 3 + 10, currentY)
+        f.Dispose()
     End Sub
 
     ''' <summary>
@@ -489,6 +491,7 @@ Public Class frmNota
         Dim ij As Long
         ij = hk1 + 6
         drawRect(ee.Graphics, _defaultPen, bodyR.Left, h + 6, x2, getCurrentY(ij, 0, bodyFontHeight) - 3)
+        f.Dispose()
         Return ij
     End Function
 
@@ -538,6 +541,7 @@ Public Class frmNota
         ' The title is centered both ways inside the box itself, not on a row.
         Dim rect As New RectangleF(bodyR.Left + x2 + 3, currentY + 6, x2, y2 - 3)
         centerText(ee.Graphics, "Nota korygująca Nr " & txtNazwa.Text, f, _defaultBrush, rect)
+        f.Dispose()
     End Sub
 
     ''' <summary>
@@ -760,15 +764,15 @@ Public Class frmNota
                     po2.AllowPrintToFile = False
                     Dim wynik2 As System.Windows.Forms.DialogResult
                     wynik2 = po2.ShowDialog
-                    ' Cancelling returns before Zapisane is set and before the form closes, while
-                    ' Nowy has already run for this note.
-                    If wynik2 = DialogResult.Cancel Then Exit Sub
+                    ' Cancelling skips the printing only; Nowy has already run for this note, so
+                    ' Zapisane is still set and the form closes.
+                    If wynik2 = DialogResult.Cancel Then Exit Try
                     pageSetup.AllowPrinter = False
                 End If
                 Dim wynik As System.Windows.Forms.DialogResult
                 wynik = pageSetup.ShowDialog
-                ' Same early return as at 1304, after Nowy has run.
-                If wynik = DialogResult.Cancel Then Exit Sub
+                ' Same early exit from printing as above, after Nowy has run.
+                If wynik = DialogResult.Cancel Then Exit Try
                 m = pageSetup.MinMargins
                 m = _PDoc.DefaultPageSettings.Margins
                 ' Margins come back from the page setup in hundredths of an inch and are saved as
