@@ -96,7 +96,7 @@ Public Class frmOplac
 
     Private Sub btBank_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btBank.Click
         ' A zero payment writes nothing and just closes.
-        If CDec(Me.txtZaplacono.Text) = 0 Then
+        If Not IsNumeric(Me.txtZaplacono.Text) OrElse CDec(Me.txtZaplacono.Text) = 0 Then
             GoTo Dalej
         End If
 
@@ -352,7 +352,7 @@ Dalej:
     Private Sub btKasa_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btKasa.Click
         Dim obj As New cDok(Me.mBaza)
         ' A zero payment writes nothing and just closes.
-        If CDec(Me.txtZaplacono.Text) = 0 Then GoTo wyj
+        If Not IsNumeric(Me.txtZaplacono.Text) OrElse CDec(Me.txtZaplacono.Text) = 0 Then GoTo wyj
 
         obj.CzyJest(CLng(Me.iddok))
         Dim objT As New cTypDok(Me.mBaza)
