@@ -29,7 +29,9 @@ Public Class frmPaliwo
             cbSam.DataSource = mList
             cbSam.DisplayMember = "LongName"
             cbSam.ValueMember = "ShortName"
-        Catch
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
+            btZapisz.Enabled = False
         End Try
         ' Paliwo must exist before ID is assigned, because the setter reads through it.
         ID = 0
@@ -166,6 +168,7 @@ Public Class frmPaliwo
     Private Sub btZapisz_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btZapisz.Click
         ' An empty lblOpis means every check in przepiszOpis passed when it last ran. Otherwise
         ' the list of missing fields is shown instead of saving.
+        przepiszOpis()
         If Me.lblOpis.Text = "" Then
             ' Set before saving so the caller can tell the dialog ended with a save. Cancel sets
             ' it to False.
