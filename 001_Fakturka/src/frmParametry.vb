@@ -303,6 +303,10 @@ Public Class frmParametry
     End Sub
 
     Private Sub btZapisz_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btZapisz.Click
+        If txtLp.Text = "" Or txtWartosc.Text = "" Or txtPkwiu.Text = "" Or txtVat.Text = "" Or txtRabat.Text = "" Or txtJm.Text = "" Or txtIloscs.Text = "" Then
+            MsgBox("Uzupełnij szerokości kolumn")
+            Exit Sub
+        End If
         ' CLng throws on an empty box, and then nothing on this form is saved.
         mTyp.Nr = CLng(Me.txtNumer.Text)
         ' Backslashes become slashes and every "[" is dropped. Only "[" is removed, so "[#n]\#R"
@@ -346,8 +350,7 @@ Public Class frmParametry
                 mDanePodstawowe.Maska = mDanePodstawowe.Maska & "0"
             Next
 
-            ' CInt throws on an empty width box. The numbering and the settings above are already
-            ' written by then; those below are not.
+            ' Empty width boxes are rejected at the start, before anything is written.
             mDanePodstawowe.szLp = CInt(txtLp.Text)
             mDanePodstawowe.szWartosc = CInt(txtWartosc.Text)
             mDanePodstawowe.szPkwiu = CInt(txtPkwiu.Text)
@@ -432,11 +435,10 @@ Public Class frmParametry
     End Sub
 
     Private Sub frmParametry_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' Load reloads the fields for Id 1, replacing what the constructor filled in from the
-        ' first list entry.
+        ' Load reloads the fields for the first list entry.
         cbTyp.SelectedIndex = 0
         Try
-            mTyp.CzyJest(1)
+            mTyp.CzyJest(CLng(cbTyp.SelectedValue))
             txtNazwa.Text = mTyp.Nazwa
             txtFormula.Text = mTyp.Format
             Me.txtNumer.Text = mTyp.Nr
