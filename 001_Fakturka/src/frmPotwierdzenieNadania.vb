@@ -598,6 +598,8 @@ Public Class frmPotwierdzenieNadania
         _bodySmallFont.Dispose()
         _tabelkaFont.Dispose()
         _SmallFont.Dispose()
+        _bigFont.Dispose()
+        _Font.Dispose()
     End Sub
 
     ' return the y coordinate for current line on page
@@ -697,8 +699,9 @@ Public Class frmPotwierdzenieNadania
         ' CheckedChanged fires on both check and uncheck. Because the two buttons share Panel1,
         ' this one handler covers both choices.
         If rbkontrahent.Checked = True Then
-            ' The contractor branch leaves txtOdbiorca2 holding whatever text it already has.
+            ' The contractor has no second name line, so txtOdbiorca2 is cleared.
             txtOdbiorca.Text = mKontrahent
+            txtOdbiorca2.Text = ""
             txtUlO.Text = mUlica
             txtKodPocztowyO.Text = mKodPocztowy
             txtMiastoO.Text = mMiejscowosc
