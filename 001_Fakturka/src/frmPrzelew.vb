@@ -595,7 +595,7 @@ Public Class frmPrzelew
             Me.Left = mDanePodstawowe.mParametry.CzyJest("leftPrz", mDanePodstawowe.idUzytkownik)
             Me.Top = mDanePodstawowe.mParametry.CzyJest("topPrz", mDanePodstawowe.idUzytkownik)
         End With
-        txtData.Text = Now.Date
+        If m_Id = Nothing Then txtData.Text = Now.Date
         txtData.Focus()
     End Sub
 
