@@ -237,11 +237,15 @@ Public Class frmPrzelewZus
         Dim p2 As New Pen(Brushes.White, 0.1)
         Dim pp As New Pen(Brushes.Black, 1)
         Dim poz As New Pen(Brushes.LightGray, 0.5)
+        p2.Dispose()
+        pp.Dispose()
+        poz.Dispose()
         p2 = New Pen(Brushes.White, 0.1)
         pp = New Pen(Brushes.Black, 1)
         poz = New Pen(Brushes.LightGray, 0.5)
         _defaultBrush = Brushes.Black
         _tabelkaBrush = Brushes.LightGray
+        _defaultPen.Dispose()
         _defaultPen = New Pen(Brushes.Black, 0.5)
 
         Dim cellwhite As Brush = Brushes.White
@@ -317,6 +321,7 @@ Public Class frmPrzelewZus
         W3 = New Decimal(503, 0, 0, False, 2)
         H3 = New Decimal(52, 0, 0, False, 1)
 
+        pp.Dispose()
         pp = New Pen(Brushes.Black, 3)
         _bodyFont = New Font("Arial", 16)
         rect = New RectangleF(179.4, (47 + przes) * 3.9, 390, 27.3)
@@ -519,7 +524,9 @@ Public Class frmPrzelewZus
 
         'linie
 
+        pp.Dispose()
         pp = New Pen(Brushes.Black, 2)
+        pp.Dispose()
         pp = New Pen(Brushes.Black, 2)
         Linia(pp, 35, 42 + przes, 8, 0)
         Linia(pp, 35, 42 + przes, 0, 8)
@@ -638,7 +645,7 @@ Public Class frmPrzelewZus
             Next
             tt = tt & "GR"
             t = Mid(tt, 1, 27)
-            For i = 1 To Len(tt)
+            For i = 1 To Len(t)
                 rect = New RectangleF((r + W3 * (i - 1)) * 3.9, (Rr + przes) * 3.9, W3 * 3.9, H3 * 3.9)
                 centerText(ee.Graphics, Mid(tt, i, 1), _bigFont, Brushes.Black, rect)
             Next
@@ -743,6 +750,10 @@ Public Class frmPrzelewZus
         rect = New RectangleF(483.6, (46 + przes) * 3.9, 97.5, 39)
         rect = New RectangleF(436.8, (46 + przes) * 3.9, 97.5, 58.5)
         LeftText(ee.Graphics, "Typ drugiego" & vbLf & "identyfikatora" & vbLf & "N - NUSP" & vbLf & "R - REGON" & vbLf & "P - PESEL" & vbLf & "1 - Dowód osobisty" & vbLf & "2 - Paszport", _smallFont, _defaultBrush, rect)
+        p2.Dispose()
+        pp.Dispose()
+        poz.Dispose()
+        _bodyFont.Dispose()
 
 
     End Sub
@@ -1109,8 +1120,8 @@ ee:
 
     Private Sub frmPrzelew_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         With Me
-            .Left = mDanePodstawowe.mParametry.CzyJest("leftPrzS", mDanePodstawowe.idUzytkownik)
-            .Top = mDanePodstawowe.mParametry.CzyJest("topPrzS", mDanePodstawowe.idUzytkownik)
+            .Left = mDanePodstawowe.mParametry.CzyJest("leftPrzZ", mDanePodstawowe.idUzytkownik)
+            .Top = mDanePodstawowe.mParametry.CzyJest("topPrzZ", mDanePodstawowe.idUzytkownik)
 
         End With
 
@@ -1121,7 +1132,7 @@ ee:
         ' it must match Case 0 in cbKonto_SelectedIndexChanged.
         txtNrOdbiorca.Text = "83101010230000261395100000"
         cbIdentyfikator.SelectedIndex = 0
-        cbMiesiac.SelectedIndex = (Now.Month - 2) Mod 12
+        cbMiesiac.SelectedIndex = (Now.Month + 10) Mod 12
         cbTypWplaty.SelectedIndex = 0
         txtData.Text = Now.Date
         txtData.Focus()
@@ -1170,6 +1181,8 @@ ee:
                     cbTypWplaty.SelectedIndex = 4
                 Case "E"
                     cbTypWplaty.SelectedIndex = 5
+                Case "A", ""
+                    cbTypWplaty.SelectedIndex = 6
             End Select
 
             txtRok.Text = mPrzelew.Rok
