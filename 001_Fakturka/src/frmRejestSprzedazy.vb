@@ -79,9 +79,9 @@ Partial Public Class frmRejestSprzedazy
             previewDialog = New PrintPreviewDialog
             pageSetup = New PageSetupDialog()
             Lp = 0
-            ' This overrides the orientation loaded above, so the page setup dialog always opens
-            ' in landscape, and landscape is what gets saved unless the user changes it.
-            _PDoc.DefaultPageSettings.Landscape = True
+            ' When no orientation was saved, the page setup dialog opens in landscape, and
+            ' landscape is what gets saved unless the user changes it.
+            If CStr(mParametry.CzyJest("drukrejestlandscape", idUzytkownik)) = "" Then _PDoc.DefaultPageSettings.Landscape = True
             pageSetup.Document = _PDoc
 
             Dim pm As Printing.Margins
