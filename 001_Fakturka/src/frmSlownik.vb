@@ -249,7 +249,7 @@ Public Class frmSlownik
     MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.Yes Then
       Dim xSlownik As New cSlownik(mBaza, Typ)
       xSlownik.Usun(CType(Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0)), Long))
-      tTabela.Rows.RemoveAt(Tabelka.CurrentRowIndex)
+      tTabela.Rows.Remove(CType(Me.BindingContext(myDataSet, "Customers").Current, DataRowView).Row)
     End If
   End Sub
    
@@ -292,7 +292,7 @@ Public Class frmSlownik
         xSlownik.Kod = txtKod.Text
         xSlownik.Nazwa = txtNazwa.Text
         ' The value is rounded to two decimals before saving, e.g. 23.456 becomes 23.46.
-        xSlownik.Wartosc = CType(Format(CSng(txtWartosc.Text), "0.00"), Decimal)
+        xSlownik.Wartosc = CType(Format(CSng(IIf(IsNumeric(txtWartosc.Text), txtWartosc.Text, "0")), "0.00"), Decimal)
         xSlownik.SubTyp = Typ
         xSlownik.Domyslny = cbDomyslny.Checked
         xSlownik.CzyUsunac = CType(Tabelka.Item(Tabelka.CurrentRowIndex, 3), Long)
@@ -300,7 +300,7 @@ Public Class frmSlownik
       Else
         xSlownik.Kod = txtKod.Text
         xSlownik.Nazwa = txtNazwa.Text
-        xSlownik.Wartosc = CType(Format(CSng(txtWartosc.Text), "0.00"), Decimal)
+        xSlownik.Wartosc = CType(Format(CSng(IIf(IsNumeric(txtWartosc.Text), txtWartosc.Text, "0")), "0.00"), Decimal)
         xSlownik.SubTyp = Typ
         xSlownik.Domyslny = cbDomyslny.Checked
         ' New entries are always created deletable.
