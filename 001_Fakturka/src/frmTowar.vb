@@ -477,6 +477,7 @@ Public Class frmTowar
                     Me.Towar.Nowy()
                     Me.Close()
                 Else
+                    Me.Zapisane = False
                     MsgBox("Towar o kodzie: '" & Me.txtKod.Text & "' istniej w bazie. Podaj inny.", MsgBoxStyle.Information)
                     txtKod.Focus()
                 End If
@@ -489,8 +490,8 @@ Public Class frmTowar
 
     Private Sub txtKod_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtKod.KeyPress
         ' Enter moves focus on, and Handled stops the key from reaching the box. The chain runs
-        ' code, name, VAT, unit, then net A. From the classification field it goes to gross A in
-        ' gross mode.
+        ' code, name, VAT, unit, then net A, or gross A in gross mode. The classification field
+        ' follows the same rule.
         If Asc(e.KeyChar) = 13 Then
             e.Handled = True
             Me.txtNazwa.Focus()
@@ -519,7 +520,11 @@ Public Class frmTowar
     Private Sub txtJm_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtJm.KeyPress
         If Asc(e.KeyChar) = 13 Then
             e.Handled = True
-            Me.txtCena.Focus()
+            If mDanePodstawowe.cBrutto Then
+                Me.txtbruttoA.Focus()
+            Else
+                Me.txtCena.Focus()
+            End If
         End If
     End Sub
 
