@@ -71,7 +71,8 @@ Public Class frmTrasy
 
     Private Sub btZapisz_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btZapisz.Click
         ' Saving goes ahead only while lblOpis is empty; przepiszOpis fills it with the validation
-        ' message on load and whenever txtOpis loses focus.
+        ' message on load, whenever txtOpis loses focus, and here before saving.
+        przepiszOpis()
         If lblOpis.Text = "" Then
             Zapisane = True
             Trasy.Km = CLng(txtKM.Text)
@@ -115,6 +116,7 @@ Public Class frmTrasy
         Dim Opis As String
         Opis = ""
         If txtOpis.Text = "" Then Opis = Opis & "Musisz podać opis trasy! "
+        If txtKM.Text = "" Then Opis = Opis & "Musisz podać liczbę kilometrów! "
         Dim kwota As Decimal = 0
         Try
             kwota = CDec(txtKM.Text)
