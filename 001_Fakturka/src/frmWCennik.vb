@@ -122,6 +122,7 @@ Public Class frmWCennik
                 tmpPDialog.Document = _PDoc
                 tmpPDialog.AllowPrintToFile = False
                 Dim tmpPDialogResult As DialogResult = tmpPDialog.ShowDialog()
+                tmpPDialog.Dispose()
                 ' Cancelling either dialog returns before anything is saved.
                 If tmpPDialogResult = DialogResult.Cancel Then
                     Exit Sub
