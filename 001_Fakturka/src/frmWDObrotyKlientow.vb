@@ -198,6 +198,7 @@ End Sub
                 ppd.Document = pd
                 ppd.AllowPrintToFile = False
                 Dim dr As System.Windows.Forms.DialogResult = ppd.ShowDialog()
+                ppd.Dispose()
                 ' Cancelling here saves no settings and opens no preview.
                 If dr = System.Windows.Forms.DialogResult.Cancel Then Exit Sub
                 ' The printer was already chosen, so page setup does not offer it again.
@@ -230,6 +231,10 @@ End Sub
             ' the default printer.
             mParametry.Zapisz("drukspk", "", idUzytkownik)
             Exit Sub
+        Finally
+            If Not wydruk.Visible Then wydruk.Dispose()
+            If dps IsNot Nothing Then dps.Dispose()
+            If pd IsNot Nothing Then pd.Dispose()
         End Try
     End Sub
 
