@@ -224,11 +224,17 @@ Public Class frmWDObrotyKlientowKolowy
                 dia.Document = ww
                 dia.AllowPrintToFile = False
                 Dim dir As DialogResult = dia.ShowDialog
-                If dir = DialogResult.Cancel Then Return
+                If dir = DialogResult.Cancel Then
+                    wyd.Dispose()
+                    Return
+                End If
                 pds.AllowPrinter = False
             End If
             Dim pr As DialogResult = pds.ShowDialog
-            If pr = DialogResult.Cancel Then Return
+            If pr = DialogResult.Cancel Then
+                wyd.Dispose()
+                Return
+            End If
             ' Margins are read again because the page setup dialog writes the user's edits into
             ' the document's settings.
             mar = ww.DefaultPageSettings.Margins
