@@ -230,6 +230,7 @@ Public Class frmWDObrotyTowarow
 				pdr = pdd.ShowDialog()
 				' Cancel leaves without saving any settings or showing the chart.
 				If pdr = Windows.Forms.DialogResult.Cancel Then
+					wyd.Dispose()
 					Return
 				End If
 				' Once the printer is chosen above, page setup can't change it again.
@@ -239,6 +240,7 @@ Public Class frmWDObrotyTowarow
 			Dim p As System.Drawing.Printing.Margins
 			pr = pdi.ShowDialog()
 			If pr = System.Windows.Forms.DialogResult.Cancel Then
+				wyd.Dispose()
 				Exit Sub
 			End If
 			p = pd.DefaultPageSettings.Margins
@@ -257,6 +259,7 @@ Public Class frmWDObrotyTowarow
 			wyd.Podglad(p, pd.PrinterSettings.PrinterName, pd.DefaultPageSettings.Landscape, pd.DefaultPageSettings.PaperSize)
 			wyd.Show()
 		Catch ex As Exception
+			wyd.Dispose()
 			MsgBox(ex.Message)
 			' Any failure clears the saved printer, so the next attempt starts from the default
 			' printer.
