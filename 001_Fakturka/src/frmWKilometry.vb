@@ -17,7 +17,7 @@ Partial Public Class frmWKilometry
         Dim j As Long
         Dim Sam As New cSamochod(mBaza)
         Dim lista As New ArrayList
-        ' A failure while reading the cars is swallowed, leaving the list as the designer set it.
+        ' A failure while reading the cars is reported, leaving the list as the designer set it.
         Try
             Sam.Odswierz()
             Sam.Poczatek()
@@ -35,7 +35,8 @@ Partial Public Class frmWKilometry
             ' SelectedValue, which is passed to the report at print time, comes from ShortName.
             cbSam.ValueMember = "ShortName"
 
-        Catch
+        Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
 
 
