@@ -183,7 +183,7 @@ Public Class frmWNieRozliczonaKontrahenta
             mParametry.Zapisz("drukrozkonPaperSize", CStr(_PDoc.DefaultPageSettings.PaperSize.Kind), idUzytkownik)
 
 
-            Dim spr As New wydrukWNieRozliczonaKontrahenta(mBaza, Glo, m_id, rodzaj, lblW.Text, txtOd.Text, txtDo.Text)
+            Dim spr As New wydrukWNieRozliczonaKontrahenta(mBaza, Glo, m_id, rodzaj, LinkW.Text, txtOd.Text, txtDo.Text)
             spr.MdiParent = Glo
             If typ = 0 Then
 
