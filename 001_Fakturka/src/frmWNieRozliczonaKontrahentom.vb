@@ -149,7 +149,7 @@ Public Class frmWNieRozliczonaKontrahentom
             mParametry.Zapisz("drukrozkonlandscape", _PDoc.DefaultPageSettings.Landscape, idUzytkownik)
             mParametry.Zapisz("drukrozkonPaperSize", _PDoc.DefaultPageSettings.PaperSize.Kind, idUzytkownik)
 
-            Dim wydruk As New wydrukWNieRozliczonaKontrahentom(mBaza, Glo, txtOd.Text, txtDo.Text, mSzukana, lblW.Text)
+            Dim wydruk As New wydrukWNieRozliczonaKontrahentom(mBaza, Glo, txtOd.Text, txtDo.Text, mSzukana, LinkW.Text)
             wydruk.MdiParent = Glo
             If typ = 0 Then
                 wydruk.Podglad(m, _PDoc.PrinterSettings.PrinterName, _PDoc.DefaultPageSettings.Landscape, _PDoc.DefaultPageSettings.PaperSize)
