@@ -125,7 +125,7 @@ Partial Public Class frmWNieRozliczoneZakupy
             ' back.
             mParametry.Zapisz("drukrozkonPaperSize", CStr( _
                        CInt(_PDoc.DefaultPageSettings.PaperSize.Kind)), idUzytkownik)
-            Dim S As New wydrukWNieRozliczoneZakupy(mBaza, Glo, txtOd.Text, txtDo.Text, mSzukana, lblW.Text)
+            Dim S As New wydrukWNieRozliczoneZakupy(mBaza, Glo, txtOd.Text, txtDo.Text, mSzukana, LinkW.Text)
             S.MdiParent = CType(Glo, Form)
             If typ = 0 Then
                 S.Podglad(Pmargin, _PDoc.PrinterSettings.PrinterName, _PDoc.DefaultPageSettings.Landscape, _PDoc.DefaultPageSettings.PaperSize)
