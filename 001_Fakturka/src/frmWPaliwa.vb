@@ -15,7 +15,7 @@ Public Class frmWPaliwa
         Dim r As Long
         Dim rsam As New cSamochod(mBaza)
         Dim ar As ArrayList = New ArrayList
-        ' Any failure while reading vehicles is ignored and leaves the list as it was.
+        ' Any failure while reading vehicles is reported and leaves the list as it was, with printing disabled.
         Try
             rsam.Odswierz()
             rsam.Poczatek()
@@ -31,7 +31,10 @@ Public Class frmWPaliwa
             cbSam.DataSource = ar
             cbSam.DisplayMember = "LongName"
             cbSam.ValueMember = "ShortName"
-        Catch
+        Catch ex As Exception
+            MsgBox(ex.Message)
+            btDrukuj.Enabled = False
+            btPodglad.Enabled = False
         End Try
     End Sub
     Private Property mSzukana() As String
