@@ -140,6 +140,7 @@ Public Partial Class frmWSprzedaz
                 printDialog1.AllowPrintToFile = False
                 Dim res As DialogResult
                 res = printDialog1.ShowDialog()
+                printDialog1.Dispose()
                 If res = Windows.Forms.DialogResult.Cancel Then
                     Exit Sub
                 End If
