@@ -179,6 +179,7 @@ Public Class frmWSprzedazHandlowiec
                 pDialog.AllowPrintToFile = False
 
                 Dim pDr As DialogResult = pDialog.ShowDialog()
+                pDialog.Dispose()
 
                 ' Cancelling here leaves all saved choices unchanged.
                 If pDr = DialogResult.Cancel Then Exit Sub
