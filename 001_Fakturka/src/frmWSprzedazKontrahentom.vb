@@ -129,6 +129,7 @@ Partial Public Class frmWSprzedazKontrahentom
                 dia.Document = _PDoc
                 dia.AllowPrintToFile = False
                 Dim r As DialogResult = dia.ShowDialog()
+                dia.Dispose()
                 If r = Windows.Forms.DialogResult.Cancel Then
                     Exit Sub
                 End If
