@@ -79,9 +79,9 @@ Public Class frmZaliczka
             v = Convert.ToDecimal(Convert.ToDecimal(txtZaliczka.Text).ToString("0.00"))
         Catch
             v = 0
-            txtZaliczka.Text = v.ToString("0.00")
-            If Pozostalo < v Then txtZaliczka.Text = Pozostalo.ToString("0.00")
         End Try
+        If Pozostalo < v Then v = Pozostalo
+        txtZaliczka.Text = v.ToString("0.00")
 
     End Sub
 
@@ -156,7 +156,7 @@ Public Class frmZaliczka
             ' For example, changing 200 to 250 adds 50 to the order's paid amount, and lowering it
             ' gives a negative difference.
             roznica = Convert.ToDecimal(txtZaliczka.Text.Replace(" zł", "")) - roznica
-            mBaza.wykonajSQL("Update  dok set zaplacono=zaplacono + '" & roznica.ToString("N2") & "' where id=" & zal.IdZam)
+            mBaza.wykonajSQL("Update  dok set zaplacono=zaplacono + '" & roznica.ToString & "' where id=" & zal.IdZam)
             Dim aRs As New cRekord(mBaza)
             aRs.otworzRs("select brutto-zaplacono as rozliczono from dok where id=" & zal.IdZam & "")
             ' The order counts as paid only when gross minus paid is exactly zero. An overpayment
