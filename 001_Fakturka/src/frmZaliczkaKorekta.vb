@@ -162,9 +162,9 @@ Public Class frmZaliczkaKorekta
             Exit Sub
         End If
         If CzyEdytuj = False Then
-            ' This compares the two fields as text, not as numbers. The check runs only for a new
+            ' This compares the two fields as numbers, not as text. The check runs only for a new
             ' correction.
-            If txtZaliczka.Text = txtZaliczkaKorekta.Text Then
+            If Convert.ToDecimal(txtZaliczka.Text) = Convert.ToDecimal(txtZaliczkaKorekta.Text) Then
                 MessageBox.Show("Nie można wystawić korekty. Nie została korygowana kwota zaliczki", "MegaFakturka", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 txtZaliczkaKorekta.Focus()
                 Exit Sub
