@@ -99,7 +99,7 @@ Public Class frmZaplacono
     Private Sub txtZaplacono_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtZaplacono.Load
         Try
             ' Text that does not convert is reset to 0.
-            txtZaplacono.Text = CSng(Me.txtZaplacono.Text)
+            txtZaplacono.Text = CDec(Me.txtZaplacono.Text)
         Catch
             Me.txtZaplacono.Text = 0
         End Try
