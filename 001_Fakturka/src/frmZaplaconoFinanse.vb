@@ -80,8 +80,8 @@ Public Class frmZaplaconoFinanse
 
     Private Sub txtZaplacono_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtZaplacono.Load
         Try
-            ' Normalises the text through Single; anything unparsable becomes 0.
-            txtZaplacono.Text = CStr(CSng(txtZaplacono.Text))
+            ' Normalises the text through Decimal; anything unparsable becomes 0.
+            txtZaplacono.Text = CStr(CDec(txtZaplacono.Text))
         Catch
             txtZaplacono.Text = CStr(0)
         End Try
