@@ -23,7 +23,8 @@ Public Class frmZmianaHasla
                 MsgBox("Nowe hasła się różnią. Wpisz poprawnie.", MsgBoxStyle.Critical, "Zmiana hasła użytkownika")
                 txtPass.Focus()
             End If
-        Catch
+        Catch ex As Exception
+            MsgBox("Nie udało się zmienić hasła: " & ex.Message, MsgBoxStyle.Critical, "Zmiana hasła użytkownika")
         End Try
     End Sub
 
