@@ -359,9 +359,9 @@ Public Class printhtml
           End If
         Else
           If Dok.Typ = TypWDT Then
-            tresc = Replace(tresc, "{zwrocono}", Format(Dok.Zaplacono / Kurs, "##,##0.00 " & Dok.Waluta) & " (" & Format(Dok.Zaplacono, "##,##0.00 zł") & ")")
+            tresc = Replace(tresc, "{zwrocono}", Format(-Dok.Zaplacono / Kurs, "##,##0.00 " & Dok.Waluta) & " (" & Format(-Dok.Zaplacono, "##,##0.00 zł") & ")")
           Else
-            tresc = Replace(tresc, "{zwrocono}", Format(Dok.Zaplacono / Kurs, "##,##0.00 zł"))
+            tresc = Replace(tresc, "{zwrocono}", Format(-Dok.Zaplacono / Kurs, "##,##0.00 zł"))
           End If
         End If
         If Dok.Zaplacono >= 0 Then
@@ -650,7 +650,7 @@ Public Class printhtml
     ' zamiana na odmiane liczby na zl, zlote, zlotych
     If Dok.Typ = typ Then
       If DziesiatkiMil = 1 And Val(WartosTys) > 0 Then
-        Uj(3) = Left(Uj(3), Len(Uj(3)) - 6) & Dok.Waluta & " "
+        Uj(3) = Left(Uj(3), Len(Uj(3)) - Len(Dok.Waluta) - 1) & Dok.Waluta & " "
       End If
     Else
       ' Cuts the 6 characters of "złoty ", so "jeden złoty " becomes "jeden złotych" in a whole
