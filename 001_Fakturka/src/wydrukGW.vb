@@ -649,8 +649,7 @@ Public Class wydrukGW
     End Sub
 
     ''' <summary>
-    ''' Reads Poz from its current position to the end. The cursor is rewound only in the
-    ''' constructor.
+    ''' Rewinds Poz and reads it from the first position to the end.
     ''' </summary>
     Public Sub Pozycje()
 
@@ -673,6 +672,7 @@ Public Class wydrukGW
         Dim dtTable As DataRow
 
         Dim mCzyRuchomosci As Boolean
+        Poz.Poczatek()
         While Not Poz.CzyKoniec
             mCzyRuchomosci = False
             dtTable = dt.NewRow()
@@ -703,7 +703,7 @@ Public Class wydrukGW
     End Sub
 
     ''' <summary>
-    ''' Exports only the original report. Export errors are swallowed. Any other error reports a
+    ''' Exports only the original report. Export errors are shown to the user. Any other error reports a
     ''' printer problem and clears the saved "drukdok" setting.
     ''' </summary>
     Public Sub Pdf()
@@ -720,7 +720,7 @@ Public Class wydrukGW
                         PreviewControl1.Report.Export(PdfExport, SaveFileDialog2.FileName)
                     End If
                 Catch ex As Exception
-
+                    MsgBox(ex.Message)
                 End Try
 
             End If
@@ -745,7 +745,8 @@ Public Class wydrukGW
                     Dim PdfExport As FastReport.Export.Pdf.PDFExport = New FastReport.Export.Pdf.PDFExport()
                     PreviewControl1.Report.Export(PdfExport, SaveFileDialog2.FileName)
                 Catch ex As Exception
-
+                    MsgBox(ex.Message)
+                    Exit Sub
                 End Try
 
                 Dim Tmp As cTypDok
@@ -756,15 +757,17 @@ Public Class wydrukGW
                 kg = "Witam. W zalaczniku przesylamy dokument:" & Tmp.Nazwa & ". Pozdrawiam. " & Firma.Nazwa
                 Dim temp As String
                 ' Arguments to smf.exe are separated by "#", in the order the string builds them.
-                temp = Application.StartupPath & "/smf.exe #222#" & temp & "#" & st & "#" & Tmp.Nazwa & "#" & kg & "#1#"
+                temp = """" & Application.StartupPath & "/smf.exe"" #222#" & temp & "#" & st & "#" & Tmp.Nazwa & "#" & kg & "#1#"
 
                 Try
                     IdProcesu = Shell(temp, AppWinStyle.NormalFocus)
-                Catch
+                Catch ex As Exception
+                    MsgBox(ex.Message)
                 End Try
 
             End If
-        Catch
+        Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
