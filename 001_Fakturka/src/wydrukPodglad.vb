@@ -56,9 +56,9 @@ Public Class wydrukPodglad
     End Sub
 
     Private Sub tbPageNo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles tbPageNo.KeyDown
-        ' Fires only for Enter with no modifier keys. Integer.Parse throws on empty or non-numeric
-        ' text.
-        If e.KeyData = Keys.Enter Then PreviewControl1.PageNo = Integer.Parse(tbPageNo.Text)
+        ' Fires only for Enter with no modifier keys. Empty or non-numeric text is ignored.
+        Dim nr As Integer
+        If e.KeyData = Keys.Enter AndAlso Integer.TryParse(tbPageNo.Text, nr) Then PreviewControl1.PageNo = nr
     End Sub
 
     Private Sub btnNext_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNext.Click
@@ -77,7 +77,7 @@ Public Class wydrukPodglad
 
 
     ''' <summary>
-    ''' Any exception during export is swallowed, so the user sees no message.
+    ''' Any exception during export is shown to the user in a message.
     ''' </summary>
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHtml.Click
         Try
@@ -92,7 +92,10 @@ Public Class wydrukPodglad
 
                 Glo.Cursor = Cursors.Default
             End If
-        Catch ex As Exception : End Try
+        Catch ex As Exception
+            Glo.Cursor = Cursors.Default
+            MessageBox.Show(ex.Message)
+        End Try
     End Sub
 
     ''' <summary>
@@ -112,7 +115,10 @@ Public Class wydrukPodglad
 
                     Glo.Cursor = Cursors.Default
                 End If
-            Catch ex As Exception : End Try
+            Catch ex As Exception
+                Glo.Cursor = Cursors.Default
+                MessageBox.Show(ex.Message)
+            End Try
         End If
     End Sub
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPdf.Click
@@ -143,7 +149,10 @@ Public Class wydrukPodglad
 
                 Glo.Cursor = Cursors.Default
             End If
-        Catch ex As Exception : End Try
+        Catch ex As Exception
+            Glo.Cursor = Cursors.Default
+            MessageBox.Show(ex.Message)
+        End Try
     End Sub
 
     ''' <summary>
@@ -161,7 +170,10 @@ Public Class wydrukPodglad
 
                 Glo.Cursor = Cursors.Default
             End If
-        Catch ex As Exception : End Try
+        Catch ex As Exception
+            Glo.Cursor = Cursors.Default
+            MessageBox.Show(ex.Message)
+        End Try
     End Sub
 
     Private Sub wydrukPodglad_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
