@@ -297,6 +297,9 @@ Public Class wydrukRejestrSprzedazy
         tabela.Columns.Add("brutto", System.Type.GetType("System.Decimal"))
         Dim i As Integer
         Dim lp As Integer
+        ReDim Me.tNetto(10, 0)
+        ReDim Me.tVat(10, 0)
+        ReDim Me.tBrutto(10, 0)
         For lp = 1 To 8
             tNetto(lp, 0) = 0
             tVat(lp, 0) = 0
