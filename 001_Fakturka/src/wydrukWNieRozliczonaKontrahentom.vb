@@ -227,7 +227,6 @@ Public Class wydrukWNieRozliczonaKontrahentom
             jest = False
             For j = 1 To indeksy.Length
                 If Rekord.WartoscI("idkontr") = iloscIdkontr(j - 1) Then
-                    iloscIdkontr(j - 1) = iloscIdkontr(j - 1) + Rekord.WartoscS("idk")
                     wartoscBrutto(j - 1) = wartoscBrutto(j - 1) + Rekord.WartoscS("brutto2")
                     jest = True
                     Exit For
