@@ -202,8 +202,8 @@ Public Class wydrukWNieRozliczonaProforma
         Dim sql As String
         Dim typ As String
 
-        If Rodz = 0 Then
-            typ = "select id from typdok where (skrot='FPV' or skrot='PFW' or skrot='PRR')  and rodzaj=0"
+        If Rodz = 0 Or Rodz = 1 Then
+            typ = "select id from typdok where (skrot='FPV' or skrot='PFW' or skrot='PRR')  and rodzaj=" & Rodz
 
         End If
 
