@@ -285,7 +285,7 @@ Public Class wydrukWNieRozliczoneZakupy
 
             For i = 1 To inde.Length
                 If baza.WartoscI("idkontr") = IDk(i - 1) Then
-                    IDk(i - 1) += baza.WartoscS("idk")
+                    IDk(i - 1) = baza.WartoscI("idkontr")
                     brutto(i - 1) += baza.WartoscS("brutto2")
                     test = True
                     Exit For
