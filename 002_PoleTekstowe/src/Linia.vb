@@ -82,5 +82,7 @@ Public Class Linia
         ' Draws one pixel line in BackColor, the same color that fills the rest of the strip. For
         ' example, Width 134 draws from x 0 to 133.
         e.Graphics.DrawLine(penFace, x1, x3)
+        penFace.Dispose()
+        penGradient.Dispose()
     End Sub
 End Class
