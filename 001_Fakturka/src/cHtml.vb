@@ -295,7 +295,7 @@ Public Class cHtml
                 End If
 
                 If Not Dokk.Mc Then
-                    PrintLine(1, "<td width=""100%"" class=""ramka"">numer i data dokumentu korygowanego: " & Dokk.Nazwa & ", " & Dokk.Sprz & s & "</td>")
+                    PrintLine(1, "<td width=""100%"" class=""ramka"">numer i data dokumentu korygowanego: " & Dokk.Nazwa & ", " & Dokk.Wyst & s & "</td>")
                 Else
                     PrintLine(1, "<td width=""100%"" class=""ramka"">numer i data dokumentu korygowanego: " & Dokk.Nazwa & ", " & Format$(Dokk.Sprz, "MMMM yyyy") & s & "</td>")
                 End If
@@ -822,7 +822,7 @@ KoniecPoz:
                 PrintLine(1, "<tr>")
                 PrintLine(1, "<td colspan=""2""><font class=""text_opis"">")
                 ' The sign of the paid amount chooses between "Zapłacono" and "Zwrócono". The
-                ' amount is printed with its sign.
+                ' amount is printed as a positive number.
                 If Dok.Zaplacono >= 0 Then
 
                     If Dok.Typ = TypWDT Or Dok.Typ = TypKWDT Then
@@ -834,11 +834,11 @@ KoniecPoz:
                     End If
                 Else
                     If Dok.Typ = TypWDT Or Dok.Typ = TypKWDT Then
-                        PrintLine(1, "Zwrócono: </font>" & Format$(Dok.Zaplacono / Kurs, "##,##0.00 " & Dok.Waluta) & " (" & Format$(Dok.Zaplacono, "##,##0.00 zł") & ")")
+                        PrintLine(1, "Zwrócono: </font>" & Format$(-Dok.Zaplacono / Kurs, "##,##0.00 " & Dok.Waluta) & " (" & Format$(-Dok.Zaplacono, "##,##0.00 zł") & ")")
                     ElseIf Dok.Typ = TypKFVW Or Dok.Typ = TypfKFVW Then
-                        PrintLine(1, "Zwrócono: </font>" & Format$(Dok.Zaplacono / Kurs, "##,##0.00 " & Dok.Waluta))
+                        PrintLine(1, "Zwrócono: </font>" & Format$(-Dok.Zaplacono / Kurs, "##,##0.00 " & Dok.Waluta))
                     Else
-                        PrintLine(1, "Zwrócono: </font>" & Format$(Dok.Zaplacono / Kurs, "##,##0.00 zł"))
+                        PrintLine(1, "Zwrócono: </font>" & Format$(-Dok.Zaplacono / Kurs, "##,##0.00 zł"))
                     End If
                 End If
 
@@ -846,9 +846,9 @@ KoniecPoz:
                 PrintLine(1, "</tr>")
                 PrintLine(1, "<tr>")
                 PrintLine(1, "<td colspan=""2""><font class=""text_opis"">")
-                ' The remaining amount is gross minus paid, both in the document currency. Like
-                ' the paid line above, the wording follows the sign of the paid amount.
-                If Dok.Zaplacono >= 0 Then
+                ' The remaining amount is gross minus paid, both in the document currency. The
+                ' wording follows the sign of that difference.
+                If Dok.Brutto - Dok.Zaplacono >= 0 Then
 
                     If Dok.Typ = TypWDT Or Dok.Typ = TypKWDT Then
                         PrintLine(1, "Pozostało do zapłaty: " & Format$((Dok.Brutto / Kurs) - (Dok.Zaplacono / Kurs), "##,##0.00 " & Dok.Waluta) & " (" & Format$(Dok.Brutto - Dok.Zaplacono, "##,##0.00 zł") & ")")
@@ -1073,7 +1073,7 @@ KoniecPoz:
             If Not cBrutto Then
                 ' In net mode gross is net plus VAT rounded to two places. For example, 100.00 +
                 ' 23.00 = 123.00, then divided by Kurs.
-                PrintLine(1, "<td width=""10%"" class=""ramka2"" align=""right"">" & Format$((Convert.ToSingle(Poz.Netto) + CSng(Format$(Poz.Vatw * Poz.Netto, "0.00"))) / Convert.ToSingle(Kurs), "##,##0.00") & "</td>")
+                PrintLine(1, "<td width=""10%"" class=""ramka2"" align=""right"">" & Format$((Poz.Netto + CDec(Format$(Poz.Vatw * Poz.Netto, "0.00"))) / Kurs, "##,##0.00") & "</td>")
             Else
                 PrintLine(1, "<td width=""10%"" class=""ramka2"" align=""right"">" & Format$(Poz.Brutto / Kurs, "##,##0.00") & "</td>")
             End If
@@ -1280,7 +1280,7 @@ KoniecPoz:
             End If
             PrintLine(1, "<td width=""9%"" class=""ramka2"" align=""right"">" & Format$(W, "##,##0.00") & " </td>")
             If Not cBrutto Then
-                PrintLine(1, "<td width=""10%"" class=""ramka2"" align=""right"">" & Format$((Convert.ToSingle(Pozk.Netto) + CSng(Format$(Pozk.Vatw * Pozk.Netto, "0.00"))) / Convert.ToSingle(Kurs), "##,##0.00") & "</td>")
+                PrintLine(1, "<td width=""10%"" class=""ramka2"" align=""right"">" & Format$((Pozk.Netto + CDec(Format$(Pozk.Vatw * Pozk.Netto, "0.00"))) / Kurs, "##,##0.00") & "</td>")
             Else
                 PrintLine(1, "<td width=""10%"" class=""ramka2"" align=""right"">" & Format$(Pozk.Brutto / Kurs, "##,##0.00") & "</td>")
             End If
