@@ -226,9 +226,7 @@ Public Class frmListaDokZak
                 End If
                 korekta.Wywolanie = Me     '(new kontruktor) > Me
                 korekta.MdiParent = mDanePodstawowe._MDI
-                ' An open correction form keeps the document it already holds. The selected id is
-                ' used only when its ID is 0.
-                If korekta.ID = 0 Then korekta.ID = Val(Tabelka(Tabelka.CurrentRowIndex, 0))
+                korekta.ID = Val(Tabelka(Tabelka.CurrentRowIndex, 0))
                 korekta.Show()
                 korekta.Odpal()
                 korekta.Focus()
@@ -249,11 +247,7 @@ Public Class frmListaDokZak
                 End If
                 Glo.mDokument.Wywolanie = Me     '(new kontruktor) > Me
                 Glo.mDokument.MdiParent = mDanePodstawowe._MDI
-                ' As with the correction form, an open document form keeps its current document
-                ' unless its ID is 0.
-                If Glo.mdokument.id = 0 Then
-                    Glo.mDokument.ID = Val(Tabelka(Tabelka.CurrentRowIndex, 0))
-                End If
+                Glo.mDokument.ID = Val(Tabelka(Tabelka.CurrentRowIndex, 0))
                 Glo.mDokument.Show()
                 Glo.mdokument.odpal()
                 Glo.mDokument.Focus()
@@ -447,9 +441,7 @@ Public Class frmListaDokZak
             End If
             korekta.Wywolanie = Me     '(new kontruktor) > Me
             korekta.MdiParent = mDanePodstawowe._MDI
-            If korekta.ID = 0 Then
-                korekta.ID = Val(Tabelka(Tabelka.CurrentRowIndex, 0))
-            End If
+            korekta.ID = Val(Tabelka(Tabelka.CurrentRowIndex, 0))
             korekta.Show()
             If mDok.Skorygowany <> 0 Then
                 korekta.Odpalk(True)
@@ -1053,6 +1045,7 @@ Public Class frmListaDokZak
         Html += "</td>"
         Html += "</tr>"
         Dim i As Long
+        Dim wTym As Boolean
         ' Writes one summary row per rate slot. Slots whose net total is 0 are left out, and that
         ' includes the empty slot left by the reset.
         For i = 1 To suma.Length
@@ -1060,7 +1053,7 @@ Public Class frmListaDokZak
 
                 Html += "<tr>"
                 Html += "<td colspan=8 align=right>"
-                If i = 1 Then Html += "W tym"
+                If Not wTym Then Html += "W tym" : wTym = True
                 Html += "</td>"
                 Html += "<td align=right>" & Format(suma(i - 1), "##,##0.00") & "</td>"
                 Html += "<td align=center>" & nazwavat(i - 1) & "</td>"
@@ -1089,7 +1082,7 @@ Public Class frmListaDokZak
         Html += "</tr>"
         Html += "<tr>"
         Html += "<td colspan=2><font class=text_opis>"
-        If dok.Zaplacono >= 0 Then
+        If dok.Brutto - dok.Zaplacono >= 0 Then
             ' The amount left is Brutto - Zaplacono, for example 123,00 - 23,00 = 100,00 zł.
             Html += "Pozostało do zapłaty: </font>" & Format(dok.Brutto - dok.Zaplacono, "##,##0.00 zł")
         Else
@@ -1160,7 +1153,7 @@ Public Class frmListaDokZak
         Html += "<td width=9% style=border:0; align=right>" & Format(Poz.Vatw * Poz.Netto, "##,##0.00") & " </td>"
         ' The VAT is rounded to grosze before it is added, so the gross column always equals the
         ' shown net plus the shown VAT: 100 + 23,00 = 123,00.
-        Html += "<td width=10% style=border:0; align=right>" & Format(Poz.Netto + CSng(Format(Poz.Vatw * Poz.Netto, "0.00")), "##,##0.00") & "</td>"
+        Html += "<td width=10% style=border:0; align=right>" & Format(Poz.Netto + CDec(Format(Poz.Vatw * Poz.Netto, "0.00")), "##,##0.00") & "</td>"
 
         Dim x As Long
         ' suma, sumavat and nazwavat are parallel arrays with one slot per VAT rate name, and a
@@ -1203,7 +1196,7 @@ dalej:
         Html += "<td width=11% style=border:0; align=right>" & Format(Pozk.Netto, "##,##0.00") & "</td>"
         Html += "<td width=7% style=border:0; align=center>" & Pozk.NazwaVat & "</td>"
         Html += "<td width=9% style=border:0; align=right>" & Format(Pozk.Vatw * Pozk.Netto, "##,##0.00") & " </td>"
-        Html += "<td width=10% style=border:0; align=right>" & Format(Pozk.Netto + CSng(Format(Pozk.Vatw * Pozk.Netto, "0.00")), "##,##0.00") & "</td>"
+        Html += "<td width=10% style=border:0; align=right>" & Format(Pozk.Netto + CDec(Format(Pozk.Vatw * Pozk.Netto, "0.00")), "##,##0.00") & "</td>"
         Dim x As Long
         For x = 1 To suma.Length
             If Pozk.NazwaVat = nazwavat(x - 1) Then
