@@ -30,6 +30,7 @@ Public Class frmArchiwum
         Dim z As New ZipInputStream(New FileStream(plik, FileMode.Open, FileAccess.Read))
         Dim strmw As FileStream
         Dim e As ZipEntry
+        Try
         e = z.GetNextEntry ' do pierwszego wiersza
         Directory.CreateDirectory(sciezka)
         Do Until e Is Nothing
@@ -77,12 +78,14 @@ Public Class frmArchiwum
                 e = Nothing
             End Try
         Loop
+        Finally
         If Not z Is Nothing Then
             z.Close()
         End If
         If Not strmw Is Nothing Then
             strmw.Close()
         End If
+        End Try
     End Sub
 
     ''' <summary>
