@@ -1657,6 +1657,7 @@ Pantalyki:
 
 
             drawLogo(ee.Graphics, bodyR.Left + ow, currentY + oh, im)
+            im.Dispose()
         Catch
 
         End Try
