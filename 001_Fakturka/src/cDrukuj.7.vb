@@ -239,7 +239,7 @@ Partial Public Class cDrukuj
         I3 = Val(I3)
         wrt(3) = ax(CInt(I3))
         If Dok.Typ = typ Then
-            If I3 = 1 And Val(I5) > 0 Then wrt(3) = Left(wrt(3), Len(wrt(3)) - 6) & Dok.Waluta & " "
+            If I3 = 1 And Val(I5) > 0 Then wrt(3) = Left(wrt(3), Len(wrt(3)) - Len(Dok.Waluta) - 1) & Dok.Waluta & " "
         Else
             ' Left(..., Len - 6) cuts the six characters "złoty " in a whole amount above 1, so 21
             ' reads "dwadzieścia jeden złotych".
