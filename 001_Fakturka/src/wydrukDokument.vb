@@ -715,6 +715,7 @@ Public Class wydrukDokument
         Dim dtTable As DataRow
         Dim drVat As DataRow
 
+        Poz.Poczatek()
         While Not Poz.CzyKoniec
             dtTable = dt.NewRow()
             dtTable.Item("lp") = licznik
@@ -857,11 +858,12 @@ Public Class wydrukDokument
                 kg = "Witam. W zalaczniku przesylamy dokument:" & Tmp.Nazwa & ". Pozdrawiam. " & Firma.Nazwa
                 Dim temp As String
                 ' Arguments to smf.exe are separated by "#", in the order the string builds them.
-                temp = Application.StartupPath & "/smf.exe #222#" & temp & "#" & st & "#" & Tmp.Nazwa & "#" & kg & "#1#"
+                temp = """" & Application.StartupPath & "/smf.exe"" #222#" & temp & "#" & st & "#" & Tmp.Nazwa & "#" & kg & "#1#"
 
                 Try
                     IdProcesu = Shell(temp, AppWinStyle.NormalFocus)
-                Catch
+                Catch ex As Exception
+                    MsgBox("Nie udało się uruchomić programu pocztowego: " & ex.Message, MsgBoxStyle.Exclamation)
                 End Try
 
             End If
@@ -1286,7 +1288,7 @@ Public Class wydrukDokument
             ' any whole amount above 1. Cutting 6 characters turns "jeden złoty " into "jeden ", so
             ' 21 becomes "dwadzieścia jeden złotych".
             If RJednosci = 1 And Val(RSetki) > 0 Then
-                maslownie(3) = Strings.Left(maslownie(3), Len(maslownie(3)) - 6) & Dok.Waluta & " "
+                maslownie(3) = Strings.Left(maslownie(3), Len(maslownie(3)) - Len(Dok.Waluta) - 1) & Dok.Waluta & " "
             End If
         Else
             If RJednosci = 1 And Int(r) > 1 Then
