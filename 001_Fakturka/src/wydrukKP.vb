@@ -503,7 +503,8 @@ Public Class wydrukKP
 
         Dim row1 As DataRow
         Dim c As Boolean
-        ' Reads from the current position of Poz; only the constructor moves it to the start.
+        ' Rewinds Poz and reads it from the first position to the end.
+        Poz.Poczatek()
         While Not Poz.CzyKoniec
 
             c = False
@@ -627,13 +628,14 @@ Public Class wydrukKP
                 Tresc = "Witam. W zalaczniku przesylamy dokument:" & typDokumentu.Nazwa & ". Pozdrawiam. " & Firma.Nazwa
                 ' The fields passed to smf.exe are separated by '#'. A '#' in the type name or the
                 ' message would shift them.
-                sParam = Application.StartupPath & "/smf.exe #222#" & sParam & "#" & sFile & "#" & typDokumentu.Nazwa & "#" & Tresc & "#1#"
+                sParam = """" & Application.StartupPath & "/smf.exe"" #222#" & sParam & "#" & sFile & "#" & typDokumentu.Nazwa & "#" & Tresc & "#1#"
 
                 Try
                     ' Shell returns the process id at once and does not wait for the sender to
                     ' finish.
                     Me.mId = Shell(sParam, AppWinStyle.NormalFocus)
-                Catch
+                Catch ex As Exception
+                    MsgBox("Nie udało się uruchomić programu pocztowego: " & ex.Message, MsgBoxStyle.Exclamation)
                 End Try
 
             End If
@@ -937,7 +939,7 @@ Public Class wydrukKP
             ' any whole amount above 1. Cutting 6 characters turns "jeden złoty " into "jeden ", so
             ' 21 becomes "dwadzieścia jeden złotych".
             If RJednosci = 1 And Val(RSetki) > 0 Then
-                maslownie(3) = Strings.Left(maslownie(3), Len(maslownie(3)) - 6) & Dok.Waluta & " "
+                maslownie(3) = Strings.Left(maslownie(3), Len(maslownie(3)) - Len(Dok.Waluta) - 1) & Dok.Waluta & " "
             End If
         Else
             If RJednosci = 1 And Int(r) > 1 Then
