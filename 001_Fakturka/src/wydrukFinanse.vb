@@ -754,12 +754,12 @@ Public Class wydrukFinanse
 
                 Tekst = "Witam. W zalaczniku przesylamy dokument:" & T.Nazwa & ". Pozdrawiam. " & Firma.Nazwa
                 Dim cmd As String
-                cmd = Application.StartupPath + "/smf.exe #222#" + cmd + "#" + sciezka + "#" & T.Nazwa & "#" & Tekst & "#1#"
+                cmd = """" + Application.StartupPath + "/smf.exe"" #222#" + cmd + "#" + sciezka + "#" & T.Nazwa & "#" & Tekst & "#1#"
                 Try
-                    ' Shell does not wait and returns the process id. A failed launch is ignored.
+                    ' Shell does not wait and returns the process id. A failed launch is reported.
                     idProcesu = Shell(cmd, AppWinStyle.NormalFocus)
-                Catch
-
+                Catch ex As Exception
+                    MsgBox("Nie udało się uruchomić programu pocztowego: " & ex.Message, MsgBoxStyle.Exclamation)
                 End Try
 
             End If
