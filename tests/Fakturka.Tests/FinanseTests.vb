@@ -315,6 +315,26 @@ Public Class FinanseTests
         Assert.NotEmpty(Application.OpenForms.OfType(Of Fakturka.wydrukWNota)())
         Dim idN As Long = CLng(Wartosc(b, "select id from nota where nabywca='" & nabywca & "'", "id"))
 
+        ' Cancelling the page setup skips the print only: the note is saved and the form closes.
+        mZegar.Stop()
+        Dim anuluj As Timer = Okna.Odpowiadaj(DialogResult.Cancel)
+        Dim otwarta As Boolean
+        Okna.Obsluz(Of Fakturka.frmNota)(Sub(f)
+                                             Ustaw(f, "txtNabywca", nabywca & " bez wydruku")
+                                             Ustaw(f, "txtSprzedawca", "Firma Testowa")
+                                             Ustaw(f, "txtNumer", "FV/2/2026")
+                                             Ustaw(f, "txtTresc_p", "Jan Kowalski")
+                                             Ustaw(f, "txtTresc_k", "Jan Nowak")
+                                             Kliknij(f, "btDrukuj")
+                                             otwarta = f.Visible
+                                             If otwarta Then f.Close()
+                                         End Sub)
+        Kliknij(lista, "btDodaj")
+        anuluj.Stop()
+        mZegar.Start()
+        Assert.False(otwarta)
+        Assert.Equal(1, CInt(Wartosc(b, "select count(*) as ile from nota where nabywca='" & nabywca & " bez wydruku'", "ile")))
+
         ' Edited from the list with the date left empty: leaving the field puts today back.
         Wybierz(lista.Tabelka, idN)
         Okna.Obsluz(Of Fakturka.frmNota)(Sub(f)

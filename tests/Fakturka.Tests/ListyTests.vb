@@ -324,11 +324,15 @@ Public Class ListyTests
         p.Cena = 50 : p.Cenab = 61.5D : p.Netto = 100 : p.Brutto = 123 : p.Vatw = 23 : p.NazwaVat = "23%"
         p.Nowy(0, 0, 0)
         b.zamknijBaze()
+        Dim inny As Long = NowyDok("FPV", "PRO 6/L/2026", "Omega Sp", Now.Date, NowyKlient("Omega Sp", ""))
         Dim przed As Long = CLng(Wartosc("max(id)", "dok", ""))
 
         glo.mnuListaZamowien.PerformClick()
         Dim lista As Fakturka.frmListaZamowien = Okno(Of Fakturka.frmListaZamowien)()
         lista.NoweDane()
+        ' The document window, still open with another pro forma, takes the selected one.
+        Wybierz(lista.Tabelka, inny)
+        lista.MenuItem15.PerformClick()
         Wybierz(lista.Tabelka, pro)
         lista.MenuItem15.PerformClick()
         Application.DoEvents()

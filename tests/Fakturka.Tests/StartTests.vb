@@ -21,4 +21,18 @@ Public Class StartTests
         Wspolne.Glowne()
     End Sub
 
+    ''' <summary>Compacting a database file named in capitals (.MDB) keeps the file and its data.</summary>
+    <Fact>
+    Public Sub KompaktBazyZNazwaWielkimiLiteramiZostawiaJa()
+        Wspolne.Glowne()
+        Dim plik As String = IO.Path.Combine(Application.StartupPath, "KOPIA.MDB")
+        IO.File.Copy(Wspolne.PlikBazy, plik, True)
+        Dim baza As New Fakturka.cBaza(plik, "admin", "")
+        baza.otworzBaze()
+        baza.Kompakt()
+        Assert.True(IO.File.Exists(plik))
+        Assert.True(baza.Rozmiar("typdok") > 0)
+        baza.zamknijBaze()
+    End Sub
+
 End Class
