@@ -36,7 +36,7 @@ Public Class Settings
 		m_oItems = New Hashtable()
 
 		Dim oReadXML As System.Xml.XmlTextReader
-		Dim strFoo As String
+		Dim strElementName As String
 
 		Try
 			'Load the XML file (of whatever size)
@@ -51,11 +51,11 @@ Public Class Settings
 						'Skip app settings tag
 						If oReadXML.Name <> "appSettings" Then
 							m_oItems.Add(oReadXML.Name, Nothing)
-							strFoo = oReadXML.Name
+							strElementName = oReadXML.Name
 						End If
 					Case System.Xml.XmlNodeType.Text
 						' Text is stored under the most recently opened element's name.
-						m_oItems(strFoo) = oReadXML.Value
+						m_oItems(strElementName) = oReadXML.Value
 				End Select
 			Loop
 		Catch ex As Exception

@@ -159,8 +159,7 @@ Public Class cBaza
         Dim sql = "select count(*) from " & Tabela
         Dim rs As ADODB.Recordset
         Try
-            ' 1 is adStateOpen, the same check that wykonajSQL spells out.
-            If m_db.State <> 1 Then _
+            If m_db.State <> ADODB.ObjectStateEnum.adStateOpen Then _
                     m_db.Open()
             rs = m_db.Execute(sql)
             If Not rs.BOF Then
@@ -185,7 +184,7 @@ Public Class cBaza
         Dim sql = "select sum(" & Pole & ") from " & Tabela
         Dim rs As ADODB.Recordset
         Try
-            If m_db.State <> 1 Then _
+            If m_db.State <> ADODB.ObjectStateEnum.adStateOpen Then _
                     m_db.Open()
             rs = m_db.Execute(sql)
             If Not rs.BOF Then
@@ -204,7 +203,7 @@ Public Class cBaza
         Dim sql = "select avg(" & Pole & ") from " & Tabela
         Dim rs As ADODB.Recordset
         Try
-            If m_db.State <> 1 Then _
+            If m_db.State <> ADODB.ObjectStateEnum.adStateOpen Then _
                     m_db.Open()
             rs = m_db.Execute(sql)
             If Not rs.BOF Then
@@ -231,7 +230,7 @@ Public Class cBaza
         Dim sql = "select " & Pole & " from " & Tabela & " " & Warunek
         Dim rs As ADODB.Recordset
         Try
-            If m_db.State <> 1 Then _
+            If m_db.State <> ADODB.ObjectStateEnum.adStateOpen Then _
                     m_db.Open()
             rs = m_db.Execute(sql)
             If Not rs.BOF Then
@@ -249,7 +248,7 @@ Public Class cBaza
         Dim sql = "select max(" & Pole & ") from " & Tabela
         Dim rs As ADODB.Recordset
         Try
-            If m_db.State <> 1 Then _
+            If m_db.State <> ADODB.ObjectStateEnum.adStateOpen Then _
                     m_db.Open()
             rs = m_db.Execute(sql)
             If Not rs.BOF Then
@@ -273,7 +272,7 @@ Public Class cBaza
         Dim sql = "select min(" & Pole & ") from " & Tabela
         Dim rs As ADODB.Recordset
         Try
-            If m_db.State <> 1 Then _
+            If m_db.State <> ADODB.ObjectStateEnum.adStateOpen Then _
                     m_db.Open()
             rs = m_db.Execute(sql)
             If Not rs.BOF Then

@@ -48,7 +48,7 @@ Public Class cBazaDanych
     Sub Tabela(ByVal nazwa As String)
         Dim rs As ADODB.Recordset
         Try
-            If mBaza.State <> 1 Then _
+            If mBaza.State <> ADODB.ObjectStateEnum.adStateOpen Then _
                 Me.mBaza.Open()
             ' WHERE 1=0 returns no rows, so an existing table is left alone. Any failure,
             ' including a missing table, goes to the Catch, which creates the table.
@@ -59,7 +59,7 @@ Public Class cBazaDanych
             rs.Close()
         Catch
             Try
-                If mBaza.State <> 1 Then _
+                If mBaza.State <> ADODB.ObjectStateEnum.adStateOpen Then _
                         Me.mBaza.Open()
                 ' Every table starts with an autonumber id primary key, which CDane.Id reads.
                 mBaza.Execute("create table   " & nazwa & " (id INT IDENTITY (1,1) PRIMARY KEY);")
@@ -78,7 +78,7 @@ Public Class cBazaDanych
         Dim sql As String
         Try
             sql = "CREATE INDEX " & nazwaIndeksu & " ON " & nazwaTabeli & " (" & Kolumny & ") "
-            If mBaza.State <> 1 Then _
+            If mBaza.State <> ADODB.ObjectStateEnum.adStateOpen Then _
                       Me.mBaza.Open()
             mBaza.Execute(sql)
         Catch ex As Exception
@@ -113,7 +113,7 @@ Public Class cBazaDanych
         Try
             rs = New ADODB.Recordset
             da = New OleDbDataAdapter
-            If mBaza.State <> 1 Then _
+            If mBaza.State <> ADODB.ObjectStateEnum.adStateOpen Then _
                     Me.mBaza.Open()
             ' TOP 1 is enough, because the column names come from the schema even when the table
             ' has no rows.

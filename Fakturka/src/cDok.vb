@@ -723,15 +723,15 @@ Public Class cDok
             Dim Dok As cDok
             Dim vat As New cVat(mBaza)
             Dim i As Integer
-            Dim IdZmu As Integer
+            Dim idZamowienia As Integer
             CzyJest(Id)
             Dim TypDok As New cTypDok(mBaza)
-            IdZmu = 0
+            idZamowienia = 0
             i = 0
             CzyJest(Id)
             Dok = New cDok(mBaza)
             Dok.CzyJest(Id)
-            IdZmu = Dok.IdZam
+            idZamowienia = Dok.IdZam
             i = Dok.IsKoncowa
             TypDok.CzyJest(Typ)
             If TypDok.Nr = Nr Then
@@ -756,20 +756,20 @@ Public Class cDok
                     fin.UsunDokumentZakupu(Id)
                 End If
                 If mDanePodstawowe.Zakupy > 0 Then
-                    If IdZmu > 0 Then
+                    If idZamowienia > 0 Then
                         Dim rsp As New cRekord(mBaza)
-                        Dim sprap As Decimal
+                        Dim zaplaconoZamowienia As Decimal
                         Dim sql As String
-                        rsp.otworzRs("select sum(zaplacono) as zap from dok where idzam=" & IdZmu & "")
-                        sprap = rsp.WartoscS("zap")
-                        sql = "update dok set  zaplacono='" & sprap.ToString & "' "
-                        sql = sql & " where id = " & IdZmu
+                        rsp.otworzRs("select sum(zaplacono) as zap from dok where idzam=" & idZamowienia & "")
+                        zaplaconoZamowienia = rsp.WartoscS("zap")
+                        sql = "update dok set  zaplacono='" & zaplaconoZamowienia.ToString & "' "
+                        sql = sql & " where id = " & idZamowienia
                         mBaza.wykonajSQL(sql)
                     End If
                     If i = 1 Then
                         Dim sql As String
                         sql = "update dok set  iskoncowa=0 "
-                        sql = sql & " where id = " & IdZmu
+                        sql = sql & " where id = " & idZamowienia
                         mBaza.wykonajSQL(sql)
                     End If
                 End If
@@ -959,7 +959,7 @@ Public Class cDok
             pom1 = pom1 & ",idzam"
             pom2 = pom2 & ",'" & mIdZam & "'"
             typdok.CzyJest(mTyp)
-            If typdok.Rodzaj = 1 Or typdok.Skrot = "ZAM" Then
+            If typdok.Rodzaj = TypFaktury.Zakup Or typdok.Skrot = "ZAM" Then
                 pom1 = pom1 & ",otrz"
                 pom2 = pom2 & ",'" & mOtrzymano & "'"
                 pom1 = pom1 & ",nrdokdos"
@@ -1044,7 +1044,7 @@ Public Class cDok
             pom = pom & ",idzal='" & mIdZal & "'"
             pom = pom & ",idpopzal='" & mIdPopZal & "'"
             pom = pom & ",idzam='" & mIdZam & "'"
-            If typdok.Rodzaj = 1 Or typdok.Skrot = "ZAM" Then
+            If typdok.Rodzaj = TypFaktury.Zakup Or typdok.Skrot = "ZAM" Then
                 pom = pom & ",otrz='" & mOtrzymano & "' "
                 pom = pom & ",nrdokdos='" & mNrDokDostawcy & "' "
             End If

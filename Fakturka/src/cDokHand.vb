@@ -75,7 +75,7 @@ Public Class cDokHand
     ''' </summary>
     Public Property Procent() As Long
         Get
-            Return CDec(rs.WartoscS("Procent"))
+            Return rs.WartoscS("Procent")
         End Get
         Set(ByVal Value As Long)
             mProcent = Value
@@ -555,8 +555,7 @@ Public Class cFinanse
         If rs.czyKoniec = True Then
             Return 0
         End If
-        Dim ile As Long = rs.WartoscI("ile")
-        Return ile
+        Return rs.WartoscI("ile")
     End Function
 
     ''' <summary>
@@ -570,8 +569,7 @@ Public Class cFinanse
         If rs.czyKoniec = True Then
             Return 0
         End If
-        Dim Id As Long = rs.WartoscI("id")
-        Return Id
+        Return rs.WartoscI("id")
     End Function
     ''' <summary>
     ''' Positions rs on the document with this id so the getters read it.

@@ -10,10 +10,10 @@ Partial Public Class cDrukuj
         ' same line as the payment method. It is left out entirely when BezTerminu is set.
         If Not Dok.BezTerminu Then ee.Graphics.DrawString("Termin:  " & CStr(Dok.Termin), _bodyFont, _defaultBrush, bodyR.Left + 10 + (x2 / 2), Convert.ToSingle(currentY))
 
-        ' nummm is the line offset from currentLine for the next row. It starts at 2 because
+        ' nrLinii is the line offset from currentLine for the next row. It starts at 2 because
         ' offset 1 holds the payment line. Each drawn row adds one, so it also sizes the frame
         ' below.
-        Dim nummm As Long = 2
+        Dim nrLinii As Long = 2
         ' Account choice: 1 to 5 selects the numbered account and falls back to the default Firma
         ' account when that number is empty. 0 uses the default only. Any other value prints no
         ' bank lines, and the frame then holds only the payment line.
@@ -22,169 +22,169 @@ Partial Public Class cDrukuj
                 ' The bank name line is printed whenever the account number is filled, even if the
                 ' bank name itself is empty. The address line appears only when non-empty.
                 If Firma.Nr1 <> "" Then
-                    currentY = getCurrentY(currentLine + nummm, topMargin, bodyFontHeight)
+                    currentY = getCurrentY(currentLine + nrLinii, topMargin, bodyFontHeight)
                     ee.Graphics.DrawString("Bank:  " & Firma.Bank1, _bodySmallFont, _defaultBrush, bodyR.Left + 10, Convert.ToSingle(currentY))
-                    nummm += 1
+                    nrLinii += 1
                     If Firma.Adres1 <> "" Then
-                        currentY = getCurrentY(currentLine + nummm, topMargin, bodyFontHeight)
+                        currentY = getCurrentY(currentLine + nrLinii, topMargin, bodyFontHeight)
                         ee.Graphics.DrawString("Adres:  " & Firma.Adres1, _bodySmallFont, _defaultBrush, bodyR.Left + 10, Convert.ToSingle(currentY))
-                        nummm += 1
+                        nrLinii += 1
                     End If
-                    currentY = getCurrentY(currentLine + nummm, topMargin, bodyFontHeight)
+                    currentY = getCurrentY(currentLine + nrLinii, topMargin, bodyFontHeight)
                     ee.Graphics.DrawString("Konto:  " & Firma.Nr1, _bodySmallFont, _defaultBrush, bodyR.Left + 10, Convert.ToSingle(currentY))
-                    nummm += 1
+                    nrLinii += 1
                 Else
                     If Firma.Nr <> "" Then
-                        currentY = getCurrentY(currentLine + nummm, topMargin, bodyFontHeight)
+                        currentY = getCurrentY(currentLine + nrLinii, topMargin, bodyFontHeight)
                         ee.Graphics.DrawString("Bank:  " & Firma.Bank, _bodySmallFont, _defaultBrush, bodyR.Left + 10, Convert.ToSingle(currentY))
-                        nummm = nummm + 1
+                        nrLinii = nrLinii + 1
                         If Firma.Adres <> "" Then
-                            currentY = getCurrentY(currentLine + nummm, topMargin, bodyFontHeight)
+                            currentY = getCurrentY(currentLine + nrLinii, topMargin, bodyFontHeight)
                             ee.Graphics.DrawString("Adres:  " & Firma.Adres, _bodySmallFont, _defaultBrush, bodyR.Left + 10, Convert.ToSingle(currentY))
-                            nummm += 1
+                            nrLinii += 1
                         End If
-                        currentY = getCurrentY(currentLine + nummm, topMargin, bodyFontHeight)
+                        currentY = getCurrentY(currentLine + nrLinii, topMargin, bodyFontHeight)
                         ee.Graphics.DrawString("Konto:  " & Firma.Nr, _bodySmallFont, _defaultBrush, bodyR.Left + 10, Convert.ToSingle(currentY))
-                        nummm += 1
+                        nrLinii += 1
                     End If
                 End If
 
             Case 2
                 If Firma.Nr2 <> "" Then
-                    currentY = getCurrentY(currentLine + nummm, topMargin, bodyFontHeight)
+                    currentY = getCurrentY(currentLine + nrLinii, topMargin, bodyFontHeight)
                     ee.Graphics.DrawString("Bank:  " & Firma.Bank2, _bodySmallFont, _defaultBrush, bodyR.Left + 10, Convert.ToSingle(currentY))
-                    nummm += 1
+                    nrLinii += 1
                     If Firma.Adres2 <> "" Then
-                        currentY = getCurrentY(currentLine + nummm, topMargin, bodyFontHeight)
+                        currentY = getCurrentY(currentLine + nrLinii, topMargin, bodyFontHeight)
                         ee.Graphics.DrawString("Adres:  " & Firma.Adres2, _bodySmallFont, _defaultBrush, bodyR.Left + 10, Convert.ToSingle(currentY))
-                        nummm += 1
+                        nrLinii += 1
                     End If
-                    currentY = getCurrentY(currentLine + nummm, topMargin, bodyFontHeight)
+                    currentY = getCurrentY(currentLine + nrLinii, topMargin, bodyFontHeight)
                     ee.Graphics.DrawString("Konto:  " & Firma.Nr2, _bodySmallFont, _defaultBrush, bodyR.Left + 10, Convert.ToSingle(currentY))
-                    nummm += 1
+                    nrLinii += 1
                 Else
                     If Firma.Nr <> "" Then
-                        currentY = getCurrentY(currentLine + nummm, topMargin, bodyFontHeight)
+                        currentY = getCurrentY(currentLine + nrLinii, topMargin, bodyFontHeight)
                         ee.Graphics.DrawString("Bank:  " & Firma.Bank, _bodySmallFont, _defaultBrush, bodyR.Left + 10, Convert.ToSingle(currentY))
-                        nummm += 1
+                        nrLinii += 1
                         If Firma.Adres <> "" Then
-                            currentY = getCurrentY(currentLine + nummm, topMargin, bodyFontHeight)
+                            currentY = getCurrentY(currentLine + nrLinii, topMargin, bodyFontHeight)
                             ee.Graphics.DrawString("Adres:  " & Firma.Adres, _bodySmallFont, _defaultBrush, bodyR.Left + 10, Convert.ToSingle(currentY))
-                            nummm += 1
+                            nrLinii += 1
                         End If
-                        currentY = getCurrentY(currentLine + nummm, topMargin, bodyFontHeight)
+                        currentY = getCurrentY(currentLine + nrLinii, topMargin, bodyFontHeight)
                         ee.Graphics.DrawString("Konto:  " & Firma.Nr, _bodySmallFont, _defaultBrush, bodyR.Left + 10, Convert.ToSingle(currentY))
-                        nummm += 1
+                        nrLinii += 1
                     End If
                 End If
             Case 3
                 If Firma.Nr3 <> "" Then
-                    currentY = getCurrentY(currentLine + nummm, topMargin, bodyFontHeight)
+                    currentY = getCurrentY(currentLine + nrLinii, topMargin, bodyFontHeight)
                     ee.Graphics.DrawString("Bank:  " & Firma.Bank3, _bodySmallFont, _defaultBrush, bodyR.Left + 10, Convert.ToSingle(currentY))
-                    nummm += 1
+                    nrLinii += 1
                     If Firma.Adres3 <> "" Then
-                        currentY = getCurrentY(currentLine + nummm, topMargin, bodyFontHeight)
+                        currentY = getCurrentY(currentLine + nrLinii, topMargin, bodyFontHeight)
                         ee.Graphics.DrawString("Adres:  " & Firma.Adres3, _bodySmallFont, _defaultBrush, bodyR.Left + 10, Convert.ToSingle(currentY))
-                        nummm += 1
+                        nrLinii += 1
                     End If
-                    currentY = getCurrentY(currentLine + nummm, topMargin, bodyFontHeight)
+                    currentY = getCurrentY(currentLine + nrLinii, topMargin, bodyFontHeight)
                     ee.Graphics.DrawString("Konto:  " & Firma.Nr3, _bodySmallFont, _defaultBrush, bodyR.Left + 10, Convert.ToSingle(currentY))
-                    nummm += 1
+                    nrLinii += 1
                 Else
                     If Firma.Nr <> "" Then
-                        currentY = getCurrentY(currentLine + nummm, topMargin, bodyFontHeight)
+                        currentY = getCurrentY(currentLine + nrLinii, topMargin, bodyFontHeight)
                         ee.Graphics.DrawString("Bank:  " & Firma.Bank, _bodySmallFont, _defaultBrush, bodyR.Left + 10, Convert.ToSingle(currentY))
-                        nummm += 1
+                        nrLinii += 1
                         If Firma.Adres <> "" Then
-                            currentY = getCurrentY(currentLine + nummm, topMargin, bodyFontHeight)
+                            currentY = getCurrentY(currentLine + nrLinii, topMargin, bodyFontHeight)
                             ee.Graphics.DrawString("Adres:  " & Firma.Adres, _bodySmallFont, _defaultBrush, bodyR.Left + 10, Convert.ToSingle(currentY))
-                            nummm += 1
+                            nrLinii += 1
                         End If
-                        currentY = getCurrentY(currentLine + nummm, topMargin, bodyFontHeight)
+                        currentY = getCurrentY(currentLine + nrLinii, topMargin, bodyFontHeight)
                         ee.Graphics.DrawString("Konto:  " & Firma.Nr, _bodySmallFont, _defaultBrush, bodyR.Left + 10, Convert.ToSingle(currentY))
-                        nummm += 1
+                        nrLinii += 1
                     End If
                 End If
             Case 4
                 If Firma.Nr4 <> "" Then
-                    currentY = getCurrentY(currentLine + nummm, topMargin, bodyFontHeight)
+                    currentY = getCurrentY(currentLine + nrLinii, topMargin, bodyFontHeight)
                     ee.Graphics.DrawString("Bank:  " & Firma.Bank4, _bodySmallFont, _defaultBrush, bodyR.Left + 10, Convert.ToSingle(currentY))
-                    nummm += 1
+                    nrLinii += 1
                     If Firma.Adres4 <> "" Then
-                        currentY = getCurrentY(currentLine + nummm, topMargin, bodyFontHeight)
+                        currentY = getCurrentY(currentLine + nrLinii, topMargin, bodyFontHeight)
                         ee.Graphics.DrawString("Adres:  " & Firma.Adres4, _bodySmallFont, _defaultBrush, bodyR.Left + 10, Convert.ToSingle(currentY))
-                        nummm += 1
+                        nrLinii += 1
                     End If
-                    currentY = getCurrentY(currentLine + nummm, topMargin, bodyFontHeight)
+                    currentY = getCurrentY(currentLine + nrLinii, topMargin, bodyFontHeight)
                     ee.Graphics.DrawString("Konto:  " & Firma.Nr4, _bodySmallFont, _defaultBrush, bodyR.Left + 10, Convert.ToSingle(currentY))
-                    nummm += 1
+                    nrLinii += 1
                 Else
                     If Firma.Nr <> "" Then
-                        currentY = getCurrentY(currentLine + nummm, topMargin, bodyFontHeight)
+                        currentY = getCurrentY(currentLine + nrLinii, topMargin, bodyFontHeight)
                         ee.Graphics.DrawString("Bank:  " & Firma.Bank, _bodySmallFont, _defaultBrush, bodyR.Left + 10, Convert.ToSingle(currentY))
-                        nummm += 1
+                        nrLinii += 1
                         If Firma.Adres <> "" Then
-                            currentY = getCurrentY(currentLine + nummm, topMargin, bodyFontHeight)
+                            currentY = getCurrentY(currentLine + nrLinii, topMargin, bodyFontHeight)
                             ee.Graphics.DrawString("Adres:  " & Firma.Adres, _bodySmallFont, _defaultBrush, bodyR.Left + 10, Convert.ToSingle(currentY))
-                            nummm += 1
+                            nrLinii += 1
                         End If
-                        currentY = getCurrentY(currentLine + nummm, topMargin, bodyFontHeight)
+                        currentY = getCurrentY(currentLine + nrLinii, topMargin, bodyFontHeight)
                         ee.Graphics.DrawString("Konto:  " & Firma.Nr, _bodySmallFont, _defaultBrush, bodyR.Left + 10, Convert.ToSingle(currentY))
-                        nummm += 1
+                        nrLinii += 1
                     End If
                 End If
             Case 5
                 If Firma.Nr5 <> "" Then
-                    currentY = getCurrentY(currentLine + nummm, topMargin, bodyFontHeight)
+                    currentY = getCurrentY(currentLine + nrLinii, topMargin, bodyFontHeight)
                     ee.Graphics.DrawString("Bank:  " & Firma.Bank5, _bodySmallFont, _defaultBrush, bodyR.Left + 10, Convert.ToSingle(currentY))
-                    nummm += 1
+                    nrLinii += 1
                     If Firma.Adres5 <> "" Then
-                        currentY = getCurrentY(currentLine + nummm, topMargin, bodyFontHeight)
+                        currentY = getCurrentY(currentLine + nrLinii, topMargin, bodyFontHeight)
                         ee.Graphics.DrawString("Adres:  " & Firma.Adres5, _bodySmallFont, _defaultBrush, bodyR.Left + 10, Convert.ToSingle(currentY))
-                        nummm += 1
+                        nrLinii += 1
                     End If
-                    currentY = getCurrentY(currentLine + nummm, topMargin, bodyFontHeight)
+                    currentY = getCurrentY(currentLine + nrLinii, topMargin, bodyFontHeight)
                     ee.Graphics.DrawString("Konto:  " & Firma.Nr5, _bodySmallFont, _defaultBrush, bodyR.Left + 10, Convert.ToSingle(currentY))
-                    nummm += 1
+                    nrLinii += 1
                 Else
                     If Firma.Nr <> "" Then
-                        currentY = getCurrentY(currentLine + nummm, topMargin, bodyFontHeight)
+                        currentY = getCurrentY(currentLine + nrLinii, topMargin, bodyFontHeight)
                         ee.Graphics.DrawString("Bank:  " & Firma.Bank, _bodySmallFont, _defaultBrush, bodyR.Left + 10, Convert.ToSingle(currentY))
-                        nummm += 1
+                        nrLinii += 1
                         If Firma.Adres <> "" Then
-                            currentY = getCurrentY(currentLine + nummm, topMargin, bodyFontHeight)
+                            currentY = getCurrentY(currentLine + nrLinii, topMargin, bodyFontHeight)
                             ee.Graphics.DrawString("Adres:  " & Firma.Adres, _bodySmallFont, _defaultBrush, bodyR.Left + 10, Convert.ToSingle(currentY))
-                            nummm += 1
+                            nrLinii += 1
                         End If
-                        currentY = getCurrentY(currentLine + nummm, topMargin, bodyFontHeight)
+                        currentY = getCurrentY(currentLine + nrLinii, topMargin, bodyFontHeight)
                         ee.Graphics.DrawString("Konto:  " & Firma.Nr, _bodySmallFont, _defaultBrush, bodyR.Left + 10, Convert.ToSingle(currentY))
-                        nummm += 1
+                        nrLinii += 1
                     End If
                 End If
             Case 0
                 If Firma.Nr <> "" Then
-                    currentY = getCurrentY(currentLine + nummm, topMargin, bodyFontHeight)
+                    currentY = getCurrentY(currentLine + nrLinii, topMargin, bodyFontHeight)
                     ee.Graphics.DrawString("Bank:  " & Firma.Bank, _bodySmallFont, _defaultBrush, bodyR.Left + 10, Convert.ToSingle(currentY))
-                    nummm += 1
+                    nrLinii += 1
                     If Firma.Adres <> "" Then
-                        currentY = getCurrentY(currentLine + nummm, topMargin, bodyFontHeight)
+                        currentY = getCurrentY(currentLine + nrLinii, topMargin, bodyFontHeight)
                         ee.Graphics.DrawString("Adres:  " & Firma.Adres, _bodySmallFont, _defaultBrush, bodyR.Left + 10, Convert.ToSingle(currentY))
-                        nummm += 1
+                        nrLinii += 1
                     End If
-                    currentY = getCurrentY(currentLine + nummm, topMargin, bodyFontHeight)
+                    currentY = getCurrentY(currentLine + nrLinii, topMargin, bodyFontHeight)
                     ee.Graphics.DrawString("Konto:  " & Firma.Nr, _bodySmallFont, _defaultBrush, bodyR.Left + 10, Convert.ToSingle(currentY))
-                    nummm += 1
+                    nrLinii += 1
                 End If
         End Select
 
         ' The frame is drawn after the text because its height depends on how many bank rows were
-        ' printed. The height is getCurrentY for nummm lines with zero top margin, less 3. The top
+        ' printed. The height is getCurrentY for nrLinii lines with zero top margin, less 3. The top
         ' sits 6 below the line above the box.
-        drawRect(ee.Graphics, _defaultPen, bodyR.Left, y1 + 6, x2, getCurrentY(nummm, 0, bodyFontHeight) - 3, False)
+        drawRect(ee.Graphics, _defaultPen, bodyR.Left, y1 + 6, x2, getCurrentY(nrLinii, 0, bodyFontHeight) - 3, False)
 
-        ' Returns the count of lines drawn below the top line. Payment only gives nummm 2 and
-        ' returns 1. Payment plus bank, address and account gives nummm 5 and returns 4.
-        Platnosc = nummm - 1
+        ' Returns the count of lines drawn below the top line. Payment only gives nrLinii 2 and
+        ' returns 1. Payment plus bank, address and account gives nrLinii 5 and returns 4.
+        Platnosc = nrLinii - 1
     End Function
 
     Private Sub Waluta(ByVal x2 As Long, ByVal y2 As Long)
@@ -235,7 +235,7 @@ Partial Public Class cDrukuj
         drawRect(ee.Graphics, _defaultPen, bodyR.Left, currentY + 6, x2, y2 - 3, False)
 
         currentY = getCurrentY(currentLine + 1, topMargin, bodyFontHeight)
-        ee.Graphics.DrawString("Powód korekty: " & CStr(Dok.Przyczyna), _bodyFont, _defaultBrush, bodyR.Left + 10, Convert.ToSingle(currentY))
+        ee.Graphics.DrawString("Powód korekty: " & Dok.Przyczyna, _bodyFont, _defaultBrush, bodyR.Left + 10, Convert.ToSingle(currentY))
     End Sub
 
     Private Sub Oryginal(ByVal x2 As Long, ByVal y2 As Long)

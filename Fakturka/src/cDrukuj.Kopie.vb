@@ -58,31 +58,31 @@ Partial Public Class cDrukuj
             pageSetup.Document = _PDoc
 
             Dim margines As New Margins
-            Dim or2 As String
+            Dim zapisanyMargines As String
 
-            or2 = mDanePodstawowe.mParametry.CzyJest("lewymargind", 0)
+            zapisanyMargines = mDanePodstawowe.mParametry.CzyJest("lewymargind", 0)
             Try
                 ' A value that is not numeric, is negative (Margins rejects it) or overflows
                 ' Integer falls back to 100.
-                If or2 <> "" Then margines.Left = or2 Else margines.Left = 100
+                If zapisanyMargines <> "" Then margines.Left = zapisanyMargines Else margines.Left = 100
             Catch
                 margines.Left = 100
             End Try
-            or2 = mDanePodstawowe.mParametry.CzyJest("prawymargind", 0)
+            zapisanyMargines = mDanePodstawowe.mParametry.CzyJest("prawymargind", 0)
             Try
-                If or2 <> "" Then margines.Right = or2 Else margines.Right = 100
+                If zapisanyMargines <> "" Then margines.Right = zapisanyMargines Else margines.Right = 100
             Catch
                 margines.Right = 100
             End Try
-            or2 = mDanePodstawowe.mParametry.CzyJest("goramargind", 0)
+            zapisanyMargines = mDanePodstawowe.mParametry.CzyJest("goramargind", 0)
             Try
-                If or2 <> "" Then margines.Top = or2 Else margines.Top = 100
+                If zapisanyMargines <> "" Then margines.Top = zapisanyMargines Else margines.Top = 100
             Catch
                 margines.Top = 100
             End Try
-            or2 = mDanePodstawowe.mParametry.CzyJest("dolmargind", 0)
+            zapisanyMargines = mDanePodstawowe.mParametry.CzyJest("dolmargind", 0)
             Try
-                If or2 <> "" Then margines.Bottom = or2 Else margines.Bottom = 100
+                If zapisanyMargines <> "" Then margines.Bottom = zapisanyMargines Else margines.Bottom = 100
             Catch
                 margines.Bottom = 100
             End Try
@@ -181,30 +181,30 @@ Partial Public Class cDrukuj
 
 
             Dim margines As New Margins
-            Dim or2 As String
+            Dim zapisanyMargines As String
 
-            or2 = mDanePodstawowe.mParametry.CzyJest("lewymargind", 0)
+            zapisanyMargines = mDanePodstawowe.mParametry.CzyJest("lewymargind", 0)
             Try
                 ' Invalid, negative or overflowing values fall back to 100.
-                If or2 <> "" Then margines.Left = or2 Else margines.Left = 100
+                If zapisanyMargines <> "" Then margines.Left = zapisanyMargines Else margines.Left = 100
             Catch
                 margines.Left = 100
             End Try
-            or2 = mDanePodstawowe.mParametry.CzyJest("prawymargind", 0)
+            zapisanyMargines = mDanePodstawowe.mParametry.CzyJest("prawymargind", 0)
             Try
-                If or2 <> "" Then margines.Right = or2 Else margines.Right = 100
+                If zapisanyMargines <> "" Then margines.Right = zapisanyMargines Else margines.Right = 100
             Catch
                 margines.Right = 100
             End Try
-            or2 = mDanePodstawowe.mParametry.CzyJest("goramargind", 0)
+            zapisanyMargines = mDanePodstawowe.mParametry.CzyJest("goramargind", 0)
             Try
-                If or2 <> "" Then margines.Top = or2 Else margines.Top = 100
+                If zapisanyMargines <> "" Then margines.Top = zapisanyMargines Else margines.Top = 100
             Catch
                 margines.Top = 100
             End Try
-            or2 = mDanePodstawowe.mParametry.CzyJest("dolmargind", 0)
+            zapisanyMargines = mDanePodstawowe.mParametry.CzyJest("dolmargind", 0)
             Try
-                If or2 <> "" Then margines.Bottom = or2 Else margines.Bottom = 100
+                If zapisanyMargines <> "" Then margines.Bottom = zapisanyMargines Else margines.Bottom = 100
             Catch
                 margines.Bottom = 100
             End Try
@@ -293,30 +293,30 @@ Partial Public Class cDrukuj
 
             pageSetup.Document = _PDoc
             Dim margines As New Margins
-            Dim or2 As String
+            Dim zapisanyMargines As String
 
-            or2 = mDanePodstawowe.mParametry.CzyJest("lewymargind", 0)
+            zapisanyMargines = mDanePodstawowe.mParametry.CzyJest("lewymargind", 0)
             Try
                 ' Invalid, negative or overflowing values fall back to 100.
-                If or2 <> "" Then margines.Left = or2 Else margines.Left = 100
+                If zapisanyMargines <> "" Then margines.Left = zapisanyMargines Else margines.Left = 100
             Catch
                 margines.Left = 100
             End Try
-            or2 = mDanePodstawowe.mParametry.CzyJest("prawymargind", 0)
+            zapisanyMargines = mDanePodstawowe.mParametry.CzyJest("prawymargind", 0)
             Try
-                If or2 <> "" Then margines.Right = or2 Else margines.Right = 100
+                If zapisanyMargines <> "" Then margines.Right = zapisanyMargines Else margines.Right = 100
             Catch
                 margines.Right = 100
             End Try
-            or2 = mDanePodstawowe.mParametry.CzyJest("goramargind", 0)
+            zapisanyMargines = mDanePodstawowe.mParametry.CzyJest("goramargind", 0)
             Try
-                If or2 <> "" Then margines.Top = or2 Else margines.Top = 100
+                If zapisanyMargines <> "" Then margines.Top = zapisanyMargines Else margines.Top = 100
             Catch
                 margines.Top = 100
             End Try
-            or2 = mDanePodstawowe.mParametry.CzyJest("dolmargind", 0)
+            zapisanyMargines = mDanePodstawowe.mParametry.CzyJest("dolmargind", 0)
             Try
-                If or2 <> "" Then margines.Bottom = or2 Else margines.Bottom = 100
+                If zapisanyMargines <> "" Then margines.Bottom = zapisanyMargines Else margines.Bottom = 100
             Catch
                 margines.Bottom = 100
             End Try

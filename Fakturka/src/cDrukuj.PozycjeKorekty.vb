@@ -5,7 +5,7 @@ Partial Public Class cDrukuj
     ''' by it.
     ''' </summary>
     Private Sub Pozycjek(ByVal j As Long)
-        Dim il_waRabat As Object, cWysokoscKomorki As Boolean, wRow As Boolean
+        Dim dlugoscNazwy As Object, cWysokoscKomorki As Boolean, wRow As Boolean
         Dim sX As Decimal, sY As Decimal
         sX = 0
         sY = 0
@@ -38,10 +38,10 @@ Partial Public Class cDrukuj
             ' tells whether the name spills onto more lines.
             wysoszerNazwaTowar = ee.Graphics.MeasureString(Pozk.Nazwa, _tabelkaFont, CInt(szerLacznaKolumn)).Height '21/07/2017
             If ee.Graphics.MeasureString(Pozk.Nazwa, _tabelkaFont).Width > CSng(szerLacznaKolumn) Then '21/07/2017
-                il_waRabat = ee.Graphics.MeasureString(Pozk.Nazwa, _tabelkaFont).Width '21/07/2017
+                dlugoscNazwy = ee.Graphics.MeasureString(Pozk.Nazwa, _tabelkaFont).Width '21/07/2017
                 cWysokoscKomorki = True '21/07/2017
             Else '21/07/2017
-                il_waRabat = 0 '21/07/2017
+                dlugoscNazwy = 0 '21/07/2017
             End If '21/07/2017
         Catch
         End Try
@@ -64,10 +64,10 @@ Partial Public Class cDrukuj
         Catch
         End Try
         If cWysokoscKomorki = True Then '21/07/2017
-            If il_waRabat > 0 Then '21/07/2017
+            If dlugoscNazwy > 0 Then '21/07/2017
                 ' Adding 0.51 before CLng rounds most fractions up, e.g. a 250-wide name in a
                 ' 100-wide column gives 3.01, so 3 lines, and 120 in 100 gives 2.
-                wysokoscKom = bodyFontHeight * CLng((il_waRabat / szerLacznaKolumn) + 0.51)
+                wysokoscKom = bodyFontHeight * CLng((dlugoscNazwy / szerLacznaKolumn) + 0.51)
             Else
                 wysokoscKom = bodyFontHeight * 2
             End If
@@ -298,7 +298,7 @@ Partial Public Class cDrukuj
         ' Only the wrapped lines beyond the first are added, taken from the row height above,
         ' e.g. 3 lines adds 2.
         If cWysokoscKomorki = True Then '21/07/2017
-            If il_waRabat > 0 Then '21/07/2017
+            If dlugoscNazwy > 0 Then '21/07/2017
                 currentLine = currentLine + (CLng(wysokoscKom / bodyFontHeight) - 1) '21/07/2017
             Else
                 currentLine = currentLine + (CLng(wysokoscKom / bodyFontHeight) - 1)

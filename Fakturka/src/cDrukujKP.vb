@@ -1520,7 +1520,7 @@ Pantalyki:
         ' frame is 3 units shorter than that.
         drawRect(ee.Graphics, _defaultPen, bodyR.Left, (poszCurY + 6), x2, getCurrentY(l, 0, bodyFontHeight) - 3)
 
-        Return CLng(l)
+        Return l
     End Function
     ''' <summary>
     ''' Left-column box with the copy mark centred on its second line.

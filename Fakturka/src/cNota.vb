@@ -233,8 +233,7 @@ Public Class cNota
         Dim mSql = "select * from nota where nazwa like '" & mNazwa & "' "
         rs.otworzRs(mSql)
         If rs.czyKoniec() = True Then Return 0
-        Dim mId As Long = rs.WartoscI("id")
-        Return mId
+        Return rs.WartoscI("id")
     End Function
     Public Function CzyJest(id As Long) As Long
         Dim mVar As Long

@@ -299,7 +299,7 @@ Public Class cRekord
     Public Function otworzRs(ByVal sql As String) As ADODB.Recordset
 
         Try
-            If (mBaza.podajBaze().State <> 1) Then
+            If (mBaza.podajBaze().State <> ADODB.ObjectStateEnum.adStateOpen) Then
                 mBaza.podajBaze().Open()
 
             End If

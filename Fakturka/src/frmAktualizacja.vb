@@ -3,7 +3,7 @@ Imports System.Security.Cryptography
 Public Class frmAktualizacja
     Inherits System.Windows.Forms.Form
     Private oWatekZip As WatekZip
-    Private otter As System.Threading.ThreadStart
+    Private oThreadStart As System.Threading.ThreadStart
     Friend Glo As Object
     Dim mBaza As cBaza
     Private oThread As System.Threading.Thread
@@ -34,8 +34,8 @@ Public Class frmAktualizacja
     Private Sub btStart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         oWatekZip = New WatekZip
         oWatekZip.Obj = Me
-        otter = New System.Threading.ThreadStart(AddressOf oWatekZip.Wczytaj)
-        oThread = New System.Threading.Thread(otter)
+        oThreadStart = New System.Threading.ThreadStart(AddressOf oWatekZip.Wczytaj)
+        oThread = New System.Threading.Thread(oThreadStart)
         btZatrzymaj.Visible = True
         oThread.Start()
     End Sub
@@ -43,7 +43,7 @@ Public Class frmAktualizacja
         Try
             oThread.Abort()
             oThread = Nothing
-            otter = Nothing
+            oThreadStart = Nothing
             oWatekZip = Nothing
             btZatrzymaj.Visible = False
             btWyscie.Enabled = True

@@ -197,7 +197,7 @@ Public Class frmDodajTowar
         'Add any initialization after the InitializeComponent() call
         Dim a As Long
         Dim arr As ArrayList
-        Dim s As New cSlownik(mBaza, 0)
+        Dim s As New cSlownik(mBaza, Slownik.vat)
         arr = New ArrayList
 
         Try
@@ -813,7 +813,7 @@ Public Class frmDodajTowar
     End Sub
 
     Private Sub cbVat_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbVat.SelectedIndexChanged
-        Dim m As New cSlownik(mBaza, 0)
+        Dim m As New cSlownik(mBaza, Slownik.vat)
         Try
             ' The selected value is looked up as a Long id. A failed lookup leaves mV and Vat
             ' unchanged.

@@ -207,7 +207,7 @@ Public Class frmDodajTowar_marza
         InitializeComponent()
         Dim i As Long
         Dim ListVat As ArrayList
-        Dim St As New cSlownik(mBaza, 0)
+        Dim St As New cSlownik(mBaza, Slownik.vat)
         ListVat = New ArrayList
         Try
             St.Odswierz()
@@ -822,7 +822,7 @@ Public Class frmDodajTowar_marza
     Private Sub cbVat_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbVat.SelectedIndexChanged
 
 
-        Dim S As New cSlownik(mBaza, 0)
+        Dim S As New cSlownik(mBaza, Slownik.vat)
         Try
             ' SelectedValue is the dictionary Id stored as ShortName in the constructor. A failed
             ' lookup is swallowed and nothing changes.

@@ -195,7 +195,7 @@ Public Class frmDodajTowar_waluta
         InitializeComponent()
         Dim mSlownik As cSlownik
         Dim id As Long
-        mSlownik = New cSlownik(mBaza, 0)
+        mSlownik = New cSlownik(mBaza, Slownik.vat)
 
         ' Dodaj dowolny kod inicjujący wymagany po wywołaniu funkcji InitializeComponent().
 
@@ -369,8 +369,8 @@ Public Class frmDodajTowar_waluta
         mV = mTowar.StawkaVAT
         ' Stored prices are divided by the rate here, e.g. 100 at a rate of 4 gives 25. Kurs has
         ' to hold a non-zero value before this runs.
-        mCenab = Format(CDec(mTowar.Cenab) / mKurs, Maska)
-        mCena = Format(CDec(mTowar.Cena) / mKurs, Maska)
+        mCenab = Format(mTowar.Cenab / mKurs, Maska)
+        mCena = Format(mTowar.Cena / mKurs, Maska)
         mSprzedazb = mCenab
         mSprzedaz = mCena
         Vat = mTowar.NazwaVAT
@@ -384,16 +384,16 @@ Public Class frmDodajTowar_waluta
         txtCena.Items.Clear()
 
         If czyBrutto = True Then
-            txtCena.Items.Add(Format(CDec(mTowar.Cenab) / mKurs, Maska))
-            txtCena.Items.Add(Format(CDec(mTowar.Cenab2) / mKurs, Maska))
-            txtCena.Items.Add(Format(CDec(mTowar.Cenab3) / mKurs, Maska))
-            txtCena.Items.Add(Format(CDec(mTowar.Cenab4) / mKurs, Maska))
+            txtCena.Items.Add(Format(mTowar.Cenab / mKurs, Maska))
+            txtCena.Items.Add(Format(mTowar.Cenab2 / mKurs, Maska))
+            txtCena.Items.Add(Format(mTowar.Cenab3 / mKurs, Maska))
+            txtCena.Items.Add(Format(mTowar.Cenab4 / mKurs, Maska))
             txtCena.Text = Format(mCenab, Maska)
         Else
-            txtCena.Items.Add(Format(CDec(mTowar.Cena) / mKurs, Maska))
-            txtCena.Items.Add(Format(CDec(mTowar.Cena2) / mKurs, Maska))
-            txtCena.Items.Add(Format(CDec(mTowar.Cena3) / mKurs, Maska))
-            txtCena.Items.Add(Format(CDec(mTowar.Cena4) / mKurs, Maska))
+            txtCena.Items.Add(Format(mTowar.Cena / mKurs, Maska))
+            txtCena.Items.Add(Format(mTowar.Cena2 / mKurs, Maska))
+            txtCena.Items.Add(Format(mTowar.Cena3 / mKurs, Maska))
+            txtCena.Items.Add(Format(mTowar.Cena4 / mKurs, Maska))
             txtCena.Text = Format(mCena, Maska)
         End If
 
@@ -802,7 +802,7 @@ Public Class frmDodajTowar_waluta
 
     Private Sub cbVat_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbVat.SelectedIndexChanged
         Dim mSlownik As cSlownik
-        mSlownik = New cSlownik(mBaza, 0)
+        mSlownik = New cSlownik(mBaza, Slownik.vat)
         Try
             mSlownik.CzyJest(cbVat.SelectedValue)
             ' zm stays 0 until Load or Przepisz has matched the line's VAT. Selections made while

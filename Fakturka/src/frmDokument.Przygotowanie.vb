@@ -224,47 +224,47 @@ Partial Public Class frmDokument
         Close()
     End Sub
     Protected Sub StylTabeli()
-        Dim TyIntype As New DataGridTableStyle
-        TyIntype.AllowSorting = False
+        Dim tableStyle As New DataGridTableStyle
+        tableStyle.AllowSorting = False
         ' This must equal the DataTable name used in NoweDane, or the grid ignores this style and
         ' shows default columns.
-        TyIntype.MappingName = "Customers"    ' table to be customized
-        TyIntype.AlternatingBackColor = Color.LightGray
-        TyIntype.ReadOnly = True
-        TyIntype.RowHeadersVisible = False
+        tableStyle.MappingName = "Customers"    ' table to be customized
+        tableStyle.AlternatingBackColor = Color.LightGray
+        tableStyle.ReadOnly = True
+        tableStyle.RowHeadersVisible = False
         ' first column style.
         Dim lpColStyle As New DataGridLabelColumn()
         lpColStyle.MappingName = "id"
         lpColStyle.HeaderText = "id"
         ' A width of 0 hides a column, but its value stays in each row for later code to read.
         lpColStyle.Width = 0
-        TyIntype.GridColumnStyles.Add(lpColStyle)
+        tableStyle.GridColumnStyles.Add(lpColStyle)
 
         Dim vColStyle As New DataGridLabelColumn()
         vColStyle.MappingName = "v"
         vColStyle.HeaderText = "v"
         vColStyle.Width = 0
-        TyIntype.GridColumnStyles.Add(vColStyle)
+        tableStyle.GridColumnStyles.Add(vColStyle)
         'Lp
         Dim lpcsi As New DataGridLabelColumn()
         lpcsi.MappingName = "lp"
         lpcsi.HeaderText = "lp"
         lpcsi.Width = 20
-        TyIntype.GridColumnStyles.Add(lpcsi)
+        tableStyle.GridColumnStyles.Add(lpcsi)
         'Nazwa
         Dim NazwaColStyle As New DataGridLabelColumn()
         NazwaColStyle.MappingName = "nazwa"
         NazwaColStyle.HeaderText = "Nazwa towaru"
         NazwaColStyle.NullText = ""
         NazwaColStyle.Width = 150
-        TyIntype.GridColumnStyles.Add(NazwaColStyle)
+        tableStyle.GridColumnStyles.Add(NazwaColStyle)
         'kod
         Dim kodColStyle As New DataGridLabelColumn()
         kodColStyle.MappingName = "kod"
         kodColStyle.HeaderText = "Kod"
         kodColStyle.NullText = ""
         kodColStyle.Width = 0
-        TyIntype.GridColumnStyles.Add(kodColStyle)
+        tableStyle.GridColumnStyles.Add(kodColStyle)
         'ilosc
         Dim Ilosccsi As New DataGridLabelColumn()
         Ilosccsi.MappingName = "ilosc"
@@ -272,14 +272,14 @@ Partial Public Class frmDokument
         Ilosccsi.NullText = ""
         Ilosccsi.TextBox.RightToLeft = RightToLeft.Yes
         Ilosccsi.Width = 60
-        TyIntype.GridColumnStyles.Add(Ilosccsi)
+        tableStyle.GridColumnStyles.Add(Ilosccsi)
         'jm
         Dim jmcsi As New DataGridLabelColumn()
         jmcsi.MappingName = "jm"
         jmcsi.HeaderText = "Jm"
         jmcsi.NullText = ""
         jmcsi.Width = 35
-        TyIntype.GridColumnStyles.Add(jmcsi)
+        tableStyle.GridColumnStyles.Add(jmcsi)
         'cena
         Dim cenacsi As New DataGridLabelColumn
         cenacsi.MappingName = "cena"
@@ -289,7 +289,7 @@ Partial Public Class frmDokument
         ' cbCzyBrutto index 0 shows the net price columns and index 1 the gross ones. The widths
         ' are read only here, so a later change takes effect only when StylTabeli runs again.
         cenacsi.Width = CInt(IIf(cbCzyBrutto.SelectedIndex = 0, 65, 0))
-        TyIntype.GridColumnStyles.Add(cenacsi)
+        tableStyle.GridColumnStyles.Add(cenacsi)
         'cenab
         Dim cenabcsi As New DataGridLabelColumn
         cenabcsi.MappingName = "cenab"
@@ -297,7 +297,7 @@ Partial Public Class frmDokument
         cenabcsi.NullText = ""
         cenabcsi.TextBox.RightToLeft = RightToLeft.Yes
         cenabcsi.Width = CInt(IIf(cbCzyBrutto.SelectedIndex = 1, 65, 0))
-        TyIntype.GridColumnStyles.Add(cenabcsi)
+        tableStyle.GridColumnStyles.Add(cenabcsi)
 
         'vat
         Dim VatColStyle As New DataGridLabelColumn()
@@ -306,7 +306,7 @@ Partial Public Class frmDokument
         VatColStyle.TextBox.RightToLeft = RightToLeft.Yes
         VatColStyle.NullText = ""
         VatColStyle.Width = 30
-        TyIntype.GridColumnStyles.Add(VatColStyle)
+        tableStyle.GridColumnStyles.Add(VatColStyle)
         'rabat
         Dim Rabatcsi As New DataGridLabelColumn()
         Rabatcsi.MappingName = "rabat"
@@ -314,7 +314,7 @@ Partial Public Class frmDokument
         Rabatcsi.NullText = ""
         Rabatcsi.TextBox.RightToLeft = RightToLeft.Yes
         Rabatcsi.Width = 45
-        TyIntype.GridColumnStyles.Add(Rabatcsi)
+        tableStyle.GridColumnStyles.Add(Rabatcsi)
         'sprz
         Dim sprzColStyle As New DataGridLabelColumn()
         sprzColStyle.MappingName = "sprz"
@@ -322,8 +322,8 @@ Partial Public Class frmDokument
         sprzColStyle.NullText = ""
         sprzColStyle.TextBox.RightToLeft = RightToLeft.Yes
         sprzColStyle.Width = CInt(IIf(cbCzyBrutto.SelectedIndex = 0, 100, 0))
-        TyIntype.GridColumnStyles.Add(sprzColStyle)
-        TyIntype.ReadOnly = False
+        tableStyle.GridColumnStyles.Add(sprzColStyle)
+        tableStyle.ReadOnly = False
         'sprzb
         Dim sprzbColStyle As New DataGridLabelColumn()
         sprzbColStyle.MappingName = "sprzb"
@@ -331,8 +331,8 @@ Partial Public Class frmDokument
         sprzbColStyle.NullText = ""
         sprzbColStyle.TextBox.RightToLeft = RightToLeft.Yes
         sprzbColStyle.Width = CInt(IIf(cbCzyBrutto.SelectedIndex = 1, 100, 0))
-        TyIntype.GridColumnStyles.Add(sprzbColStyle)
-        TyIntype.ReadOnly = False
+        tableStyle.GridColumnStyles.Add(sprzbColStyle)
+        tableStyle.ReadOnly = False
         'wartosc netto
         Dim wartoscColStyle As New DataGridLabelColumn()
         wartoscColStyle.MappingName = "wartosc"
@@ -340,7 +340,7 @@ Partial Public Class frmDokument
         wartoscColStyle.NullText = ""
         wartoscColStyle.TextBox.RightToLeft = RightToLeft.Yes
         wartoscColStyle.Width = 100
-        TyIntype.GridColumnStyles.Add(wartoscColStyle)
+        tableStyle.GridColumnStyles.Add(wartoscColStyle)
         'wartosc brutto
         Dim wartoscBColStyle As New DataGridLabelColumn()
         wartoscBColStyle.MappingName = "wartoscb"
@@ -348,36 +348,36 @@ Partial Public Class frmDokument
         wartoscBColStyle.NullText = ""
         wartoscBColStyle.TextBox.RightToLeft = RightToLeft.Yes
         wartoscBColStyle.Width = 100
-        TyIntype.GridColumnStyles.Add(wartoscBColStyle)
+        tableStyle.GridColumnStyles.Add(wartoscBColStyle)
 
         Dim pkwiuColStyle As New DataGridLabelColumn()
         pkwiuColStyle.MappingName = "pkwiu"
         pkwiuColStyle.Width = 0
-        TyIntype.GridColumnStyles.Add(pkwiuColStyle)
+        tableStyle.GridColumnStyles.Add(pkwiuColStyle)
 
         Dim krCS As New DataGridLabelColumn()
         krCS.MappingName = "korekta"
         krCS.Width = 0
-        TyIntype.GridColumnStyles.Add(krCS)
+        tableStyle.GridColumnStyles.Add(krCS)
 
         Dim CBzakup As New DataGridLabelColumn()
         CBzakup.MappingName = "cenab_zakup"
         CBzakup.Width = 0
-        TyIntype.GridColumnStyles.Add(CBzakup)
+        tableStyle.GridColumnStyles.Add(CBzakup)
 
         Dim BzakupCS As New DataGridLabelColumn()
         BzakupCS.MappingName = "brutto_zakup"
         BzakupCS.Width = 0
-        TyIntype.GridColumnStyles.Add(BzakupCS)
+        tableStyle.GridColumnStyles.Add(BzakupCS)
 
         Dim IloscOldCS As New DataGridLabelColumn()
         IloscOldCS.MappingName = "ilosc_old"
         IloscOldCS.Width = 0
-        TyIntype.GridColumnStyles.Add(IloscOldCS)
+        tableStyle.GridColumnStyles.Add(IloscOldCS)
         ' Existing styles are cleared first, because a second style with the same MappingName
         ' would be rejected on repeated calls.
         grid.TableStyles.Clear()
-        grid.TableStyles.Add(TyIntype)
+        grid.TableStyles.Add(tableStyle)
 
     End Sub
     Protected Sub NoweDane()
@@ -391,7 +391,7 @@ Partial Public Class frmDokument
         Dim TIdColumn As DataColumn = New DataColumn("id", GetType(System.Int64))
         Dim TVColumn As DataColumn = New DataColumn("v")
         Dim TItlpColumn As DataColumn = New DataColumn("lp")
-        Dim TItIdColumn As DataColumn = New DataColumn("nazwa")
+        Dim TInazwaColumn As DataColumn = New DataColumn("nazwa")
         Dim TIkodColumn As DataColumn = New DataColumn("kod")
         Dim TIiloscColumn As DataColumn = New DataColumn("ilosc")
         Dim TIjmColumn As DataColumn = New DataColumn("jm")
@@ -414,7 +414,7 @@ Partial Public Class frmDokument
         tTabela.Columns.Add(TIdColumn)
         tTabela.Columns.Add(TVColumn)
         tTabela.Columns.Add(TItlpColumn)
-        tTabela.Columns.Add(TItIdColumn)
+        tTabela.Columns.Add(TInazwaColumn)
         tTabela.Columns.Add(TIkodColumn)
         tTabela.Columns.Add(TIiloscColumn)
         tTabela.Columns.Add(TIjmColumn)

@@ -240,7 +240,7 @@ Partial Public Class frmDokument
         txtPozostalo.Text = Format(Brutto - dZaplacono, "0.00")
 
         ' The received date and supplier document number are filled only for Rodzaj 1 or ZAM.
-        If ((typDok.Rodzaj = 1) Or (typDok.Skrot = "ZAM")) Then
+        If ((typDok.Rodzaj = TypFaktury.Zakup) Or (typDok.Skrot = "ZAM")) Then
             txtWplyw.Text = dok.Otrzymano
             txtDokDostawcy.Text = dok.NrDokDostawcy
         End If

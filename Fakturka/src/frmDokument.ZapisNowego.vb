@@ -49,7 +49,7 @@ Partial Public Class frmDokument
         End If
         o.CzyJest(Typ)
 
-        If o.Rodzaj = 1 Or (o.Skrot = "ZAM") Then
+        If o.Rodzaj = TypFaktury.Zakup Or (o.Skrot = "ZAM") Then
             d.Otrzymano = txtWplyw.Text
             d.NrDokDostawcy = txtDokDostawcy.Text
         End If
@@ -398,20 +398,20 @@ Partial Public Class frmDokument
                 ' Example: Brutto 123.00, Zaplacono 23.00 gives 100.00.
                 If rozlicz = 1 Then
                     If skrot = "KW" Or skrot = "BW" Then
-                        fps.Kwota = -(bb.Brutto - CDec(CDec(bb.Zaplacono).ToString("0.00")))
+                        fps.Kwota = -(bb.Brutto - CDec(bb.Zaplacono.ToString("0.00")))
                         fps.Rozliczono = -kwota
                     Else
-                        fps.Kwota = Math.Abs(bb.Brutto) + CDec(CDec(bb.Zaplacono).ToString("0.00"))
+                        fps.Kwota = Math.Abs(bb.Brutto) + CDec(bb.Zaplacono.ToString("0.00"))
                         fps.Rozliczono = kwota
                     End If
 
                 Else
                     If bb.Brutto >= 0 Then
-                        fps.Kwota = bb.Brutto - CDec(CDec(bb.Zaplacono).ToString("0.00"))
+                        fps.Kwota = bb.Brutto - CDec(bb.Zaplacono.ToString("0.00"))
                     Else
                         ' A negative gross, e.g. -50 with 20 paid, gives -30, keeping the open
                         ' amount on the negative side.
-                        fps.Kwota = bb.Brutto + CDec(CDec(bb.Zaplacono).ToString("0.00"))
+                        fps.Kwota = bb.Brutto + CDec(bb.Zaplacono.ToString("0.00"))
 
                     End If
                     fps.Rozliczono = kwota

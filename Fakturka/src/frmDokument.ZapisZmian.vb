@@ -36,7 +36,7 @@ Partial Public Class frmDokument
         Typ_dokument.CzyJest(Typ)
         ' The receipt date and the supplier's document number are stored only for purchase kinds
         ' (Rodzaj = 1) and for ZAM.
-        If Typ_dokument.Rodzaj = 1 Or Typ_dokument.Skrot = "ZAM" Then ' jezeli zakupowy ...
+        If Typ_dokument.Rodzaj = TypFaktury.Zakup Or Typ_dokument.Skrot = "ZAM" Then ' jezeli zakupowy ...
             Dokument.Otrzymano = txtWplyw.Text
             Dokument.NrDokDostawcy = txtDokDostawcy.Text
         End If

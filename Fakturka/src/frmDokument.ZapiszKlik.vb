@@ -98,7 +98,7 @@ Partial Public Class frmDokument
 
     ' Purchase documents run after the order block, so they re-show the fields that the Else
     ' branch hid; keep this order.
-    If TC.Rodzaj = 1 Then
+    If TC.Rodzaj = TypFaktury.Zakup Then
       lSprzedazy.Text = "Data zakupu:"
       ldataWplywu.Visible = True
       lDokDostawcy.Visible = True
@@ -144,7 +144,7 @@ Partial Public Class frmDokument
       Dim TC As New cTypDok(mBaza)
       TC.CzyJest(Typ)
       Dim TresBledu As String = ""
-      If TC.Rodzaj = 1 Then 'zakupu
+      If TC.Rodzaj = TypFaktury.Zakup Then 'zakupu
         If txtWplyw.Text = "" Or txtDokDostawcy.Text = "" Then
           TresBledu = "Podaj date otrzymania dokumentu i/lub nr dokumentu dostawy."
 
@@ -234,15 +234,15 @@ Partial Public Class frmDokument
               If Typ <> TC.Id Then
 
                 If PodgladD = False Then
-                  Dim T90 As New wydrukDokument(mBaza, idD, Glo, False)
-                  T90.MdiParent = Glo
-                  Dim Wynik As Boolean = T90.Podglad()
+                  Dim wydruk As New wydrukDokument(mBaza, idD, Glo, False)
+                  wydruk.MdiParent = Glo
+                  Dim Wynik As Boolean = wydruk.Podglad()
                   ' The preview window is shown only when Podglad reports success.
-                  If Wynik = True Then T90.Show()
+                  If Wynik = True Then wydruk.Show()
                 Else
-                  Dim T90 As New wydrukDokument(mBaza, idD, Glo, False)
-                  T90.MdiParent = Glo
-                  Call T90.Drukuj()
+                  Dim wydruk As New wydrukDokument(mBaza, idD, Glo, False)
+                  wydruk.MdiParent = Glo
+                  Call wydruk.Drukuj()
                 End If
               End If
             Catch
