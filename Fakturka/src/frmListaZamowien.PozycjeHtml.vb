@@ -51,7 +51,7 @@ Partial Public Class frmListaZamowien
         If cBrutto = False Then
             ' Gross in net mode is net plus the VAT rounded to two decimals, then converted, e.g.
             ' Netto 100, Vatw 0.23, Kurs 4 gives (100 + 23.00) / 4 = 30.75.
-            PrintLine(1, "<td width=""10%"" class=""ramka2"" align=""right"">" & Format(((Convert.ToDecimal(Poz.Netto) + CType(Format(Poz.Vatw * Poz.Netto, "0.00"), Decimal)) / Convert.ToDecimal(Kurs)), "##,##0.00") & "</td>")
+            PrintLine(1, "<td width=""10%"" class=""ramka2"" align=""right"">" & Format(((Poz.Netto + CType(Format(Poz.Vatw * Poz.Netto, "0.00"), Decimal)) / Kurs), "##,##0.00") & "</td>")
         Else
             PrintLine(1, "<td width=""10%"" class=""ramka2"" align=""right"">" & Format((Poz.Brutto / Kurs), "##,##0.00") & "</td>")
         End If
@@ -119,7 +119,7 @@ Partial Public Class frmListaZamowien
         PrintLine(1, "<td width=""7%"" class=""ramka2"" align=""center"">" & Pozk.NazwaVat & "</td>")
         PrintLine(1, "<td width=""9%"" class=""ramka2"" align=""right"">" & Format((Pozk.Vatw * Pozk.Netto) / Kurs, "##,##0.00") & " </td>")
         If cBrutto = False Then
-            PrintLine(1, "<td width=""10%"" class=""ramka2"" align=""right"">" & Format(((Convert.ToDecimal(Pozk.Netto) + CType(Format(Pozk.Vatw * Pozk.Netto, "0.00"), Decimal)) / Convert.ToDecimal(Kurs)), "##,##0.00") & "</td>")
+            PrintLine(1, "<td width=""10%"" class=""ramka2"" align=""right"">" & Format(((Pozk.Netto + CType(Format(Pozk.Vatw * Pozk.Netto, "0.00"), Decimal)) / Kurs), "##,##0.00") & "</td>")
         Else
             PrintLine(1, "<td width=""10%"" class=""ramka2"" align=""right"">" & Format((Pozk.Brutto / Kurs), "##,##0.00") & "</td>")
         End If

@@ -12,9 +12,9 @@ Partial Public Class frmListaZamowien
     Private Function Slownie(ByVal r As Decimal, ByVal typ As Long) As String
         Dim DodWaluta As Boolean
         Dim napis, dlugosc
-        Dim napis1(10), subpart(10), zl1(10), zl10(10), zl10s(10), nascie(10), subparts(10), tys1s(10), mln1s(10) As String
+        Dim napis1(10), jednosci(10), zl1(10), zl10(10), zl10s(10), nascie(10), setki(10), tys1s(10), mln1s(10) As String
         Dim r_tekst As Decimal
-        Dim a, cyfra1, cyfra10, osprodt, osprodz, tys1, tys10, tys100, mln1, mln10, mln100 As Long
+        Dim a, cyfra1, cyfra10, zlJ, zlD, tys1, tys10, tys100, mln1, mln10, mln100 As Long
 
         DodWaluta = False
         ' Rounds to two decimals by going through text. A negative amount is spelled as its
@@ -29,12 +29,12 @@ Partial Public Class frmListaZamowien
         For a = 1 To 10 : napis1(a) = "" : Next a
 
         'cyfry
-        subpart(0) = ""
+        jednosci(0) = ""
         If dok.Typ = typ Then
-            subpart(1) = "jeden " : subpart(2) = "dwa "
-            subpart(3) = "trzy " : subpart(4) = "cztery "
-            subpart(5) = "pięć " : subpart(6) = "sześć "
-            subpart(7) = "siedem " : subpart(8) = "osiem " : subpart(9) = "dziewięć "
+            jednosci(1) = "jeden " : jednosci(2) = "dwa "
+            jednosci(3) = "trzy " : jednosci(4) = "cztery "
+            jednosci(5) = "pięć " : jednosci(6) = "sześć "
+            jednosci(7) = "siedem " : jednosci(8) = "osiem " : jednosci(9) = "dziewięć "
 
             zl10s(0) = "dziesięć "
             zl10s(1) = "jedenaście " : zl10s(2) = "dwanaście "
@@ -54,15 +54,15 @@ Partial Public Class frmListaZamowien
             zl1(8) = "osiem " & dok.Waluta & " "
             zl1(9) = "dziewięć " & dok.Waluta & " "
         Else
-            subpart(1) = "jeden grosz"
-            subpart(2) = "dwa grosze"
-            subpart(3) = "trzy grosze"
-            subpart(4) = "cztery grosze"
-            subpart(5) = "pięć groszy"
-            subpart(6) = "sześć groszy"
-            subpart(7) = "siedem groszy"
-            subpart(8) = "osiem groszy"
-            subpart(9) = "dziewięć groszy"
+            jednosci(1) = "jeden grosz"
+            jednosci(2) = "dwa grosze"
+            jednosci(3) = "trzy grosze"
+            jednosci(4) = "cztery grosze"
+            jednosci(5) = "pięć groszy"
+            jednosci(6) = "sześć groszy"
+            jednosci(7) = "siedem groszy"
+            jednosci(8) = "osiem groszy"
+            jednosci(9) = "dziewięć groszy"
 
             zl10s(0) = "dziesięć groszy"
             zl10s(1) = "jedenaście groszy"
@@ -113,16 +113,16 @@ Partial Public Class frmListaZamowien
         nascie(9) = "dziewiętnaście "
 
         'setki
-        subparts(0) = ""
-        subparts(1) = "sto "
-        subparts(2) = "dwieście "
-        subparts(3) = "trzysta "
-        subparts(4) = "czterysta "
-        subparts(5) = "pięćset "
-        subparts(6) = "sześćset "
-        subparts(7) = "siedemset "
-        subparts(8) = "osiemset "
-        subparts(9) = "dziewięćset "
+        setki(0) = ""
+        setki(1) = "sto "
+        setki(2) = "dwieście "
+        setki(3) = "trzysta "
+        setki(4) = "czterysta "
+        setki(5) = "pięćset "
+        setki(6) = "sześćset "
+        setki(7) = "siedemset "
+        setki(8) = "osiemset "
+        setki(9) = "dziewięćset "
 
         'tysiące
         tys1s(0) = ""
@@ -160,8 +160,8 @@ Partial Public Class frmListaZamowien
         ' ten millions, and 11 is the point. Despite its name, tys1 is the hundreds digit.
         cyfra1 = Mid(napis, 13, 1)
         cyfra10 = Mid(napis, 12, 1)
-        osprodt = Mid(napis, 10, 1)
-        osprodz = Mid(napis, 9, 1)
+        zlJ = Mid(napis, 10, 1)
+        zlD = Mid(napis, 9, 1)
         tys1 = Mid(napis, 8, 1)
         tys10 = Mid(napis, 7, 1)
         tys100 = Mid(napis, 6, 1)
@@ -169,7 +169,7 @@ Partial Public Class frmListaZamowien
         mln10 = Mid(napis, 4, 1)
         mln100 = Mid(napis, 3, 1)
         cyfra1 = Val(cyfra1)
-        napis1(1) = subpart(cyfra1)
+        napis1(1) = jednosci(cyfra1)
 
         'dziesiatki
         cyfra10 = Val(cyfra10)
@@ -204,16 +204,16 @@ Partial Public Class frmListaZamowien
             If cyfra1 = 1 And cyfra10 > 1 Then napis1(1) = napis1(1) + "y"
         End If
 
-        osprodt = Val(osprodt)
-        napis1(3) = zl1(osprodt)
+        zlJ = Val(zlJ)
+        napis1(3) = zl1(zlJ)
 
         If dok.Typ = typ Then
             ' A final one takes the plural after a nonzero hundreds digit, and in złoty in any
             ' whole amount above 1: the 6-character "złoty " is cut off, so 21 reads "dwadzieścia
             ' jeden złotych".
-            If osprodt = 1 And Val(tys1) > 0 Then napis1(3) = Strings.Left(napis1(3), Len(napis1(3)) - Len(dok.Waluta) - 1) & dok.Waluta & " "
+            If zlJ = 1 And Val(tys1) > 0 Then napis1(3) = Strings.Left(napis1(3), Len(napis1(3)) - Len(dok.Waluta) - 1) & dok.Waluta & " "
         Else
-            If osprodt = 1 And Int(r) > 1 Then napis1(3) = Strings.Left(napis1(3), Len(napis1(3)) - 6) & "złotych "
+            If zlJ = 1 And Int(r) > 1 Then napis1(3) = Strings.Left(napis1(3), Len(napis1(3)) - 6) & "złotych "
         End If
 
         If dlugosc = 5 Then
@@ -221,25 +221,25 @@ Partial Public Class frmListaZamowien
         End If
 
         'dziesiatki
-        osprodz = Val(osprodz)
+        zlD = Val(zlD)
         ' Teens of złoty are one word with the currency and overwrite slot 3.
-        If osprodz = 1 Then
+        If zlD = 1 Then
             If dok.Typ = typ Then
-                napis1(3) = nascie(osprodt) & dok.Waluta & " "
+                napis1(3) = nascie(zlJ) & dok.Waluta & " "
             Else
-                napis1(3) = nascie(osprodt) & "złotych "
+                napis1(3) = nascie(zlJ) & "złotych "
             End If
         Else
-            napis1(4) = zl10(osprodz)
+            napis1(4) = zl10(zlD)
         End If
 
         If dok.Typ = typ Then
-            If osprodt = 0 Then
-                If osprodz > 1 Then napis1(4) = zl10(osprodz) + dok.Waluta + " "
+            If zlJ = 0 Then
+                If zlD > 1 Then napis1(4) = zl10(zlD) + dok.Waluta + " "
             End If
         Else
-            If osprodt = 0 Then
-                If osprodz > 1 Then napis1(4) = zl10(osprodz) + "złotych "
+            If zlJ = 0 Then
+                If zlD > 1 Then napis1(4) = zl10(zlD) + "złotych "
             End If
         End If
 
@@ -252,12 +252,12 @@ Partial Public Class frmListaZamowien
 
         ' A round hundred still needs the currency word: 100 gives "sto złotych".
         If dok.Typ = typ Then
-            If osprodt = 0 And osprodz = 0 Then napis1(4) = dok.Waluta & " "
+            If zlJ = 0 And zlD = 0 Then napis1(4) = dok.Waluta & " "
         Else
-            If osprodt = 0 And osprodz = 0 Then napis1(4) = "złotych "
+            If zlJ = 0 And zlD = 0 Then napis1(4) = "złotych "
         End If
 
-        napis1(5) = subparts(tys1)
+        napis1(5) = setki(tys1)
 
         If dlugosc = 7 Then
             GoTo PoNapisach
@@ -301,7 +301,7 @@ Partial Public Class frmListaZamowien
 
 
         'setki tys100
-        napis1(8) = subparts(mln1)
+        napis1(8) = setki(mln1)
 
         If dlugosc = 10 Then
             GoTo PoNapisach

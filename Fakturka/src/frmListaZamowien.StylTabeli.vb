@@ -227,10 +227,10 @@ Partial Public Class frmListaZamowien
 
         dok = New cDok(mBaza)
         dok.CzyJest(CLng(Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))))
-        Dim subject As String
-        Dim temat As Object
+        Dim polecenie As String
+        Dim tresc As Object
         Dim mydoc As Object
-        Dim body As String
+        Dim adresEmail As String
 
         Dim Kont As New cKontrahent(mBaza)
         Kont.Id = dok.IdK
@@ -280,12 +280,12 @@ Partial Public Class frmListaZamowien
         fn = Replace(Replace(Replace(dok.Nazwa, ".", "_"), "/", "_"), "\", "_") & ".html"
         Drukuj(fn)
         TypDokumentu.CzyJest(dok.Typ)
-        body = Kont.Email
+        adresEmail = Kont.Email
         mydoc = Application.StartupPath & "/tmp/" & fn
-        temat = "Witam. W zalaczniku przesylamy dokument:" & TypDokumentu.Nazwa & ". Pozdrawiam. " & Firma.Nazwa
-        subject = """" & Application.StartupPath & "/smf.exe"" #222#" & body & "#" & mydoc & "#" & TypDokumentu.Nazwa & "#" & temat & "#1#"
+        tresc = "Witam. W zalaczniku przesylamy dokument:" & TypDokumentu.Nazwa & ". Pozdrawiam. " & Firma.Nazwa
+        polecenie = """" & Application.StartupPath & "/smf.exe"" #222#" & adresEmail & "#" & mydoc & "#" & TypDokumentu.Nazwa & "#" & tresc & "#1#"
         Try
-            Id = Shell(subject, AppWinStyle.NormalFocus)
+            Id = Shell(polecenie, AppWinStyle.NormalFocus)
         Catch ex As Exception
             MsgBox("Nie udało się uruchomić programu pocztowego: " & ex.Message, MsgBoxStyle.Exclamation)
         End Try

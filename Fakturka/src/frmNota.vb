@@ -108,10 +108,10 @@ Public Class frmNota
                 Me.txtTresc_p.Text = mNota.Tresc_p
                 Me.txtTresc_k.Text = mNota.Tresc_k
             Else
-                Dim mIsttypd As New cTypDok(mBaza)
-                mIsttypd.Skrot = "NOT"
-                mIsttypd.CzyJest()
-                Me.Typ = mIsttypd.Id
+                Dim typNoty As New cTypDok(mBaza)
+                typNoty.Skrot = "NOT"
+                typNoty.CzyJest()
+                Me.Typ = typNoty.Id
 
                 Dim mn As New cNumeracja(mBaza)
                 ' This only proposes a number for display. Nothing calls ZapiszNumer here; the

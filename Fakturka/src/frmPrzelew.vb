@@ -353,49 +353,49 @@ Public Class frmPrzelew
                 previewDialog = New PrintPreviewDialog()
                 pageSetup = New PageSetupDialog
                 pageSetup.Document = _PDoc
-                Dim price1 As Printing.Margins = New Printing.Margins
+                Dim marginesy As Printing.Margins = New Printing.Margins
                 Dim szer As String = mDanePodstawowe.mParametry.CzyJest("lewymarginp", mDanePodstawowe.idUzytkownik)
                 ' An empty or unconvertible stored margin falls back to 100.
                 Try
                     If szer <> "" Then
-                        price1.Left = szer
+                        marginesy.Left = szer
                     Else
-                        price1.Left = 100
+                        marginesy.Left = 100
                     End If
                 Catch
-                    price1.Left = 100
+                    marginesy.Left = 100
                 End Try
                 szer = mDanePodstawowe.mParametry.CzyJest("prawymarginp", mDanePodstawowe.idUzytkownik)
                 Try
                     If szer <> "" Then
-                        price1.Right = szer
+                        marginesy.Right = szer
                     Else
-                        price1.Right = 100
+                        marginesy.Right = 100
                     End If
                 Catch
-                    price1.Right = 100
+                    marginesy.Right = 100
                 End Try
                 szer = mDanePodstawowe.mParametry.CzyJest("goramarginp", mDanePodstawowe.idUzytkownik)
                 Try
                     If szer <> "" Then
-                        price1.Top = szer
+                        marginesy.Top = szer
                     Else
-                        price1.Top = 100
+                        marginesy.Top = 100
                     End If
                 Catch
-                    price1.Top = 100
+                    marginesy.Top = 100
                 End Try
                 szer = mDanePodstawowe.mParametry.CzyJest("dolmarginp", mDanePodstawowe.idUzytkownik)
                 Try
                     If szer <> "" Then
-                        price1.Bottom = szer
+                        marginesy.Bottom = szer
                     Else
-                        price1.Bottom = 100
+                        marginesy.Bottom = 100
                     End If
                 Catch
-                    price1.Bottom = 100
+                    marginesy.Bottom = 100
                 End Try
-                _PDoc.DefaultPageSettings.Margins = price1
+                _PDoc.DefaultPageSettings.Margins = marginesy
                 ' Cancelling the printer or page dialog leaves the Try without printing. The
                 ' record is already inserted at this point, and the form still closes below.
                 If mDanePodstawowe.WyborDrukarki Then
@@ -415,12 +415,12 @@ Public Class frmPrzelew
                 If _dialog1 = DialogResult.Cancel Then
                     Exit Try
                 End If
-                price1 = pageSetup.MinMargins
-                price1 = _PDoc.DefaultPageSettings.Margins
-                mDanePodstawowe.mParametry.Zapisz("lewymarginp", (CLng(price1.Left / 3.94)) * 10, mDanePodstawowe.idUzytkownik)
-                mDanePodstawowe.mParametry.Zapisz("prawymarginp", (CLng(price1.Right / 3.94)) * 10, mDanePodstawowe.idUzytkownik)
-                mDanePodstawowe.mParametry.Zapisz("goramarginp", (CLng(price1.Top / 3.94)) * 10, mDanePodstawowe.idUzytkownik)
-                mDanePodstawowe.mParametry.Zapisz("dolmarginp", (CLng(price1.Bottom / 3.94)) * 10, mDanePodstawowe.idUzytkownik)
+                marginesy = pageSetup.MinMargins
+                marginesy = _PDoc.DefaultPageSettings.Margins
+                mDanePodstawowe.mParametry.Zapisz("lewymarginp", (CLng(marginesy.Left / 3.94)) * 10, mDanePodstawowe.idUzytkownik)
+                mDanePodstawowe.mParametry.Zapisz("prawymarginp", (CLng(marginesy.Right / 3.94)) * 10, mDanePodstawowe.idUzytkownik)
+                mDanePodstawowe.mParametry.Zapisz("goramarginp", (CLng(marginesy.Top / 3.94)) * 10, mDanePodstawowe.idUzytkownik)
+                mDanePodstawowe.mParametry.Zapisz("dolmarginp", (CLng(marginesy.Bottom / 3.94)) * 10, mDanePodstawowe.idUzytkownik)
                 mDanePodstawowe.mParametry.Zapisz("drukprzelew", _PDoc.PrinterSettings.PrinterName, mDanePodstawowe.idUzytkownik)
                 mDanePodstawowe.mParametry.Zapisz("drukprzelewlandscape", _PDoc.DefaultPageSettings.Landscape, mDanePodstawowe.idUzytkownik)
                 mDanePodstawowe.mParametry.Zapisz("drukprzelewPaperSize", CType(_PDoc.DefaultPageSettings.PaperSize.Kind, Integer), mDanePodstawowe.idUzytkownik)
@@ -429,7 +429,7 @@ Public Class frmPrzelew
                 ' orientation and paper chosen above.
                 Dim _wydruk As New wydrukWPrzelew(mBaza, Glo, mId_insert)
                 _wydruk.MdiParent = Glo
-                _wydruk.Podglad(price1, _PDoc.PrinterSettings.PrinterName, _PDoc.DefaultPageSettings.Landscape, _PDoc.DefaultPageSettings.PaperSize)
+                _wydruk.Podglad(marginesy, _PDoc.PrinterSettings.PrinterName, _PDoc.DefaultPageSettings.Landscape, _PDoc.DefaultPageSettings.PaperSize)
                 _wydruk.Show()
             Catch
                 MsgBox("Nie można wydrukować. Kłopoty z drukarką", 0)
@@ -480,49 +480,49 @@ Public Class frmPrzelew
             previewDialog = New PrintPreviewDialog()
             pageSetup = New PageSetupDialog
             pageSetup.Document = _PDoc
-            Dim price1 As Printing.Margins = New Printing.Margins
+            Dim marginesy As Printing.Margins = New Printing.Margins
             Dim szer As String = mDanePodstawowe.mParametry.CzyJest("lewymarginp", mDanePodstawowe.idUzytkownik)
             Try
                 If szer <> "" Then
-                    price1.Left = szer
+                    marginesy.Left = szer
                 Else
-                    price1.Left = 100
+                    marginesy.Left = 100
                 End If
             Catch
-                price1.Left = 100
+                marginesy.Left = 100
             End Try
             szer = mDanePodstawowe.mParametry.CzyJest("prawymarginp", mDanePodstawowe.idUzytkownik)
             Try
                 If szer <> "" Then
-                    price1.Right = szer
+                    marginesy.Right = szer
                 Else
-                    price1.Right = 100
+                    marginesy.Right = 100
                 End If
             Catch
-                price1.Right = 100
+                marginesy.Right = 100
             End Try
             szer = mDanePodstawowe.mParametry.CzyJest("goramarginp", mDanePodstawowe.idUzytkownik)
             Try
                 If szer <> "" Then
-                    price1.Top = szer
+                    marginesy.Top = szer
                 Else
-                    price1.Top = 100
+                    marginesy.Top = 100
                 End If
             Catch
-                price1.Top = 100
+                marginesy.Top = 100
             End Try
             szer = mDanePodstawowe.mParametry.CzyJest("dolmarginp", mDanePodstawowe.idUzytkownik)
             Try
                 If szer <> "" Then
-                    price1.Bottom = szer
+                    marginesy.Bottom = szer
                 Else
-                    price1.Bottom = 100
+                    marginesy.Bottom = 100
                 End If
             Catch
-                price1.Bottom = 100
+                marginesy.Bottom = 100
             End Try
 
-            _PDoc.DefaultPageSettings.Margins = price1
+            _PDoc.DefaultPageSettings.Margins = marginesy
             If mDanePodstawowe.WyborDrukarki Then
                 Dim _pd As New PrintDialog
                 _pd.Document = _PDoc
@@ -539,11 +539,11 @@ Public Class frmPrzelew
             If _dialog1 = DialogResult.Cancel Then
                 Exit Sub
             End If
-            price1 = _PDoc.DefaultPageSettings.Margins
-            mDanePodstawowe.mParametry.Zapisz("lewymarginp", (CLng(price1.Left / 3.94)) * 10, mDanePodstawowe.idUzytkownik)
-            mDanePodstawowe.mParametry.Zapisz("prawymarginp", (CLng(price1.Right / 3.94)) * 10, mDanePodstawowe.idUzytkownik)
-            mDanePodstawowe.mParametry.Zapisz("goramarginp", (CLng(price1.Top / 3.94)) * 10, mDanePodstawowe.idUzytkownik)
-            mDanePodstawowe.mParametry.Zapisz("dolmarginp", (CLng(price1.Bottom / 3.94)) * 10, mDanePodstawowe.idUzytkownik)
+            marginesy = _PDoc.DefaultPageSettings.Margins
+            mDanePodstawowe.mParametry.Zapisz("lewymarginp", (CLng(marginesy.Left / 3.94)) * 10, mDanePodstawowe.idUzytkownik)
+            mDanePodstawowe.mParametry.Zapisz("prawymarginp", (CLng(marginesy.Right / 3.94)) * 10, mDanePodstawowe.idUzytkownik)
+            mDanePodstawowe.mParametry.Zapisz("goramarginp", (CLng(marginesy.Top / 3.94)) * 10, mDanePodstawowe.idUzytkownik)
+            mDanePodstawowe.mParametry.Zapisz("dolmarginp", (CLng(marginesy.Bottom / 3.94)) * 10, mDanePodstawowe.idUzytkownik)
             mDanePodstawowe.mParametry.Zapisz("drukprzelew", _PDoc.PrinterSettings.PrinterName, mDanePodstawowe.idUzytkownik)
             mDanePodstawowe.mParametry.Zapisz("drukprzelewlandscape", _PDoc.DefaultPageSettings.Landscape, mDanePodstawowe.idUzytkownik)
             mDanePodstawowe.mParametry.Zapisz("drukprzelewPaperSize", CType(_PDoc.DefaultPageSettings.PaperSize.Kind, Integer), mDanePodstawowe.idUzytkownik)

@@ -613,7 +613,7 @@ Public Class frmPrzelewZus
             ' Each digit becomes a three-letter word followed by "*", the decimal separator
             ' becomes "ZŁ", and "GR" is appended. With Przecinek = ",", "12,5" gives
             ' "JED*DWA*ZŁ*PIĘ*GR". Any other character adds only "*".
-            t = Mid(CStr(txtKwota.Text), 1, 27)
+            t = Mid(txtKwota.Text, 1, 27)
             Dim tt As String
             tt = ""
             For i = 1 To Len(t)
@@ -933,7 +933,7 @@ Public Class frmPrzelewZus
                 mDanePodstawowe.mParametry.Zapisz("prawymarginp", (CLng(margines.Right / 3.94) * 10), mDanePodstawowe.idUzytkownik)
                 mDanePodstawowe.mParametry.Zapisz("goramarginp", (CLng(margines.Top / 3.94) * 10), mDanePodstawowe.idUzytkownik)
                 mDanePodstawowe.mParametry.Zapisz("dolmarginp", (CLng(margines.Bottom / 3.94) * 10), mDanePodstawowe.idUzytkownik)
-                mDanePodstawowe.mParametry.Zapisz("drukprzelew", CStr(_PDoc.PrinterSettings.PrinterName), mDanePodstawowe.idUzytkownik)
+                mDanePodstawowe.mParametry.Zapisz("drukprzelew", _PDoc.PrinterSettings.PrinterName, mDanePodstawowe.idUzytkownik)
 
 
                 mDanePodstawowe.mParametry.Zapisz("drukprzelewlandscape", _PDoc.DefaultPageSettings.Landscape, mDanePodstawowe.idUzytkownik)
@@ -1070,7 +1070,7 @@ ee:
             mDanePodstawowe.mParametry.Zapisz("prawymarginp", (CLng(margines.Right / 3.94) * 10), mDanePodstawowe.idUzytkownik)
             mDanePodstawowe.mParametry.Zapisz("goramarginp", (CLng(margines.Top / 3.94) * 10), mDanePodstawowe.idUzytkownik)
             mDanePodstawowe.mParametry.Zapisz("dolmarginp", (CLng(margines.Bottom / 3.94) * 10), mDanePodstawowe.idUzytkownik)
-            mDanePodstawowe.mParametry.Zapisz("drukprzelew", CStr(_PDoc.PrinterSettings.PrinterName), mDanePodstawowe.idUzytkownik)
+            mDanePodstawowe.mParametry.Zapisz("drukprzelew", _PDoc.PrinterSettings.PrinterName, mDanePodstawowe.idUzytkownik)
 
             mDanePodstawowe.mParametry.Zapisz("drukprzelewlandscape", _PDoc.DefaultPageSettings.Landscape, mDanePodstawowe.idUzytkownik)
 

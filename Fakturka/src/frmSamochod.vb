@@ -160,7 +160,7 @@ Public Class frmSamochod
                            (Asc(e.KeyChar) = Keys.Back) Then
             ' InStr gives the separator's position, which is nonzero once one is present. After
             ' "1,5" another Przecinek is dropped.
-            If CType(InStr(txtWartosc.Text, Przecinek), Integer) _
+            If InStr(txtWartosc.Text, Przecinek) _
                 And (e.KeyChar = Przecinek) Then e.Handled = True
         ElseIf Asc(e.KeyChar) = Keys.Enter Then
             e.Handled = True

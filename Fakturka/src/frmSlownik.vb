@@ -356,7 +356,7 @@ Public Class frmSlownik
     If (e.KeyChar >= "0" And e.KeyChar <= "9") Or e.KeyChar = mDanePodstawowe.Przecinek Or Asc(e.KeyChar) = 8 Then
       ' InStr returns the separator's position, nonzero once one is typed, so a second decimal
       ' separator is rejected.
-      If (InStr(CType(txtWartosc.Text, String), mDanePodstawowe.Przecinek) And e.KeyChar = mDanePodstawowe.Przecinek) Then
+      If (InStr(txtWartosc.Text, mDanePodstawowe.Przecinek) And e.KeyChar = mDanePodstawowe.Przecinek) Then
         e.Handled = True
       End If
     Else

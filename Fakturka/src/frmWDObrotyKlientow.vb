@@ -28,8 +28,8 @@ Friend Sub MenuItem1_Click(ByVal sender As System.Object, ByVal e As System.Even
     txtDo.Text = ""
 End Sub
 Friend Sub MenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem2.Click
-    txtOd.Text = CDate(Now.Date)
-    txtDo.Text = CDate(Now.Date)
+    txtOd.Text = Now.Date
+    txtDo.Text = Now.Date
 End Sub
 Friend Sub txtOd_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtOd.KeyPress
     ' Digits, '-' and Backspace (8) pass through; Enter (13) moves focus on like Tab; every other
@@ -55,8 +55,8 @@ Friend Sub MenuItem3_Click(ByVal sender As System.Object, ByVal e As System.Even
     Dim d As Date
     d = Now.Date
     d = d.AddDays(-1)
-    txtOd.Text = CDate(d)
-    txtDo.Text = CDate(d)
+    txtOd.Text = d
+    txtDo.Text = d
 End Sub
 Friend Sub MenuItem4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem4.Click
     Dim d As Date
@@ -68,16 +68,16 @@ Friend Sub MenuItem4_Click(ByVal sender As System.Object, ByVal e As System.Even
     ' The day is set to 1 before AddMonths, so 15 March becomes 1 March and then 1 February.
     d = d.AddDays(-d.Day + 1)
     d = d.AddMonths(-1)
-    txtOd.Text = CDate(d)
-    txtDo.Text = CDate(t)
+    txtOd.Text = d
+    txtDo.Text = t
 End Sub
 Friend Sub MenuItem5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem5.Click
     Dim d As Date
     Dim t As Date
     t = Now.Date
     d = t.AddDays(-t.Day + 1)
-    txtOd.Text = CDate(d)
-    txtDo.Text = CDate(t)
+    txtOd.Text = d
+    txtDo.Text = t
 End Sub
 Friend Sub MenuItem7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem7.Click
     Dim d As Date
@@ -86,32 +86,32 @@ Friend Sub MenuItem7_Click(ByVal sender As System.Object, ByVal e As System.Even
     d = t.AddDays(-t.Day + 1)
     ' 15 May becomes 1 May, then going back Month - 1 = 4 months gives 1 January.
     d = d.AddMonths(-d.Month + 1)
-    txtOd.Text = CDate(d)
-    txtDo.Text = CDate(t)
+    txtOd.Text = d
+    txtDo.Text = t
 End Sub
 Friend Sub MenuItem8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem8.Click
     Dim d As Date
     Dim t As Date
     t = Now.Date
     d = t.AddDays(-30)
-    txtOd.Text = CDate(d)
-    txtDo.Text = CDate(t)
+    txtOd.Text = d
+    txtDo.Text = t
 End Sub
 Friend Sub MenuItem9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem9.Click
     Dim d As Date
     Dim t As Date
     t = Now.Date
     d = t.AddDays(-60)
-    txtOd.Text = CDate(d)
-    txtDo.Text = CDate(t)
+    txtOd.Text = d
+    txtDo.Text = t
 End Sub
 Friend Sub MenuItem10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem10.Click
     Dim d As Date
     Dim t As Date
     t = Now.Date
     d = t.AddDays(-90)
-    txtOd.Text = CDate(d)
-    txtDo.Text = CDate(t)
+    txtOd.Text = d
+    txtDo.Text = t
 End Sub
 Friend Sub MenuItem6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem6.Click
     Dim d As Date
@@ -121,8 +121,8 @@ Friend Sub MenuItem6_Click(ByVal sender As System.Object, ByVal e As System.Even
     ' Start of the current quarter. Unary minus binds before Mod and Mod keeps the sign, so May
     ' gives -(4) Mod 3 = -1 and 1 May becomes 1 April; January, April, July and October give 0.
     d = d.AddMonths(-(d.Month - 1) Mod 3)
-    txtOd.Text = CDate(d)
-    txtDo.Text = CDate(t)
+    txtOd.Text = d
+    txtDo.Text = t
 End Sub
 
 Private Sub cWyborDaty_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
@@ -251,7 +251,7 @@ End Sub
     End Sub
 
     Private Sub btOkres_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btOkres.Click
-        Dim p As New Point(CInt(-20), CInt(20))
+        Dim p As New Point(-20, 20)
         ContextMenu1.Show(CType(sender, Control), p)
     End Sub
 End Class

@@ -58,10 +58,10 @@ Public Class frmWDObrotyTowarow
 	End Sub
 
 	Friend Sub MenuItem3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem3.Click
-		Dim works As Date = Now.Date
-		works = works.AddDays(-1)
-		txtOd.Text = works
-		txtDo.Text = works
+		Dim dzien As Date = Now.Date
+		dzien = dzien.AddDays(-1)
+		txtOd.Text = dzien
+		txtDo.Text = dzien
 	End Sub
 
 	Friend Sub MenuItem4_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem4.Click
@@ -268,10 +268,10 @@ Public Class frmWDObrotyTowarow
 	End Sub
 
 	Private Sub frmWDObrotyKlientow_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-		Dim works As Date = Now.Date
-		txtDo.Text = works
-		works = works.AddYears(-1)
-		txtOd.Text = works
+		Dim dzien As Date = Now.Date
+		txtDo.Text = dzien
+		dzien = dzien.AddYears(-1)
+		txtOd.Text = dzien
 		' Index 1 is the monthly summary.
 		cbSumowanie.SelectedIndex = 1
 	End Sub

@@ -219,7 +219,7 @@ Public Class frmWProwizje
 
     Private Sub previewDialog_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles previewDialog.KeyPress
         ' In the preview, Esc closes it and Enter prints directly.
-        If e.KeyChar = CType(ChrW(27), Char) Then previewDialog.Close()
-        If e.KeyChar = CType(ChrW(13), Char) Then Drukuj(1)
+        If e.KeyChar = ChrW(27) Then previewDialog.Close()
+        If e.KeyChar = ChrW(13) Then Drukuj(1)
     End Sub
 End Class

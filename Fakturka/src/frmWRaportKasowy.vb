@@ -175,10 +175,10 @@ Public Class frmWRaportKasowy
 
             End If
 
-            Dim pageSetupDialog As DialogResult = pageSetup.ShowDialog
+            Dim wynik As DialogResult = pageSetup.ShowDialog
 
             ' Cancelling either dialog leaves every stored setting unchanged and prints nothing.
-            If pageSetupDialog = DialogResult.Cancel Then
+            If wynik = DialogResult.Cancel Then
                 Exit Sub
             End If
             marginki = _PDoc.DefaultPageSettings.Margins

@@ -83,9 +83,9 @@ Public Class frmWZyskTowar2
             ' never restored. If the chosen printer has no size of the saved Kind, its default
             ' size stays.
             If mParametry.CzyJest("drukzyskPaperSize", idUzytkownik) <> 0 Then
-                For Each foo As Drawing.Printing.PaperSize In _PDoc.PrinterSettings.PaperSizes
-                    If foo.Kind = mParametry.CzyJest("drukzyskPaperSize", idUzytkownik) Then
-                        _PDoc.DefaultPageSettings.PaperSize = foo : Exit For
+                For Each ps As Drawing.Printing.PaperSize In _PDoc.PrinterSettings.PaperSizes
+                    If ps.Kind = mParametry.CzyJest("drukzyskPaperSize", idUzytkownik) Then
+                        _PDoc.DefaultPageSettings.PaperSize = ps : Exit For
                     End If
                 Next
             End If

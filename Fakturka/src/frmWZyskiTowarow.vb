@@ -29,8 +29,8 @@ Public Class frmWZyskiTowarow
     End Sub
 
     Private Sub btOkres_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btOkres.Click
-        Dim xStr As New System.Drawing.Point(-20, 20)
-        Me.ContextMenu1.Show(sender, xStr)
+        Dim pozycja As New System.Drawing.Point(-20, 20)
+        Me.ContextMenu1.Show(sender, pozycja)
     End Sub
 
     Private Sub btDrukuj_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btDrukuj.Click

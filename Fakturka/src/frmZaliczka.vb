@@ -247,7 +247,7 @@ Public Class frmZaliczka
 
             'dodawanie pozycji dla nowego dokumentu
             If iddokzap Then
-                Dim ionPoz As Integer = 0
+                Dim iloscPoz As Integer = 0
                 While pz.CzyKoniec = False
                     pp2.IDTow = pz.IDTow
                     pp2.Vatw = pz.Vatw
@@ -273,7 +273,7 @@ Public Class frmZaliczka
                     pp2.Pkwiu = pz.Pkwiu
                     pp2.Nowy(ztDok.Rodzaj, ztDok.Stan, 0)
                     pz.Nastepny()
-                    ionPoz += 1
+                    iloscPoz += 1
                 End While
 
             End If
@@ -295,23 +295,23 @@ Public Class frmZaliczka
             Sql = Sql & " where id = " & iddok
             mBaza.wykonajSQL(Sql)
 
-            Dim SqlFin As String
-            Dim IloscZ As Integer
+            Dim skrotFin As String
+            Dim idFin As Integer
             ' Any failure while creating the receipt is swallowed. The invoice, VAT and order
             ' updates are already written by then.
             Try
                 If rbKasa.Checked = True Then
                     ' KP is used for a cash receipt and BP for a bank receipt. The type is then
                     ' looked up by this abbreviation.
-                    SqlFin = "KP"
+                    skrotFin = "KP"
                 Else
-                    SqlFin = "BP"
+                    skrotFin = "BP"
                 End If
                 Dim pfin As New cFinansePoz(mBaza)
                 Dim fin As New cFinanse(mBaza)
                 Dim kwotaZap As Decimal = Convert.ToDecimal(txtZaliczka.Text)
 
-                ztDok.Skrot = SqlFin
+                ztDok.Skrot = skrotFin
                 ztDok.CzyJest()
                 Do
                     nr.NumerDokumentu(ztDok.Id, Convert.ToDateTime(txtDataWy.Text))
@@ -350,8 +350,8 @@ Public Class frmZaliczka
                 fin.CzyJest()
 
                 ' The receipt id links the payment item to the new invoice.
-                IloscZ = fin.Id
-                pfin.Poz_F_id = IloscZ
+                idFin = fin.Id
+                pfin.Poz_F_id = idFin
                 pfin.Dok_id = nowy.Id
                 pfin.Koszt_id = 0
                 pfin.Nazwa = Nazwa

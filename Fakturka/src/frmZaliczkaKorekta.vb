@@ -203,7 +203,7 @@ Public Class frmZaliczkaKorekta
             Dok3.Typ = Dok3.Typ
             Dok3.Ulica = Dok3.Ulica
             Dok3.Nip2 = Dok3.Nip2
-            bruttoZamowienia = CType(Dok3.Brutto, Decimal)
+            bruttoZamowienia = Dok3.Brutto
             ' The correction now stores the newly entered amount.
             Dok3.Brutto = Convert.ToDecimal(txtZaliczkaKorekta.Text.Replace(" zł", ""))
             ' The change against the previous value is applied to the paid amount below. E.g. a
@@ -238,7 +238,7 @@ Public Class frmZaliczkaKorekta
             vat.PoprawVat(mBaza, iddok, Dok3.IdZam, Convert.ToDecimal(txtZaliczkaKorekta.Text.Replace(" zł", "")))
             'korekta Id zamowienia
             ' wypłaty zaliczki manipulacja na zaplaconym
-            mBaza.wykonajSQL("Update  dok set zaplacono=zaplacono + '" + Convert.ToDecimal(korekta).ToString + "' where id=" + CType(Dok3.IdZam, String))
+            mBaza.wykonajSQL("Update  dok set zaplacono=zaplacono + '" + korekta.ToString + "' where id=" + CType(Dok3.IdZam, String))
             Dim r As New cRekord(mBaza)
             ' The document counts as settled only when gross minus paid is exactly zero.
             ' Overpayment and underpayment both clear the flag.
@@ -394,7 +394,7 @@ Public Class frmZaliczkaKorekta
                 'poprawa, procentowe przeliczenie
                 vat.PoprawVat(mBaza, idkorekty, iddok, Korekta)
                 'korekta Id zamowienia
-                mBaza.wykonajSQL("Update  dok set zaplacono=zaplacono + '" + Convert.ToDecimal(Korekta).ToString + "' where id=" + CType(Dok3.IdZam, String))
+                mBaza.wykonajSQL("Update  dok set zaplacono=zaplacono + '" + Korekta.ToString + "' where id=" + CType(Dok3.IdZam, String))
                 Dim r As New cRekord(mBaza)
                 r.otworzRs("select brutto-zaplacono as rozliczono from dok where id=" & Dok3.IdZam & "")
                 If r.WartoscS("rozliczono") = 0 Then
@@ -488,7 +488,7 @@ Public Class frmZaliczkaKorekta
                     finanse_poz.Koszt_id = 0
                     finanse_poz.Nazwa = nazwa
                     finanse_poz.Termin = Convert.ToDateTime(txtDataSprzed.Text)
-                    finanse_poz.Kwota = Convert.ToDecimal(Korekta)
+                    finanse_poz.Kwota = Korekta
                     finanse_poz.Rozliczono = kwota
                     finanse_poz.Nowy()
                 Catch

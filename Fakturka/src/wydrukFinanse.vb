@@ -468,13 +468,13 @@ Public Class wydrukFinanse
 
 
     Private Sub DaneFirma()
-        Dim mDaneKontrahenta As Data.DataTable
+        Dim mDaneFirmy As Data.DataTable
         Dim dr As DataRow
         Dim k1 As String
-        mDaneKontrahenta = New Data.DataTable("firma")
-        dataSet.Tables.Add(mDaneKontrahenta)
-        mDaneKontrahenta.Columns.Add("nazwa")
-        mDaneKontrahenta.Columns.Add("adres")
+        mDaneFirmy = New Data.DataTable("firma")
+        dataSet.Tables.Add(mDaneFirmy)
+        mDaneFirmy.Columns.Add("nazwa")
+        mDaneFirmy.Columns.Add("adres")
         If szary = True Then
             Report1.SetParameterValue("czySzary", False)
             If ((Dok.Typ = JakiTyp("KW")) Or (Dok.Typ = JakiTyp("KP"))) Then
@@ -489,7 +489,7 @@ Public Class wydrukFinanse
 
         End If
 
-        dr = mDaneKontrahenta.NewRow
+        dr = mDaneFirmy.NewRow
         Dim s As String
         Try
             ' And does not short-circuit, so Dir runs even for a blank logo path. The first test
@@ -541,14 +541,13 @@ Public Class wydrukFinanse
         End If
         s = s & vbLf & k1
         dr("adres") = s
-        mDaneKontrahenta.Rows.Add(dr)
+        mDaneFirmy.Rows.Add(dr)
     End Sub
 
 
     Sub Dokument()
         Dim dr As DataRow
         Dim mDokumenty As Data.DataTable = New Data.DataTable("dok")
-        Dim tekstSlownie As String
 
         '----------------------------------------------------------------------------
         If Dok.Typ = JakiTyp("KW") Then
@@ -626,8 +625,7 @@ Public Class wydrukFinanse
 
         End If
 
-        tekstSlownie = Slownie(Dok.Kwota, 0L)
-        dr("slownie") = "Słownie: " + tekstSlownie
+        dr("slownie") = "Słownie: " + Slownie(Dok.Kwota, 0L)
         dr("podpis") = Dok.Wystawil
         dr("osoba") = Dok.Osoba
         dr("opis") = Dok.Opis
@@ -871,7 +869,6 @@ Public Class wydrukFinanse
         Dim j As Decimal
         Dim k As Object
         Dim m As Object
-        Dim n1 As String
         Dim rozbicie() As String = New String(10) {}
         Dim jedynki() As String = New String(10) {}
         Dim dziesiatki() As String = New String(10) {}
@@ -1045,7 +1042,7 @@ Public Class wydrukFinanse
 
                 ' k is the digit count of the integer part plus 4, because Str adds a leading
                 ' space. For 123, Str gives " 123", so k = 7. For 0 it gives " 0", so k = 5.
-                k = Len(Str(CType(j, Decimal))) + 3
+                k = Len(Str(j)) + 3
                 ' Positions 13 and 12 hold grosz units and tens. Positions 10 down to 3 hold units
                 ' up to tens of millions. Position 11 is the period and is skipped. Digits above
                 ' tens of millions are not spelled.
@@ -1231,10 +1228,9 @@ Public Class wydrukFinanse
 
         End Select
         ' Parts are joined from the highest position to the grosz units.
-        n1 = _
+        Return _
         rozbicie(10) & rozbicie(9) & rozbicie(8) & rozbicie(7) & rozbicie(6) & rozbicie(5) & _
         rozbicie(4) & rozbicie(3) & rozbicie(2) & rozbicie(1)
-        Return n1
     End Function
 
     ''' <summary>

@@ -17,10 +17,10 @@ Public Class wydrukKP
     ''' </returns>
     Public Function JakiTyp(ByVal typ As String) As Long
         ' Returns the Id found for the abbreviation typ.
-        Dim kliczbowa As New cTypDok(mBaza)
-        kliczbowa.Skrot = typ
-        kliczbowa.CzyJest()
-        JakiTyp = kliczbowa.Id
+        Dim typDok As New cTypDok(mBaza)
+        typDok.Skrot = typ
+        typDok.CzyJest()
+        JakiTyp = typDok.Id
     End Function
     Private mTyp As Long
     Private mId As Long
@@ -148,40 +148,40 @@ Public Class wydrukKP
 
             ' Margins are in hundredths of an inch. A missing or unreadable setting falls back to
             ' 100, one inch.
-            Dim Eres As String = mDanePodstawowe.mParametry.CzyJest("lewymargind", mDanePodstawowe.idUzytkownik)
+            Dim margines As String = mDanePodstawowe.mParametry.CzyJest("lewymargind", mDanePodstawowe.idUzytkownik)
             Try
-                If Eres <> "" Then
-                    mar.Left = Eres
+                If margines <> "" Then
+                    mar.Left = margines
                 Else
                     mar.Left = 100
                 End If
             Catch
                 mar.Left = 100
             End Try
-            Eres = mDanePodstawowe.mParametry.CzyJest("prawymargind", mDanePodstawowe.idUzytkownik)
+            margines = mDanePodstawowe.mParametry.CzyJest("prawymargind", mDanePodstawowe.idUzytkownik)
             Try
-                If Eres <> "" Then
-                    mar.Right = Eres
+                If margines <> "" Then
+                    mar.Right = margines
                 Else
                     mar.Right = 100
                 End If
             Catch
                 mar.Right = 100
             End Try
-            Eres = mDanePodstawowe.mParametry.CzyJest("goramargind", mDanePodstawowe.idUzytkownik)
+            margines = mDanePodstawowe.mParametry.CzyJest("goramargind", mDanePodstawowe.idUzytkownik)
             Try
-                If Eres <> "" Then
-                    mar.Top = Eres
+                If margines <> "" Then
+                    mar.Top = margines
                 Else
                     mar.Top = 100
                 End If
             Catch
                 mar.Top = 100
             End Try
-            Eres = mDanePodstawowe.mParametry.CzyJest("dolmargind", mDanePodstawowe.idUzytkownik)
+            margines = mDanePodstawowe.mParametry.CzyJest("dolmargind", mDanePodstawowe.idUzytkownik)
             Try
-                If Eres <> "" Then
-                    mar.Bottom = Eres
+                If margines <> "" Then
+                    mar.Bottom = margines
                 Else
                     mar.Bottom = 100
                 End If
@@ -342,26 +342,26 @@ Public Class wydrukKP
         Dim ar As String = ""
         row1("nazwa") = "Kontrahent: " & Dok.NazwaK
 
-        Dim kod As String
+        Dim ulica As String
         If mDanePodstawowe.AutomatycznieUL = False Then
-            kod = Dok.Ulica
+            ulica = Dok.Ulica
         Else
             ' Adds "ul. " unless the street already starts with ul., os., pl. or al., compared
             ' without regard to case. Example: "Długa 5" becomes "ul. Długa 5".
             Select Case LCase(Strings.Mid(Dok.Ulica, 1, 3))
                 Case "ul."
-                    kod = Dok.Ulica
+                    ulica = Dok.Ulica
                 Case "os."
-                    kod = Dok.Ulica
+                    ulica = Dok.Ulica
                 Case "pl."
-                    kod = Dok.Ulica
+                    ulica = Dok.Ulica
                 Case "al."
-                    kod = Dok.Ulica
+                    ulica = Dok.Ulica
                 Case Else
-                    kod = "ul. " & Dok.Ulica
+                    ulica = "ul. " & Dok.Ulica
             End Select
         End If
-        dane = kod & vbLf & Dok.KodPoczt & " " & Dok.Miasto
+        dane = ulica & vbLf & Dok.KodPoczt & " " & Dok.Miasto
         row1("adres") = dane
         table1.Rows.Add(row1)
 
@@ -478,8 +478,7 @@ Public Class wydrukKP
 
             End Try
         End If
-        Dim dod As String = Slownie(Dok.Brutto, 0)
-        row1("slownie") = "Słownie: " & dod
+        row1("slownie") = "Słownie: " & Slownie(Dok.Brutto, 0)
 
         row1("podpis") = Dok.Wystawil
         row1("osoba") = Dok.Osoba
