@@ -144,8 +144,8 @@ Public Class wydrukPodglad
             If SaveFileDialog3.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                 Glo.Cursor = Cursors.WaitCursor
 
-                Dim export_pdf As New Export.OoXML.Excel2007Export()
-                PreviewControl1.Report.Export(export_pdf, SaveFileDialog3.FileName)
+                Dim export_excel As New Export.OoXML.Excel2007Export()
+                PreviewControl1.Report.Export(export_excel, SaveFileDialog3.FileName)
 
                 Glo.Cursor = Cursors.Default
             End If
@@ -165,8 +165,8 @@ Public Class wydrukPodglad
             If SaveFileDialog4.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                 Glo.Cursor = Cursors.WaitCursor
 
-                Dim export_pdf As New Export.OoXML.Word2007Export()
-                PreviewControl1.Report.Export(export_pdf, SaveFileDialog4.FileName)
+                Dim export_word As New Export.OoXML.Word2007Export()
+                PreviewControl1.Report.Export(export_word, SaveFileDialog4.FileName)
 
                 Glo.Cursor = Cursors.Default
             End If

@@ -561,7 +561,7 @@ Public Class wydrukPrzelewunaPaczke
 
         Dim a As Long
         Dim wynik(10), grosze(10), groszenastki(10), dziesiatki(10) As String
-        Dim jednosci(10), nastki(10), setki(10), dzieta(10), tysim(10) As String
+        Dim jednosci(10), nastki(10), setki(10), tysiace(10), miliony(10) As String
         For a = 1 To 10
             wynik(a) = ""
         Next a
@@ -581,14 +581,14 @@ Public Class wydrukPrzelewunaPaczke
         nastki(7) = "siedemnaście " : nastki(8) = "osiemnaście " : nastki(9) = "dziewiętnaście "
         setki(0) = "" : setki(1) = "sto " : setki(2) = "dwieście " : setki(3) = "trzysta " : setki(4) = "czterysta " : setki(5) = "pięćset "
         setki(6) = "sześćset " : setki(7) = "siedemset " : setki(8) = "osiemset " : setki(9) = "dziewięćset "
-        dzieta(0) = "" : dzieta(1) = "jeden tysiąc " : dzieta(2) = "dwa tysiące " : dzieta(3) = "trzy tysiące "
-        dzieta(4) = "cztery tysiące " : dzieta(5) = "pięć tysięcy " : dzieta(6) = "sześć tysięcy "
-        dzieta(7) = "siedem tysięcy " : dzieta(8) = "osiem tysięcy " : dzieta(9) = "dziewięć tysięcy "
-        tysim(0) = "" : tysim(1) = "jeden milion " : tysim(2) = "dwa miliony " : tysim(3) = "trzy miliony " : tysim(4) = "cztery miliony "
-        tysim(5) = "pięć milionów " : tysim(6) = "sześć milionów " : tysim(7) = "siedem milionów "
-        tysim(8) = "osiem milionów " : tysim(9) = "dziewięć milionów "
+        tysiace(0) = "" : tysiace(1) = "jeden tysiąc " : tysiace(2) = "dwa tysiące " : tysiace(3) = "trzy tysiące "
+        tysiace(4) = "cztery tysiące " : tysiace(5) = "pięć tysięcy " : tysiace(6) = "sześć tysięcy "
+        tysiace(7) = "siedem tysięcy " : tysiace(8) = "osiem tysięcy " : tysiace(9) = "dziewięć tysięcy "
+        miliony(0) = "" : miliony(1) = "jeden milion " : miliony(2) = "dwa miliony " : miliony(3) = "trzy miliony " : miliony(4) = "cztery miliony "
+        miliony(5) = "pięć milionów " : miliony(6) = "sześć milionów " : miliony(7) = "siedem milionów "
+        miliony(8) = "osiem milionów " : miliony(9) = "dziewięć milionów "
 
-        Dim mult, e, f, g, h, s, u, v, U1, u2, tysi As Long
+        Dim mult, e, f, g, h, s, u, v, U1, u2, dziesiatkiMilionow As Long
         Dim tmp As Object, tmp13 As Decimal
         ' Adding 100000000 pads the złoty part to nine digits starting with "1". The extra 0.0001
         ' keeps a decimal point and two grosze digits even for whole amounts. Str puts a leading
@@ -621,7 +621,7 @@ Public Class wydrukPrzelewunaPaczke
         v = (CLng(Mid(tmp, 6, 1)))
         U1 = (CLng(Mid(tmp, 5, 1)))
         u2 = (CLng(Mid(tmp, 4, 1)))
-        tysi = (CLng(Mid(tmp, 3, 1)))
+        dziesiatkiMilionow = (CLng(Mid(tmp, 3, 1)))
 
         s = Val(s) : wynik(1) = grosze(s)
 
@@ -659,7 +659,7 @@ Public Class wydrukPrzelewunaPaczke
         wynik(5) = setki(h)
         If mult = 7 Then GoTo EndThingy
         u = Val(u)
-        wynik(6) = dzieta(u)
+        wynik(6) = tysiace(u)
         ' Drops the seven characters "tysiąc " after a tens or hundreds of thousands digit, so that
         ' 21000 reads "dwadzieścia jeden tysięcy".
         If u = 1 And Val(U1 & v) > 0 Then wynik(6) = Mid(wynik(6), 1, (Len(wynik(6)) - 7)) & "tysięcy "
@@ -678,15 +678,15 @@ Public Class wydrukPrzelewunaPaczke
         wynik(8) = setki(U1)
         If mult = 10 Then GoTo EndThingy
         u2 = Val(u2)
-        wynik(9) = tysim(u2)
+        wynik(9) = miliony(u2)
         If mult = 11 Then GoTo EndThingy
-        tysi = Val(tysi)
-        If tysi = 1 Then
+        dziesiatkiMilionow = Val(dziesiatkiMilionow)
+        If dziesiatkiMilionow = 1 Then
             wynik(9) = nastki(u2) & "milionów "
         Else
-            wynik(10) = dziesiatki(tysi)
+            wynik(10) = dziesiatki(dziesiatkiMilionow)
         End If
-        If u2 = 0 Then wynik(10) = dziesiatki(tysi) & "milionów "
+        If u2 = 0 Then wynik(10) = dziesiatki(dziesiatkiMilionow) & "milionów "
 EndThingy:
 NoHundereds:
         ' wynik is filled from the lowest part up, so it is joined in reverse to read from the

@@ -113,13 +113,13 @@ Public Class wydrukRejestrSprzedazy
             ' Printable width passed to the report. Example: PaperWidth 210 with margins of 10
             ' each gives (210 - 20) * 3.78 = 718.2, rounded to 718.
             s = Math.Round((tmpPage.PaperWidth - tmpPage.LeftMargin - tmpPage.RightMargin) * 3.78)
-            Report1.SetParameterValue("sSzerokoscStrony", CInt(s))
+            Report1.SetParameterValue("sSzerokoscStrony", s)
         Else
             tmpPage.PaperWidth = System.Convert.ToSingle(Math.Round(papier.Width / mn))
             tmpPage.PaperHeight = System.Convert.ToSingle(Math.Round(papier.Height / mn))
             Dim s As Integer
             s = Math.Round((tmpPage.PaperWidth - tmpPage.LeftMargin - tmpPage.RightMargin) * 3.78)
-            Report1.SetParameterValue("sSzerokoscStrony", CInt(s))
+            Report1.SetParameterValue("sSzerokoscStrony", s)
         End If
 
         Report1.Preview = PreviewControl1
@@ -158,13 +158,13 @@ Public Class wydrukRejestrSprzedazy
             tmpPage.PaperWidth = System.Convert.ToSingle(Math.Round(papier.Height / mn))
             Dim s As Integer
             s = Math.Round((tmpPage.PaperWidth - tmpPage.LeftMargin - tmpPage.RightMargin) * 3.78)
-            Report1.SetParameterValue("sSzerokoscStrony", CInt(s))
+            Report1.SetParameterValue("sSzerokoscStrony", s)
         Else
             tmpPage.PaperWidth = System.Convert.ToSingle(Math.Round(papier.Width / mn))
             tmpPage.PaperHeight = System.Convert.ToSingle(Math.Round(papier.Height / mn))
             Dim s As Integer
             s = Math.Round((tmpPage.PaperWidth - tmpPage.LeftMargin - tmpPage.RightMargin) * 3.78)
-            Report1.SetParameterValue("sSzerokoscStrony", CInt(s))
+            Report1.SetParameterValue("sSzerokoscStrony", s)
         End If
 
         Report1.Preview = PreviewControl1
@@ -219,18 +219,18 @@ Public Class wydrukRejestrSprzedazy
 
             ' Equal bounds use an exact match instead of a range.
             If oddnia = dodnia Then
-                Daty = " and  (wyst=" & "#" & CStr(dataODS) & "#)  "
-                Daty2 = " and  (sprz=" & "#" & CStr(dataODS) & "#)  "
+                Daty = " and  (wyst=" & "#" & dataODS & "#)  "
+                Daty2 = " and  (sprz=" & "#" & dataODS & "#)  "
             Else
-                Daty = " and  ((wyst>=" & "#" & CStr(dataODS) & "#) and (wyst<=#" & CStr(dataDOS) & "#)) "
-                Daty2 = " and  ((sprz>=" & "#" & CStr(dataODS) & "#) and (sprz<=#" & CStr(dataDOS) & "#)) "
+                Daty = " and  ((wyst>=" & "#" & dataODS & "#) and (wyst<=#" & dataDOS & "#)) "
+                Daty2 = " and  ((sprz>=" & "#" & dataODS & "#) and (sprz<=#" & dataDOS & "#)) "
             End If
         ElseIf oddnia <> "" And dodnia = "" Then
-            Daty = " and ((wyst>=" & "#" & CStr(dataODS) & "#) ) "
-            Daty2 = " and ((sprz>=" & "#" & CStr(dataODS) & "#) ) "
+            Daty = " and ((wyst>=" & "#" & dataODS & "#) ) "
+            Daty2 = " and ((sprz>=" & "#" & dataODS & "#) ) "
         ElseIf oddnia = "" And dodnia <> "" Then
-            Daty = " and  ((wyst<=#" & CStr(dataDOS) & "#)) "
-            Daty2 = " and  ((sprz<=#" & CStr(dataDOS) & "#)) "
+            Daty = " and  ((wyst<=#" & dataDOS & "#)) "
+            Daty2 = " and  ((sprz<=#" & dataDOS & "#)) "
         End If
 
 
@@ -372,7 +372,7 @@ Public Class wydrukRejestrSprzedazy
 
         row = tabela.NewRow()
 
-        row("wyst") = CDate(rdok.WartoscD("wyst")).ToShortDateString
+        row("wyst") = rdok.WartoscD("wyst").ToShortDateString
 
         row("Nazwak") = rdok.Wartosc("Nazwak") & "" & IIf(rdok.Wartosc("nip") <> "", " NIP: " & rdok.Wartosc("nip"), "") & IIf(rdok.Wartosc("pesel") <> "", " Pesel: " & rdok.Wartosc("pesel"), "")
         Dim ul As String = ""
@@ -488,7 +488,7 @@ Public Class wydrukRejestrSprzedazy
             End If
 
             row2("adres") = ul2 & ", " & rdok.Wartosc("kod") & " " & rdok.Wartosc("miasto")
-            row2("wyst") = CDate(rdok.WartoscD("wyst")).ToShortDateString
+            row2("wyst") = rdok.WartoscD("wyst").ToShortDateString
             s = "select * from vat where iddok=" & rdok.WartoscI("id")
             skp.otworzRs(s)
             vt = 0

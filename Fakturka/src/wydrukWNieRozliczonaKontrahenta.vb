@@ -40,9 +40,9 @@ Public Class wydrukWNieRozliczonaKontrahenta
         Dim streamReport1 As New System.IO.MemoryStream(My.Resources.wydrukWNieRozliczonaSprzedaz)
         Report1.LoadFromString(ReadAll(streamReport1))
         ' Column widths are widened by this factor, e.g. szWartosc 100 becomes about 116.31.
-        Dim szer As Decimal = 0.85978835978836D
-        Report1.SetParameterValue("sWartosc", mDanePodstawowe.szWartosc / szer)
-        Report1.SetParameterValue("sLp", mDanePodstawowe.szLp / szer)
+        Dim skala As Decimal = 0.85978835978836D
+        Report1.SetParameterValue("sWartosc", mDanePodstawowe.szWartosc / skala)
+        Report1.SetParameterValue("sLp", mDanePodstawowe.szLp / skala)
     End Sub
     Private Sub Naglowek()
         If mDanePodstawowe.Licencja = 1 Then
@@ -166,12 +166,12 @@ Public Class wydrukWNieRozliczonaKontrahenta
         VatR = 0
         BruttoR = 0
         Dim rs As New cRekord(mBaza)
-        Dim grupowanie, sqlw, od, do1 As String
+        Dim kolumna, sqlw, od, do1 As String
         ' Only the exact text "termin płatności" filters by termin; anything else filters by wyst.
         If mKryterium = "termin płatności" Then
-            grupowanie = "termin"
+            kolumna = "termin"
         Else
-            grupowanie = "wyst"
+            kolumna = "wyst"
         End If
 
         Dim data As Date
@@ -199,17 +199,17 @@ Public Class wydrukWNieRozliczonaKontrahenta
             ' Equal bounds become a single equality test on the chosen date column.
             If oddnia = dodnia Then
                 'równe do siebie M2
-                sqlw = "SELECT nazwa,nrdokdos,Nazwak,wyst,termin,brutto,IIf(IsNull([zaplacono]), [brutto], [brutto]-[zaplacono]) as brutto2 FROM  Dok  where zaplacony=0 and (" & grupowanie & "=#" & od & "#)  and dok.typ in (" & typ & ") and dok.idkontr=" & m_Id & " ORDER BY wyst , nr ;"
+                sqlw = "SELECT nazwa,nrdokdos,Nazwak,wyst,termin,brutto,IIf(IsNull([zaplacono]), [brutto], [brutto]-[zaplacono]) as brutto2 FROM  Dok  where zaplacony=0 and (" & kolumna & "=#" & od & "#)  and dok.typ in (" & typ & ") and dok.idkontr=" & m_Id & " ORDER BY wyst , nr ;"
             Else
                 'na przedziale
-                sqlw = "SELECT nazwa,nrdokdos,Nazwak,wyst,termin,brutto,IIf(IsNull([zaplacono]), [brutto], [brutto]-[zaplacono]) as brutto2 FROM  Dok  where zaplacony=0 and ((" & grupowanie & ">=#" & od & "#) and (" & grupowanie & "<=#" & do1 & "#))  and dok.typ in (" & typ & ") and dok.idkontr=" & m_Id & " ORDER BY wyst, nr ;"
+                sqlw = "SELECT nazwa,nrdokdos,Nazwak,wyst,termin,brutto,IIf(IsNull([zaplacono]), [brutto], [brutto]-[zaplacono]) as brutto2 FROM  Dok  where zaplacony=0 and ((" & kolumna & ">=#" & od & "#) and (" & kolumna & "<=#" & do1 & "#))  and dok.typ in (" & typ & ") and dok.idkontr=" & m_Id & " ORDER BY wyst, nr ;"
             End If
         ElseIf oddnia <> "" And dodnia = "" Then
             'od dnia 
-            sqlw = "SELECT nazwa,nrdokdos,Nazwak,wyst,termin,brutto,IIf(IsNull([zaplacono]), [brutto], [brutto]-[zaplacono])as brutto2 FROM  Dok  where zaplacony=0 and ((" & grupowanie & ">=#" & od & "#) )   and dok.typ in (" & typ & ") and dok.idkontr=" & m_Id & " ORDER BY wyst , nr ;"
+            sqlw = "SELECT nazwa,nrdokdos,Nazwak,wyst,termin,brutto,IIf(IsNull([zaplacono]), [brutto], [brutto]-[zaplacono])as brutto2 FROM  Dok  where zaplacony=0 and ((" & kolumna & ">=#" & od & "#) )   and dok.typ in (" & typ & ") and dok.idkontr=" & m_Id & " ORDER BY wyst , nr ;"
         ElseIf oddnia = "" And dodnia <> "" Then
             'do dnia 
-            sqlw = "SELECT nazwa,nrdokdos,Nazwak,wyst,termin,brutto,IIf(IsNull([zaplacono]), [brutto], [brutto]-[zaplacono])as brutto2 FROM  Dok  where zaplacony=0 and ((" & grupowanie & "<=#" & do1 & "#))   and dok.typ in (" & typ & ") and dok.idkontr=" & m_Id & " ORDER BY wyst , nr ;"
+            sqlw = "SELECT nazwa,nrdokdos,Nazwak,wyst,termin,brutto,IIf(IsNull([zaplacono]), [brutto], [brutto]-[zaplacono])as brutto2 FROM  Dok  where zaplacony=0 and ((" & kolumna & "<=#" & do1 & "#))   and dok.typ in (" & typ & ") and dok.idkontr=" & m_Id & " ORDER BY wyst , nr ;"
         Else
             ' Only documents with zaplacony=0 are listed; brutto2 is the full brutto when nothing
             ' was paid, otherwise brutto minus zaplacono.

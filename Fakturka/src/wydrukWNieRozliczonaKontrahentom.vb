@@ -34,7 +34,7 @@ Public Class wydrukWNieRozliczonaKontrahentom
         Report1.SetParameterValue("sLp", mDanePodstawowe.szLp / dzielnik)
     End Sub
     Private Sub Naglowek()
-        Dim stopka, adres As String
+        Dim tytul, adres As String
 
         If mDanePodstawowe.Licencja = 1 Then
             Report1.SetParameterValue("stopka", "DRUK: Mega Fakturka")
@@ -55,22 +55,22 @@ Public Class wydrukWNieRozliczonaKontrahentom
 
         Report1.SetParameterValue("firma", adres)
 
-        stopka = "Sprzedaż nierozliczona kontrahentów"
-        NazwaPliku(stopka)
-        Report1.SetParameterValue("zestawienie", stopka)
+        tytul = "Sprzedaż nierozliczona kontrahentów"
+        NazwaPliku(tytul)
+        Report1.SetParameterValue("zestawienie", tytul)
 
 
         ' "przedzial" is set only when at least one date is given. Otherwise it keeps the value
         ' from the layout.
         If oddnia <> "" Or dodnia <> "" Then
             If oddnia <> "" And dodnia = "" Then
-                stopka = "Od dnia " + oddnia
+                tytul = "Od dnia " + oddnia
             ElseIf oddnia = "" And dodnia <> "" Then
-                stopka = "Do dnia " + dodnia
+                tytul = "Do dnia " + dodnia
             Else
-                stopka = "Od dnia " + oddnia + " do " + dodnia
+                tytul = "Od dnia " + oddnia + " do " + dodnia
             End If
-            Report1.SetParameterValue("przedzial", stopka)
+            Report1.SetParameterValue("przedzial", tytul)
         End If
 
     End Sub
@@ -174,7 +174,7 @@ Public Class wydrukWNieRozliczonaKontrahentom
         Dim nazwy(0) As String
         Dim indeksy(0) As String
         Dim wartoscBrutto(0) As Decimal
-        Dim iloscIdkontr(0) As Long, idkontr As Long
+        Dim idKontrahentow(0) As Long, idkontr As Long
 
         If oddnia <> "" Then
             ' CDate parses using the current culture. The #year-month-day# literal below keeps the
@@ -215,7 +215,7 @@ Public Class wydrukWNieRozliczonaKontrahentom
         ' The arrays start with one slot. The first row fills it, so an empty result leaves that
         ' slot blank.
         If Not Rekord.czyKoniec Then
-            iloscIdkontr(0) = Rekord.WartoscI("idkontr")
+            idKontrahentow(0) = Rekord.WartoscI("idkontr")
             nazwy(0) = Rekord.Wartosc("Nazwak")
             indeksy(0) = Rekord.Wartosc("Indeks")
             wartoscBrutto(0) = Rekord.WartoscS("brutto2")
@@ -226,7 +226,7 @@ Public Class wydrukWNieRozliczonaKontrahentom
         Do Until Rekord.czyKoniec
             jest = False
             For j = 1 To indeksy.Length
-                If Rekord.WartoscI("idkontr") = iloscIdkontr(j - 1) Then
+                If Rekord.WartoscI("idkontr") = idKontrahentow(j - 1) Then
                     wartoscBrutto(j - 1) = wartoscBrutto(j - 1) + Rekord.WartoscS("brutto2")
                     jest = True
                     Exit For
@@ -237,12 +237,12 @@ Public Class wydrukWNieRozliczonaKontrahentom
             If jest = False Then
                 ReDim Preserve nazwy(j - 1)
                 ReDim Preserve indeksy(j - 1)
-                ReDim Preserve iloscIdkontr(j - 1)
+                ReDim Preserve idKontrahentow(j - 1)
                 ReDim Preserve wartoscBrutto(j - 1)
 
                 nazwy(j - 1) = Rekord.Wartosc("Nazwak")
                 indeksy(j - 1) = Rekord.Wartosc("indeks")
-                iloscIdkontr(j - 1) = Rekord.WartoscI("idkontr")
+                idKontrahentow(j - 1) = Rekord.WartoscI("idkontr")
                 wartoscBrutto(j - 1) = Rekord.WartoscS("brutto2")
             End If
             Rekord.Nastepny()

@@ -89,33 +89,33 @@ Public Class wydrukWNieRozliczonaSprzedaz
 
         Report1.PrintSettings.Printer = PrinterName
 
-        Dim pi As FastReport.ReportPage = Report1.FindObject("Page1")
+        Dim page As FastReport.ReportPage = Report1.FindObject("Page1")
 
-        pi.Landscape = Landscape
+        page.Landscape = Landscape
         ' PaperSize reports hundredths of an inch, and the FastReport page takes millimetres, so
         ' dividing by about 3.937 converts them. For example, A4 width 827 / 3.937 ≈ 210.06, which
         ' rounds to 210.
-        Dim xx As Decimal = 3.93700787D
+        Dim mm As Decimal = 3.93700787D
         ' Margins are divided by 3.9 here, so a 100 margin becomes about 25.6.
-        pi.LeftMargin = mar.Left / 3.9
-        pi.RightMargin = mar.Right / 3.9
-        pi.TopMargin = mar.Top / 3.9
-        pi.BottomMargin = mar.Bottom / 3.9
+        page.LeftMargin = mar.Left / 3.9
+        page.RightMargin = mar.Right / 3.9
+        page.TopMargin = mar.Top / 3.9
+        page.BottomMargin = mar.Bottom / 3.9
         ' Width and height are swapped so the landscape page is wider than it is tall.
         If Landscape = True Then
-            pi.PaperHeight = Math.Round(papier.Width / xx)
-            pi.PaperWidth = Math.Round(papier.Height / xx)
+            page.PaperHeight = Math.Round(papier.Width / mm)
+            page.PaperWidth = Math.Round(papier.Height / mm)
 
             ' Printable width in millimetres times 3.78 gives pixels at 96 dpi. For example, 210 -
             ' 25.6 - 25.6 = 158.8, and 158.8 × 3.78 ≈ 600.
-            Dim xxx As Integer = (pi.PaperWidth - pi.LeftMargin - pi.RightMargin) * 3.78
-            Report1.SetParameterValue("sSzerokoscStrony", xxx)
+            Dim szer As Integer = (page.PaperWidth - page.LeftMargin - page.RightMargin) * 3.78
+            Report1.SetParameterValue("sSzerokoscStrony", szer)
         Else
-            pi.PaperWidth = Math.Round(papier.Width / xx)
-            pi.PaperHeight = Math.Round(papier.Height / xx)
+            page.PaperWidth = Math.Round(papier.Width / mm)
+            page.PaperHeight = Math.Round(papier.Height / mm)
 
-            Dim xxx As Integer = (pi.PaperWidth - pi.LeftMargin - pi.RightMargin) * 3.78
-            Report1.SetParameterValue("sSzerokoscStrony", xxx)
+            Dim szer As Integer = (page.PaperWidth - page.LeftMargin - page.RightMargin) * 3.78
+            Report1.SetParameterValue("sSzerokoscStrony", szer)
         End If
 
         Report1.Preview = PreviewControl1
@@ -143,27 +143,27 @@ Public Class wydrukWNieRozliczonaSprzedaz
 
         Report1.PrintSettings.Printer = PrinterName
 
-        Dim pi As FastReport.ReportPage = Report1.FindObject("Page1")
+        Dim page As FastReport.ReportPage = Report1.FindObject("Page1")
 
-        pi.Landscape = Landscape
+        page.Landscape = Landscape
 
-        Dim xx As Decimal = 3.93700787D
-        pi.LeftMargin = mar.Left / 3.9
-        pi.RightMargin = mar.Right / 3.9
-        pi.TopMargin = mar.Top / 3.9
-        pi.BottomMargin = mar.Bottom / 3.9
+        Dim mm As Decimal = 3.93700787D
+        page.LeftMargin = mar.Left / 3.9
+        page.RightMargin = mar.Right / 3.9
+        page.TopMargin = mar.Top / 3.9
+        page.BottomMargin = mar.Bottom / 3.9
         If Landscape = True Then
-            pi.PaperHeight = Math.Round(papier.Width / xx)
-            pi.PaperWidth = Math.Round(papier.Height / xx)
+            page.PaperHeight = Math.Round(papier.Width / mm)
+            page.PaperWidth = Math.Round(papier.Height / mm)
 
-            Dim xxx As Integer = (pi.PaperWidth - pi.LeftMargin - pi.RightMargin) * 3.78
-            Report1.SetParameterValue("sSzerokoscStrony", xxx)
+            Dim szer As Integer = (page.PaperWidth - page.LeftMargin - page.RightMargin) * 3.78
+            Report1.SetParameterValue("sSzerokoscStrony", szer)
         Else
-            pi.PaperWidth = Math.Round(papier.Width / xx)
-            pi.PaperHeight = Math.Round(papier.Height / xx)
+            page.PaperWidth = Math.Round(papier.Width / mm)
+            page.PaperHeight = Math.Round(papier.Height / mm)
 
-            Dim xxx As Integer = (pi.PaperWidth - pi.LeftMargin - pi.RightMargin) * 3.78
-            Report1.SetParameterValue("sSzerokoscStrony", xxx)
+            Dim szer As Integer = (page.PaperWidth - page.LeftMargin - page.RightMargin) * 3.78
+            Report1.SetParameterValue("sSzerokoscStrony", szer)
         End If
 
         Report1.Preview = PreviewControl1
@@ -202,16 +202,16 @@ Public Class wydrukWNieRozliczonaSprzedaz
             kategoriaD = "wyst"
         End If
         If oddnia <> "" Then
-            Dim xx As Date = oddnia
+            Dim data As Date = oddnia
             ' Dates go to the query as year-month-day inside Jet # literals, which avoids
             ' day/month confusion from the local culture. Conversion from the string throws if the
             ' text is not a valid date.
-            OddbVal = xx.Year & "-" & xx.Month & "-" & xx.Day
+            OddbVal = data.Year & "-" & data.Month & "-" & data.Day
         End If
 
         If dodnia <> "" Then
-            Dim xx As Date = dodnia
-            DodbVal = xx.Year & "-" & xx.Month & "-" & xx.Day
+            Dim data As Date = dodnia
+            DodbVal = data.Year & "-" & data.Month & "-" & data.Day
         End If
 
 

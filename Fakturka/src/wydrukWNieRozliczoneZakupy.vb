@@ -195,11 +195,11 @@ Public Class wydrukWNieRozliczoneZakupy
     ''' which keeps its name and indeks.
     ''' </summary>
     Sub oblicz()
-        Dim baza As New cRekord(mBaza)
+        Dim rekord As New cRekord(mBaza)
 
         Dim sSzukana As String
-        Dim mata As String = Nothing
-        Dim rodzaj As String
+        Dim sDo As String = Nothing
+        Dim kolumna As String
         Dim zapytanie As String
         Dim data As Date
         Dim i As Long
@@ -213,9 +213,9 @@ Public Class wydrukWNieRozliczoneZakupy
 
         ' Only this exact text filters by payment due date. Any other value filters by issue date.
         If mKryterium = "termin płatności" Then
-            rodzaj = "termin"
+            kolumna = "termin"
         Else
-            rodzaj = "wyst"
+            kolumna = "wyst"
         End If
 
 
@@ -224,17 +224,17 @@ Public Class wydrukWNieRozliczoneZakupy
         Dim brutto(0) As Decimal
         Dim IDk(0) As Long
 
-        Dim ta As String = Nothing
+        Dim sOd As String = Nothing
         If Not oddnia = "" Then
             data = CDate(oddnia)
             ' The dates are rebuilt as year-month-day without zero padding, so month 3 day 5 gives
             ' "-3-5". This avoids a culture-dependent order inside the #...# literals. CDate
             ' parses using the current culture.
-            ta = data.Year & "-" & data.Month & "-" & data.Day
+            sOd = data.Year & "-" & data.Month & "-" & data.Day
         End If
         If Not dodnia = "" Then
             data = CDate(dodnia)
-            mata = data.Year & "-" & data.Month & "-" & data.Day
+            sDo = data.Year & "-" & data.Month & "-" & data.Day
         End If
 
 
@@ -242,51 +242,51 @@ Public Class wydrukWNieRozliczoneZakupy
         If Not oddnia = "" And Not dodnia = "" Then
             If oddnia = dodnia Then
 
-                zapytanie = "SELECT * FROM  Dok  where zaplacony=0 and (" & rodzaj & "=#" & oddnia & "#) ORDER BY nazwak;"
+                zapytanie = "SELECT * FROM  Dok  where zaplacony=0 and (" & kolumna & "=#" & oddnia & "#) ORDER BY nazwak;"
 
                 ' Sums what is still owed per customer: brutto minus zaplacono, or the full brutto
                 ' when zaplacono is null. Only document types whose typdok row has finanse=1 and
                 ' rodzaj=1 count. The same pattern repeats in the other date branches below.
-                zapytanie = "SELECT     idkontr, nazwaK, indeks,  SUM(IIf(IsNull([zaplacono]), [brutto], [brutto]-[zaplacono]) ) AS brutto2 FROM Dok where zaplacony=0 and   " & rodzaj & " =#" & ta & "# " & sSzukana & "  and dok.typ in (select id from typdok where finanse=1  and rodzaj=1) GROUP BY idkontr, nazwaK, indeks ORDER BY nazwaK"
+                zapytanie = "SELECT     idkontr, nazwaK, indeks,  SUM(IIf(IsNull([zaplacono]), [brutto], [brutto]-[zaplacono]) ) AS brutto2 FROM Dok where zaplacony=0 and   " & kolumna & " =#" & sOd & "# " & sSzukana & "  and dok.typ in (select id from typdok where finanse=1  and rodzaj=1) GROUP BY idkontr, nazwaK, indeks ORDER BY nazwaK"
             Else
-                zapytanie = "SELECT * FROM  Dok  where zaplacony=0 and ((" & rodzaj & ">=#" & oddnia & "#) and (" & rodzaj & "<=#" & dodnia & "#))  ORDER BY nazwak;"
-                zapytanie = "SELECT     idkontr, nazwaK, indeks,  SUM(IIf(IsNull([zaplacono]), [brutto], [brutto]-[zaplacono]) ) AS brutto2 FROM Dok where zaplacony=0 and  ((" & rodzaj & ">=#" & ta & "#) and (" & rodzaj & "<=#" & mata & "#))" & sSzukana & "  and dok.typ in (select id from typdok where finanse=1  and rodzaj=1) GROUP BY idkontr, nazwaK, indeks ORDER BY nazwaK"
+                zapytanie = "SELECT * FROM  Dok  where zaplacony=0 and ((" & kolumna & ">=#" & oddnia & "#) and (" & kolumna & "<=#" & dodnia & "#))  ORDER BY nazwak;"
+                zapytanie = "SELECT     idkontr, nazwaK, indeks,  SUM(IIf(IsNull([zaplacono]), [brutto], [brutto]-[zaplacono]) ) AS brutto2 FROM Dok where zaplacony=0 and  ((" & kolumna & ">=#" & sOd & "#) and (" & kolumna & "<=#" & sDo & "#))" & sSzukana & "  and dok.typ in (select id from typdok where finanse=1  and rodzaj=1) GROUP BY idkontr, nazwaK, indeks ORDER BY nazwaK"
             End If
         ElseIf Not oddnia = "" And dodnia = "" Then
 
-            zapytanie = "SELECT * FROM  Dok  where zaplacony=0 and ((" & rodzaj & ">=#" & oddnia & "#) )  ORDER BY nazwak;"
-            zapytanie = "SELECT     idkontr, nazwaK, indeks,  SUM(IIf(IsNull([zaplacono]), [brutto], [brutto]-[zaplacono]) ) AS brutto2 FROM dok   where zaplacony=0 and  ((" & rodzaj & ">=#" & ta & "#) )" & sSzukana & "  and dok.typ in (select id from typdok where finanse=1  and rodzaj=1) GROUP BY idkontr, nazwaK, indeks ORDER BY nazwaK"
+            zapytanie = "SELECT * FROM  Dok  where zaplacony=0 and ((" & kolumna & ">=#" & oddnia & "#) )  ORDER BY nazwak;"
+            zapytanie = "SELECT     idkontr, nazwaK, indeks,  SUM(IIf(IsNull([zaplacono]), [brutto], [brutto]-[zaplacono]) ) AS brutto2 FROM dok   where zaplacony=0 and  ((" & kolumna & ">=#" & sOd & "#) )" & sSzukana & "  and dok.typ in (select id from typdok where finanse=1  and rodzaj=1) GROUP BY idkontr, nazwaK, indeks ORDER BY nazwaK"
         ElseIf oddnia = "" And Not dodnia = "" Then
-            zapytanie = "SELECT * FROM  Dok  where zaplacony=0 and ((" & rodzaj & "<=#" & dodnia & "#))  ORDER BY nazwak;"
-            zapytanie = "SELECT     idkontr, nazwaK, indeks, SUM(IIf(IsNull([zaplacono]), [brutto], [brutto]-[zaplacono]) ) AS brutto2 FROM Dok where  zaplacony=0 and ((" & rodzaj & "<=#" & mata & "#))" & sSzukana & "  and dok.typ in (select id from typdok where finanse=1  and rodzaj=1) GROUP BY idkontr, nazwaK, indeks ORDER BY nazwaK"
+            zapytanie = "SELECT * FROM  Dok  where zaplacony=0 and ((" & kolumna & "<=#" & dodnia & "#))  ORDER BY nazwak;"
+            zapytanie = "SELECT     idkontr, nazwaK, indeks, SUM(IIf(IsNull([zaplacono]), [brutto], [brutto]-[zaplacono]) ) AS brutto2 FROM Dok where  zaplacony=0 and ((" & kolumna & "<=#" & sDo & "#))" & sSzukana & "  and dok.typ in (select id from typdok where finanse=1  and rodzaj=1) GROUP BY idkontr, nazwaK, indeks ORDER BY nazwaK"
         Else
             zapytanie = "SELECT * FROM  Dok where zaplacony=0  ORDER BY nazwak;"
             zapytanie = "SELECT     idkontr, nazwaK, indeks, SUM(IIf(IsNull([zaplacono]), [brutto], [brutto]-[zaplacono]) ) AS brutto2 FROM Dok where zaplacony=0 " & sSzukana & "  and dok.typ in (select id from typdok where finanse=1  and rodzaj=1) GROUP BY idkontr, nazwaK, indeks ORDER BY nazwaK"
         End If
 
 
-        baza.otworzRs(zapytanie)
-        baza.Poczatek()
+        rekord.otworzRs(zapytanie)
+        rekord.Poczatek()
         ' The first row seeds slot 0. With no rows, slot 0 stays empty and is skipped when the
         ' table is filled.
-        If baza.czyKoniec = False Then
+        If rekord.czyKoniec = False Then
 
 
-            IDk(0) = baza.WartoscI("idkontr")
-            nazwa(0) = baza.Wartosc("Nazwak")
-            inde(0) = baza.Wartosc("Indeks")
-            brutto(0) = baza.WartoscS("brutto2")
-            baza.Nastepny()
+            IDk(0) = rekord.WartoscI("idkontr")
+            nazwa(0) = rekord.Wartosc("Nazwak")
+            inde(0) = rekord.Wartosc("Indeks")
+            brutto(0) = rekord.WartoscS("brutto2")
+            rekord.Nastepny()
         End If
 
-        While Not baza.czyKoniec
+        While Not rekord.czyKoniec
             Dim test As Boolean = False
             'szukamy, czy jest taki kontrahent, jesli jest - zwiekszamy dla niego brutto
 
             For i = 1 To inde.Length
-                If baza.WartoscI("idkontr") = IDk(i - 1) Then
-                    IDk(i - 1) = baza.WartoscI("idkontr")
-                    brutto(i - 1) += baza.WartoscS("brutto2")
+                If rekord.WartoscI("idkontr") = IDk(i - 1) Then
+                    IDk(i - 1) = rekord.WartoscI("idkontr")
+                    brutto(i - 1) += rekord.WartoscS("brutto2")
                     test = True
                     Exit For
                 End If
@@ -298,13 +298,13 @@ Public Class wydrukWNieRozliczoneZakupy
                 ReDim Preserve inde(i - 1)
                 ReDim Preserve IDk(i - 1)
                 ReDim Preserve brutto(i - 1)
-                nazwa(i - 1) = baza.Wartosc("Nazwak")
-                inde(i - 1) = baza.Wartosc("indeks")
-                IDk(i - 1) = baza.WartoscI("idkontr")
-                brutto(i - 1) = baza.WartoscS("brutto2")
+                nazwa(i - 1) = rekord.Wartosc("Nazwak")
+                inde(i - 1) = rekord.Wartosc("indeks")
+                IDk(i - 1) = rekord.WartoscI("idkontr")
+                brutto(i - 1) = rekord.WartoscS("brutto2")
             End If
 
-            baza.Nastepny()
+            rekord.Nastepny()
         End While
 
         Dim tabela As DataTable

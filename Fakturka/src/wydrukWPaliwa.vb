@@ -36,13 +36,13 @@ Partial Public Class wydrukWPaliwa : Inherits wydrukPodglad
         Dim txtFirma As String
         txtFirma = Firma.Nazwa & vbLf
 
-        Dim Naglowek As String
+        Dim nip2 As String
 
         txtFirma &= Firma.Ulica & vbLf
         txtFirma &= Firma.KodPoczt & " " & Firma.Miejscowosc & vbLf
-        Naglowek = ""
-        If Firma.Nip2 <> "" Then Naglowek = Firma.Nip2 & " "
-        txtFirma &= "NIP: " & Naglowek & Firma.Nip & vbLf
+        nip2 = ""
+        If Firma.Nip2 <> "" Then nip2 = Firma.Nip2 & " "
+        txtFirma &= "NIP: " & nip2 & Firma.Nip & vbLf
         Report1.SetParameterValue("firma", txtFirma)
 
         Dim strNaglowek As String = "Koszty pojazdu"
@@ -155,7 +155,7 @@ Partial Public Class wydrukWPaliwa : Inherits wydrukPodglad
     End Sub
 
     Public Sub oblicz()
-        Dim opis As String
+        Dim filtr As String
         Dim oddaty As String
         Dim dodaty As String
         Dim Rek As New cRekord(mBaza)
@@ -163,7 +163,7 @@ Partial Public Class wydrukWPaliwa : Inherits wydrukPodglad
         Dim data As Date
         ' A samID of 0 means all vehicles, so no vehicle filter is added.
         If samID <> 0 Then
-            opis = " and p.idsam=" & samID & "   "
+            filtr = " and p.idsam=" & samID & "   "
         End If
 
         If oddnia = "" Then
@@ -189,15 +189,15 @@ Partial Public Class wydrukWPaliwa : Inherits wydrukPodglad
             ' When both dates are equal, an exact date match is used instead of a range.
             If oddnia = dodnia Then
                 strZapytalnia = " Select p.*,s.nrrej " & _
-                              "  from  paliwo as p  LEFT JOIN samochod as s ON p.idsam = s.id where p.datazak =#" & oddaty & "# " & opis & "  order by p.datazak"
+                              "  from  paliwo as p  LEFT JOIN samochod as s ON p.idsam = s.id where p.datazak =#" & oddaty & "# " & filtr & "  order by p.datazak"
             Else
-                strZapytalnia = " Select p.*,s.nrrej from  paliwo as p LEFT JOIN samochod as s ON p.idsam = s.id where ((p.datazak>=#" & oddaty & "#) and (p.datazak<=#" & dodaty & "#)) " & opis & "  order by p.datazak"
+                strZapytalnia = " Select p.*,s.nrrej from  paliwo as p LEFT JOIN samochod as s ON p.idsam = s.id where ((p.datazak>=#" & oddaty & "#) and (p.datazak<=#" & dodaty & "#)) " & filtr & "  order by p.datazak"
             End If
         ElseIf oddnia <> "" And dodnia = "" Then
-            strZapytalnia = " Select p.*,s.nrrej from  paliwo as p LEFT JOIN samochod as s ON p.idsam = s.id where ((p.datazak>=#" & oddaty & "#) ) " & opis & "  order by p.datazak"
+            strZapytalnia = " Select p.*,s.nrrej from  paliwo as p LEFT JOIN samochod as s ON p.idsam = s.id where ((p.datazak>=#" & oddaty & "#) ) " & filtr & "  order by p.datazak"
         ElseIf oddnia = "" And dodnia <> "" Then
-            strZapytalnia = " Select p.*,s.nrrej  from  paliwo as p LEFT JOIN samochod as s ON p.idsam = s.id where ((p.datazak<=#" & dodaty & "#)) " & opis & "  order by p.datazak"
-        ElseIf opis <> "" Then
+            strZapytalnia = " Select p.*,s.nrrej  from  paliwo as p LEFT JOIN samochod as s ON p.idsam = s.id where ((p.datazak<=#" & dodaty & "#)) " & filtr & "  order by p.datazak"
+        ElseIf filtr <> "" Then
             strZapytalnia = " Select p.*,s.nrrej  from  paliwo as p LEFT JOIN samochod as s ON p.idsam = s.id where  idsam=" & samID & "  order by p.datazak"
         Else
             strZapytalnia = " Select p.*,s.nrrej  from  paliwo as p LEFT JOIN samochod as s ON p.idsam = s.id order by p.datazak"

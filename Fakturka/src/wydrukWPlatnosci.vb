@@ -169,7 +169,7 @@ Public Class wydrukWPlatnosci
         Dim zapytanie As String
         Dim odet As String
         Dim dodet As String
-        Dim tabela As DataTable, rowsmistrzelist As DataRow, rowsmistrze2 As DataRow
+        Dim tabela As DataTable, row As DataRow, row2 As DataRow
         Dim data As Date
         Dim typ_dok_rodzaj As String
         ' Type 0 takes every document type of kind 3; any other value narrows it to that one
@@ -216,37 +216,37 @@ Public Class wydrukWPlatnosci
         tabela.Columns.Add("wplata", System.Type.GetType("System.Decimal"))
         tabela.Columns.Add("wyplata", System.Type.GetType("System.Decimal"))
         If rs.czyKoniec = False Then
-            rowsmistrzelist = tabela.NewRow()
-            rowsmistrzelist("wyst") = rs.WartoscD("data").ToShortDateString
-            rowsmistrzelist("nazwak") = rs.Wartosc("nazwak")
-            rowsmistrzelist("nazwa") = rs.Wartosc("nazwa")
-            rowsmistrzelist("opis") = rs.Wartosc("opis")
+            row = tabela.NewRow()
+            row("wyst") = rs.WartoscD("data").ToShortDateString
+            row("nazwak") = rs.Wartosc("nazwak")
+            row("nazwa") = rs.Wartosc("nazwa")
+            row("opis") = rs.Wartosc("opis")
             ' A positive amount goes to wplata; zero or negative goes to wyplata as a positive
             ' number, so -50 gives wplata 0 and wyplata 50.
             If rs.WartoscS("kwota") > 0 Then
-                rowsmistrzelist("wplata") = rs.WartoscS("kwota")
-                rowsmistrzelist("wyplata") = 0
+                row("wplata") = rs.WartoscS("kwota")
+                row("wyplata") = 0
             Else
-                rowsmistrzelist("wplata") = 0
-                rowsmistrzelist("wyplata") = -rs.WartoscS("kwota")
+                row("wplata") = 0
+                row("wyplata") = -rs.WartoscS("kwota")
             End If
-            tabela.Rows.Add(rowsmistrzelist)
+            tabela.Rows.Add(row)
             rs.Nastepny()
         End If
         Do While rs.czyKoniec = False
-            rowsmistrze2 = tabela.NewRow()
-            rowsmistrze2("Nazwak") = rs.Wartosc("nazwak")
-            rowsmistrze2("wyst") = rs.WartoscD("data").ToShortDateString
-            rowsmistrze2("nazwa") = rs.Wartosc("nazwa")
-            rowsmistrze2("opis") = rs.Wartosc("opis")
+            row2 = tabela.NewRow()
+            row2("Nazwak") = rs.Wartosc("nazwak")
+            row2("wyst") = rs.WartoscD("data").ToShortDateString
+            row2("nazwa") = rs.Wartosc("nazwa")
+            row2("opis") = rs.Wartosc("opis")
             If rs.WartoscS("kwota") > 0 Then
-                rowsmistrze2("wplata") = rs.WartoscS("kwota")
-                rowsmistrze2("wyplata") = 0
+                row2("wplata") = rs.WartoscS("kwota")
+                row2("wyplata") = 0
             Else
-                rowsmistrze2("wplata") = 0
-                rowsmistrze2("wyplata") = -rs.WartoscS("kwota")
+                row2("wplata") = 0
+                row2("wyplata") = -rs.WartoscS("kwota")
             End If
-            tabela.Rows.Add(rowsmistrze2)
+            tabela.Rows.Add(row2)
             rs.Nastepny()
         Loop
     End Sub

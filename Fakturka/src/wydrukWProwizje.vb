@@ -89,7 +89,7 @@ Public Class wydrukWProwizje
         Report1.PrintSettings.Printer = PrinterName
         Dim page1 As ReportPage = Report1.FindObject("Page1")
         page1.Landscape = Landscape
-        Dim I As Decimal = 3.93700787D
+        Dim mm As Decimal = 3.93700787D
         page1.LeftMargin = mar.Left / 3.9
         page1.RightMargin = mar.Right / 3.9
         page1.TopMargin = mar.Top / 3.9
@@ -99,24 +99,24 @@ Public Class wydrukWProwizje
         If Landscape Then
             ' PaperSize is given in hundredths of an inch and the report page in millimetres, so
             ' for example 827 / 3.937 rounds to 210. In landscape the two sides are swapped.
-            page1.PaperHeight = Math.Round((papier.Width / I))
-            page1.PaperWidth = Math.Round((papier.Height / I))
+            page1.PaperHeight = Math.Round((papier.Width / mm))
+            page1.PaperWidth = Math.Round((papier.Height / mm))
 
-            Dim jaka As Integer
+            Dim szer As Integer
             ' The printable width is paper width minus both margins, scaled by 3.78 into the value
             ' the layout reads as sSzerokoscStrony; for example, (210 - 10 - 10) * 3.78 rounds to
             ' 718.
-            jaka = Math.Round((page1.PaperWidth - page1.LeftMargin - page1.RightMargin) * 3.78)
-            Report1.SetParameterValue("sSzerokoscStrony", jaka)
+            szer = Math.Round((page1.PaperWidth - page1.LeftMargin - page1.RightMargin) * 3.78)
+            Report1.SetParameterValue("sSzerokoscStrony", szer)
 
 
         Else
-            page1.PaperWidth = Math.Round((papier.Width / I))
-            page1.PaperHeight = Math.Round((papier.Height / I))
+            page1.PaperWidth = Math.Round((papier.Width / mm))
+            page1.PaperHeight = Math.Round((papier.Height / mm))
 
-            Dim jaka As Integer
-            jaka = Math.Round((page1.PaperWidth - page1.LeftMargin - page1.RightMargin) * 3.78)
-            Report1.SetParameterValue("sSzerokoscStrony", jaka)
+            Dim szer As Integer
+            szer = Math.Round((page1.PaperWidth - page1.LeftMargin - page1.RightMargin) * 3.78)
+            Report1.SetParameterValue("sSzerokoscStrony", szer)
 
         End If
         Report1.Preview = Me.PreviewControl1
@@ -141,7 +141,7 @@ Public Class wydrukWProwizje
         Report1.PrintSettings.Printer = PrinterName
         Dim page1 As ReportPage = Report1.FindObject("Page1")
         page1.Landscape = Landscape
-        Dim I As Decimal = 3.93700787D
+        Dim mm As Decimal = 3.93700787D
         page1.LeftMargin = mar.Left / 3.9
         page1.RightMargin = mar.Right / 3.9
         page1.TopMargin = mar.Top / 3.9
@@ -149,20 +149,20 @@ Public Class wydrukWProwizje
 
 
         If Landscape Then
-            page1.PaperHeight = Math.Round((papier.Width / I))
-            page1.PaperWidth = Math.Round((papier.Height / I))
+            page1.PaperHeight = Math.Round((papier.Width / mm))
+            page1.PaperWidth = Math.Round((papier.Height / mm))
 
-            Dim jaka As Integer
-            jaka = Math.Round((page1.PaperWidth - page1.LeftMargin - page1.RightMargin) * 3.78)
-            Report1.SetParameterValue("sSzerokoscStrony", jaka)
+            Dim szer As Integer
+            szer = Math.Round((page1.PaperWidth - page1.LeftMargin - page1.RightMargin) * 3.78)
+            Report1.SetParameterValue("sSzerokoscStrony", szer)
 
         Else
-            page1.PaperWidth = Math.Round((papier.Width / I))
-            page1.PaperHeight = Math.Round((papier.Height / I))
+            page1.PaperWidth = Math.Round((papier.Width / mm))
+            page1.PaperHeight = Math.Round((papier.Height / mm))
 
-            Dim jaka As Integer
-            jaka = Math.Round((page1.PaperWidth - page1.LeftMargin - page1.RightMargin) * 3.78)
-            Report1.SetParameterValue("sSzerokoscStrony", jaka)
+            Dim szer As Integer
+            szer = Math.Round((page1.PaperWidth - page1.LeftMargin - page1.RightMargin) * 3.78)
+            Report1.SetParameterValue("sSzerokoscStrony", szer)
 
         End If
 

@@ -270,94 +270,94 @@ Public Class wydrukWPrzelew
         Dim dlugosc As Object = Len(Str(zlote)) + 3
         ' Positions 13 and 12 are the grosze digits, 10 down to 3 are the złoty digits from units
         ' up to tens of millions, and position 11 is the period.
-        Dim TSetek As Long = Mid(temp, 13, 1)
-        Dim TDziesiatki As Long = Mid(temp, 12, 1)
-        Dim TJednosci As Long = Mid(temp, 10, 1)
-        Dim STSetek As Long = Mid(temp, 9, 1)
-        Dim STDziesiatki As Long = Mid(temp, 8, 1)
-        Dim STJednosci As Long = Mid(temp, 7, 1)
-        Dim Setek As Long = Mid(temp, 6, 1)
-        Dim Dziesiatki As Long = Mid(temp, 5, 1)
-        Dim Jednosci As Long = Mid(temp, 4, 1)
-        Dim Miliony As Long = Mid(temp, 3, 1)
+        Dim jednosciGroszy As Long = Mid(temp, 13, 1)
+        Dim dziesiatkiGroszy As Long = Mid(temp, 12, 1)
+        Dim jednosci As Long = Mid(temp, 10, 1)
+        Dim dziesiatki As Long = Mid(temp, 9, 1)
+        Dim setki As Long = Mid(temp, 8, 1)
+        Dim jednosciTysiecy As Long = Mid(temp, 7, 1)
+        Dim dziesiatkiTysiecy As Long = Mid(temp, 6, 1)
+        Dim setkiTysiecy As Long = Mid(temp, 5, 1)
+        Dim jednosciMilionow As Long = Mid(temp, 4, 1)
+        Dim dziesiatkiMilionow As Long = Mid(temp, 3, 1)
 
-        TSetek = Val(TSetek)
-        czesci(1) = Grosze(TSetek)
-        TDziesiatki = Val(TDziesiatki)
+        jednosciGroszy = Val(jednosciGroszy)
+        czesci(1) = Grosze(jednosciGroszy)
+        dziesiatkiGroszy = Val(dziesiatkiGroszy)
         ' A grosze tens digit of 1 needs the teen forms, for example .15 gives "piętnaście
         ' groszy".
-        If (TDziesiatki = 1) Then
-            czesci(1) = Grosze2(TSetek)
-        ElseIf (TSetek = 0) Then
-            If TDziesiatki = 0 Then
+        If (dziesiatkiGroszy = 1) Then
+            czesci(1) = Grosze2(jednosciGroszy)
+        ElseIf (jednosciGroszy = 0) Then
+            If dziesiatkiGroszy = 0 Then
                 czesci(2) = "zero groszy"
             Else
-                czesci(2) = BezGroszy2(TDziesiatki)
+                czesci(2) = BezGroszy2(dziesiatkiGroszy)
             End If
-        ElseIf (TDziesiatki <> 0) Then
-            czesci(2) = BezGroszy2(TDziesiatki)
+        ElseIf (dziesiatkiGroszy <> 0) Then
+            czesci(2) = BezGroszy2(dziesiatkiGroszy)
         End If
         ' Round tens of grosze take the genitive, for example .20 gives "dwadzieścia groszy".
-        If TSetek = 0 AndAlso TDziesiatki > 1 Then czesci(2) = BezGroszy2(TDziesiatki) + "groszy"
+        If jednosciGroszy = 0 AndAlso dziesiatkiGroszy > 1 Then czesci(2) = BezGroszy2(dziesiatkiGroszy) + "groszy"
         ' "jeden grosz" takes "y" after tens of 2 to 9, so .21 gives "dwadzieścia jeden groszy".
-        If TSetek = 1 And TDziesiatki > 1 Then czesci(1) = czesci(1) + "y"
-        TJednosci = Val(TJednosci)
-        czesci(3) = BezGroszy(TJednosci)
+        If jednosciGroszy = 1 And dziesiatkiGroszy > 1 Then czesci(1) = czesci(1) + "y"
+        jednosci = Val(jednosci)
+        czesci(3) = BezGroszy(jednosci)
         ' Cuts "złoty " (6 characters) when the whole amount is above 1, so that, for example, 21
         ' gives "dwadzieścia jeden złotych".
-        If TJednosci = 1 And Int(r) > 1 Then czesci(3) = Strings.Left(czesci(3), Len(czesci(3)) - 6) + "złotych "
+        If jednosci = 1 And Int(r) > 1 Then czesci(3) = Strings.Left(czesci(3), Len(czesci(3)) - 6) + "złotych "
 
         If dlugosc = 5 Then GoTo Koniec
-        STSetek = Val(STSetek)
+        dziesiatki = Val(dziesiatki)
         ' A złoty tens digit of 1 turns the units into a teen word, for example 15 gives
         ' "piętnaście złotych".
-        If STSetek = 1 Then
-            czesci(3) = (BezGroszy3(TJednosci)) + "złotych "
+        If dziesiatki = 1 Then
+            czesci(3) = (BezGroszy3(jednosci)) + "złotych "
 
         Else
-            czesci(4) = (BezGroszy2(STSetek))
+            czesci(4) = (BezGroszy2(dziesiatki))
         End If
 
-        If TJednosci = 0 AndAlso STSetek > 1 Then czesci(4) = (BezGroszy2(STSetek)) + "złotych "
+        If jednosci = 0 AndAlso dziesiatki > 1 Then czesci(4) = (BezGroszy2(dziesiatki)) + "złotych "
         If dlugosc = 6 Then GoTo Koniec
-        STDziesiatki = Val(STDziesiatki)
+        setki = Val(setki)
         ' When units and tens are both zero, "złotych" still has to follow, for example 300 gives
         ' "trzysta złotych".
-        If TJednosci = 0 And STSetek = 0 Then czesci(4) = "złotych "
-        czesci(5) = (BezGroszy4(STDziesiatki))
+        If jednosci = 0 And dziesiatki = 0 Then czesci(4) = "złotych "
+        czesci(5) = (BezGroszy4(setki))
         If dlugosc = 7 Then GoTo Koniec
 
-        STJednosci = Val(STJednosci)
-        czesci(6) = TysTys(STJednosci)
+        jednosciTysiecy = Val(jednosciTysiecy)
+        czesci(6) = TysTys(jednosciTysiecy)
         ' Cuts "tysiąc " (7 characters) when a tens or hundreds of thousands digit is present, for
         ' example 21000 gives "dwadzieścia jeden tysięcy".
-        If STJednosci = 1 And Val(Dziesiatki & Setek) > 0 Then czesci(6) = Strings.Left(czesci(6), Len(czesci(6)) - 7) + "tysięcy "
+        If jednosciTysiecy = 1 And Val(setkiTysiecy & dziesiatkiTysiecy) > 0 Then czesci(6) = Strings.Left(czesci(6), Len(czesci(6)) - 7) + "tysięcy "
         If dlugosc = 8 Then GoTo Koniec
-        Setek = Val(Setek)
-        If Setek = 1 Then
-            czesci(6) = (BezGroszy3(STJednosci)) + "tysięcy "
+        dziesiatkiTysiecy = Val(dziesiatkiTysiecy)
+        If dziesiatkiTysiecy = 1 Then
+            czesci(6) = (BezGroszy3(jednosciTysiecy)) + "tysięcy "
 
         Else
-            czesci(7) = (BezGroszy2(Setek))
+            czesci(7) = (BezGroszy2(dziesiatkiTysiecy))
         End If
-        If STJednosci = 0 AndAlso Setek > 1 Then czesci(7) = (BezGroszy2(Setek)) + "tysięcy "
+        If jednosciTysiecy = 0 AndAlso dziesiatkiTysiecy > 1 Then czesci(7) = (BezGroszy2(dziesiatkiTysiecy)) + "tysięcy "
         If dlugosc = 9 Then GoTo Koniec
-        Dziesiatki = Val(Dziesiatki)
+        setkiTysiecy = Val(setkiTysiecy)
         ' For example 300000 gives "trzysta tysięcy" although both lower thousand digits are zero.
-        If Setek = 0 And STJednosci = 0 And Not Dziesiatki = 0 Then czesci(7) = "tysięcy "
-        czesci(8) = (BezGroszy4(Dziesiatki))
+        If dziesiatkiTysiecy = 0 And jednosciTysiecy = 0 And Not setkiTysiecy = 0 Then czesci(7) = "tysięcy "
+        czesci(8) = (BezGroszy4(setkiTysiecy))
         If dlugosc = 10 Then GoTo Koniec
-        Jednosci = Val(Jednosci)
-        czesci(9) = (Mil(Jednosci))
+        jednosciMilionow = Val(jednosciMilionow)
+        czesci(9) = (Mil(jednosciMilionow))
         If dlugosc = 11 Then GoTo Koniec
-        Miliony = Val(Miliony)
-        If Miliony = 1 Then
-            czesci(9) = (BezGroszy3(Jednosci)) + "milionów "
+        dziesiatkiMilionow = Val(dziesiatkiMilionow)
+        If dziesiatkiMilionow = 1 Then
+            czesci(9) = (BezGroszy3(jednosciMilionow)) + "milionów "
 
         Else
-            czesci(10) = (BezGroszy2(Miliony))
+            czesci(10) = (BezGroszy2(dziesiatkiMilionow))
         End If
-        If Jednosci = 0 Then czesci(10) = (BezGroszy2(Miliony)) & "milionów "
+        If jednosciMilionow = 0 Then czesci(10) = (BezGroszy2(dziesiatkiMilionow)) & "milionów "
 Koniec:
         ' The parts are joined from the highest order down. Unset parts stay empty.
         Slownie = czesci(10) & czesci(9) & czesci(8) & czesci(7) & czesci(6) & czesci(5) & czesci(4) & czesci(3) & czesci(2) & czesci(1)

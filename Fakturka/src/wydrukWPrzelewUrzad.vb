@@ -186,13 +186,13 @@ Public Class wydrukWPrzelewUrzad
 
         Dim bufor(10) As String
         Dim naGrosze(10) As String
-        Dim naScianeZA(10) As String
-        Dim naOsoby(10) As String
-        Dim naScianeTR(10) As String
-        Dim naScianePO(10) As String
-        Dim naScianeBISR(10) As String
-        Dim naScianeGA(10) As String
-        Dim naScianeMA(10) As String
+        Dim naGroszeNastki(10) As String
+        Dim naZlote(10) As String
+        Dim naDziesiatki(10) As String
+        Dim naNastki(10) As String
+        Dim naSetki(10) As String
+        Dim naTysiace(10) As String
+        Dim naMiliony(10) As String
 
         Dim przedprzecinkiem As Decimal
         Dim slowoD As Object
@@ -241,87 +241,87 @@ Public Class wydrukWPrzelewUrzad
         naGrosze(9) = "dziewięć groszy"
 
         'nastki
-        naScianeZA(0) = "dziesięć groszy"
-        naScianeZA(1) = "jedenaście groszy"
-        naScianeZA(2) = "dwanaście groszy"
-        naScianeZA(3) = "trzynaście groszy"
-        naScianeZA(4) = "czternaście groszy"
-        naScianeZA(5) = "piętnaście groszy"
-        naScianeZA(6) = "szesnaście groszy"
-        naScianeZA(7) = "siedemnaście groszy"
-        naScianeZA(8) = "osiemnaście groszy"
-        naScianeZA(9) = "dziewiętnaście groszy"
+        naGroszeNastki(0) = "dziesięć groszy"
+        naGroszeNastki(1) = "jedenaście groszy"
+        naGroszeNastki(2) = "dwanaście groszy"
+        naGroszeNastki(3) = "trzynaście groszy"
+        naGroszeNastki(4) = "czternaście groszy"
+        naGroszeNastki(5) = "piętnaście groszy"
+        naGroszeNastki(6) = "szesnaście groszy"
+        naGroszeNastki(7) = "siedemnaście groszy"
+        naGroszeNastki(8) = "osiemnaście groszy"
+        naGroszeNastki(9) = "dziewiętnaście groszy"
 
-        naOsoby(0) = ""
-        naOsoby(1) = "jeden złoty "
-        naOsoby(2) = "dwa złote "
-        naOsoby(3) = "trzy złote "
-        naOsoby(4) = "cztery złote "
-        naOsoby(5) = "pięć złotych "
-        naOsoby(6) = "sześć złotych "
-        naOsoby(7) = "siedem złotych "
-        naOsoby(8) = "osiem złotych "
-        naOsoby(9) = "dziewięć złotych "
+        naZlote(0) = ""
+        naZlote(1) = "jeden złoty "
+        naZlote(2) = "dwa złote "
+        naZlote(3) = "trzy złote "
+        naZlote(4) = "cztery złote "
+        naZlote(5) = "pięć złotych "
+        naZlote(6) = "sześć złotych "
+        naZlote(7) = "siedem złotych "
+        naZlote(8) = "osiem złotych "
+        naZlote(9) = "dziewięć złotych "
 
         'dziesiatki
-        naScianeTR(0) = ""
-        naScianeTR(1) = ""
-        naScianeTR(2) = "dwadzieścia "
-        naScianeTR(3) = "trzydzieści "
-        naScianeTR(4) = "czterdzieści "
-        naScianeTR(5) = "pięćdziesiąt "
-        naScianeTR(6) = "sześćdziesiąt "
-        naScianeTR(7) = "siedemdziesiąt "
-        naScianeTR(8) = "osiemdziesiąt "
-        naScianeTR(9) = "dziewięćdziesiąt "
+        naDziesiatki(0) = ""
+        naDziesiatki(1) = ""
+        naDziesiatki(2) = "dwadzieścia "
+        naDziesiatki(3) = "trzydzieści "
+        naDziesiatki(4) = "czterdzieści "
+        naDziesiatki(5) = "pięćdziesiąt "
+        naDziesiatki(6) = "sześćdziesiąt "
+        naDziesiatki(7) = "siedemdziesiąt "
+        naDziesiatki(8) = "osiemdziesiąt "
+        naDziesiatki(9) = "dziewięćdziesiąt "
 
         'nastki
-        naScianePO(0) = "dziesięć "
-        naScianePO(1) = "jedenaście "
-        naScianePO(2) = "dwanaście "
-        naScianePO(3) = "trzynaście "
-        naScianePO(4) = "czternaście "
-        naScianePO(5) = "piętnaście "
-        naScianePO(6) = "szesnaście "
-        naScianePO(7) = "siedemnaście "
-        naScianePO(8) = "osiemnaście "
-        naScianePO(9) = "dziewiętnaście "
+        naNastki(0) = "dziesięć "
+        naNastki(1) = "jedenaście "
+        naNastki(2) = "dwanaście "
+        naNastki(3) = "trzynaście "
+        naNastki(4) = "czternaście "
+        naNastki(5) = "piętnaście "
+        naNastki(6) = "szesnaście "
+        naNastki(7) = "siedemnaście "
+        naNastki(8) = "osiemnaście "
+        naNastki(9) = "dziewiętnaście "
 
         'setki
-        naScianeBISR(0) = ""
-        naScianeBISR(1) = "sto "
-        naScianeBISR(2) = "dwieście "
-        naScianeBISR(3) = "trzysta "
-        naScianeBISR(4) = "czterysta "
-        naScianeBISR(5) = "pięćset "
-        naScianeBISR(6) = "sześćset "
-        naScianeBISR(7) = "siedemset "
-        naScianeBISR(8) = "osiemset "
-        naScianeBISR(9) = "dziewięćset "
+        naSetki(0) = ""
+        naSetki(1) = "sto "
+        naSetki(2) = "dwieście "
+        naSetki(3) = "trzysta "
+        naSetki(4) = "czterysta "
+        naSetki(5) = "pięćset "
+        naSetki(6) = "sześćset "
+        naSetki(7) = "siedemset "
+        naSetki(8) = "osiemset "
+        naSetki(9) = "dziewięćset "
 
         'tysiace
-        naScianeGA(0) = ""
-        naScianeGA(1) = "jeden tysiąc "
-        naScianeGA(2) = "dwa tysiące "
-        naScianeGA(3) = "trzy tysiące "
-        naScianeGA(4) = "cztery tysiące "
-        naScianeGA(5) = "pięć tysięcy "
-        naScianeGA(6) = "sześć tysięcy "
-        naScianeGA(7) = "siedem tysięcy "
-        naScianeGA(8) = "osiem tysięcy "
-        naScianeGA(9) = "dziewięć tysięcy "
+        naTysiace(0) = ""
+        naTysiace(1) = "jeden tysiąc "
+        naTysiace(2) = "dwa tysiące "
+        naTysiace(3) = "trzy tysiące "
+        naTysiace(4) = "cztery tysiące "
+        naTysiace(5) = "pięć tysięcy "
+        naTysiace(6) = "sześć tysięcy "
+        naTysiace(7) = "siedem tysięcy "
+        naTysiace(8) = "osiem tysięcy "
+        naTysiace(9) = "dziewięć tysięcy "
 
         'miliony
-        naScianeMA(0) = ""
-        naScianeMA(1) = "jeden milion "
-        naScianeMA(2) = "dwa miliony "
-        naScianeMA(3) = "trzy miliony "
-        naScianeMA(4) = "cztery miliony "
-        naScianeMA(5) = "pięć milionów "
-        naScianeMA(6) = "sześć milionów "
-        naScianeMA(7) = "siedem milionów "
-        naScianeMA(8) = "osiem milionów "
-        naScianeMA(9) = "dziewięć milionów "
+        naMiliony(0) = ""
+        naMiliony(1) = "jeden milion "
+        naMiliony(2) = "dwa miliony "
+        naMiliony(3) = "trzy miliony "
+        naMiliony(4) = "cztery miliony "
+        naMiliony(5) = "pięć milionów "
+        naMiliony(6) = "sześć milionów "
+        naMiliony(7) = "siedem milionów "
+        naMiliony(8) = "osiem milionów "
+        naMiliony(9) = "dziewięć milionów "
 
 
         ' Adding 100000000.0001 gives a fixed-width string of nine integer digits, so each digit
@@ -362,17 +362,17 @@ Public Class wydrukWPrzelewUrzad
         dziesiatkiGroszy = Val(dziesiatkiGroszy)
         If dziesiatkiGroszy = 1 Then
             ' Grosze teens overwrite the units word, and bufor(2) stays empty.
-            bufor(1) = naScianeZA(jednosciGroszy)
+            bufor(1) = naGroszeNastki(jednosciGroszy)
         Else
             If jednosciGroszy = 0 Then
                 If dziesiatkiGroszy = 0 Then
                     bufor(2) = "zero groszy"
                 Else
-                    bufor(2) = naScianeTR(dziesiatkiGroszy)
+                    bufor(2) = naDziesiatki(dziesiatkiGroszy)
                 End If
             Else
                 If dziesiatkiGroszy <> 0 Then
-                    bufor(2) = naScianeTR(dziesiatkiGroszy)
+                    bufor(2) = naDziesiatki(dziesiatkiGroszy)
                 End If
 
 
@@ -382,14 +382,14 @@ Public Class wydrukWPrzelewUrzad
         ' With zero units, the tens word itself must carry the unit, e.g. 0.30 reads "trzydzieści
         ' groszy".
         If jednosciGroszy = 0 AndAlso dziesiatkiGroszy > 1 Then
-            bufor(2) = naScianeTR(dziesiatkiGroszy) & "groszy"
+            bufor(2) = naDziesiatki(dziesiatkiGroszy) & "groszy"
         End If
         ' "jeden grosz" takes "y" after tens of 2 to 9, so 0.21 reads "dwadzieścia jeden groszy".
         If jednosciGroszy = 1 And dziesiatkiGroszy > 1 Then bufor(1) = bufor(1) & "y"
 
         'jednosci
         jednosci = Val(jednosci)
-        bufor(3) = naOsoby(jednosci)
+        bufor(3) = naZlote(jednosci)
 
         If jednosci = 1 And Int(r) > 1 Then
             ' Drops "złoty " (6 characters) from "jeden złoty " and adds "złotych " when the whole
@@ -404,13 +404,13 @@ Public Class wydrukWPrzelewUrzad
             If dziesiatki = 1 Then
                 ' Teens replace the units word in bufor(3) instead of combining with it, so 15
                 ' reads "piętnaście złotych" rather than "piętnaście pięć złotych".
-                bufor(3) = naScianePO(jednosci) & "złotych "
+                bufor(3) = naNastki(jednosci) & "złotych "
             Else
-                bufor(4) = naScianeTR(dziesiatki)
+                bufor(4) = naDziesiatki(dziesiatki)
             End If
 
             If jednosci = 0 AndAlso dziesiatki > 1 Then
-                bufor(4) = naScianeTR(dziesiatki) & "złotych "
+                bufor(4) = naDziesiatki(dziesiatki) & "złotych "
             End If
 
             If d <> 6 Then
@@ -421,12 +421,12 @@ Public Class wydrukWPrzelewUrzad
                     ' złotych".
                     bufor(4) = "złotych "
                 End If
-                bufor(5) = naScianeBISR(setki)
+                bufor(5) = naSetki(setki)
 
                 If d <> 7 Then
                     'jednosci tysiecy
                     jednosciTysiecy = Val(jednosciTysiecy)
-                    bufor(6) = naScianeGA(jednosciTysiecy)
+                    bufor(6) = naTysiace(jednosciTysiecy)
 
                     If jednosciTysiecy = 1 And Val(setkiTysiecy & dziesiatkiTysiecy) > 0 Then
                         ' Drops "tysiąc " (7 characters) when a tens or hundreds of thousands
@@ -438,12 +438,12 @@ Public Class wydrukWPrzelewUrzad
                         'dziesiatki tysiecy
                         dziesiatkiTysiecy = Val(dziesiatkiTysiecy)
                         If dziesiatkiTysiecy = 1 Then
-                            bufor(6) = naScianePO(jednosciTysiecy) & "tysięcy "
+                            bufor(6) = naNastki(jednosciTysiecy) & "tysięcy "
                         Else
-                            bufor(7) = naScianeTR(dziesiatkiTysiecy)
+                            bufor(7) = naDziesiatki(dziesiatkiTysiecy)
                         End If
                         If jednosciTysiecy = 0 AndAlso dziesiatkiTysiecy > 1 Then
-                            bufor(7) = naScianeTR(dziesiatkiTysiecy) & "tysięcy "
+                            bufor(7) = naDziesiatki(dziesiatkiTysiecy) & "tysięcy "
                         End If
 
                         If d <> 9 Then
@@ -452,23 +452,23 @@ Public Class wydrukWPrzelewUrzad
                             If dziesiatkiTysiecy = 0 And jednosciTysiecy = 0 And Not setkiTysiecy = 0 Then
                                 bufor(7) = "tysięcy "
                             End If
-                            bufor(8) = naScianeBISR(setkiTysiecy)
+                            bufor(8) = naSetki(setkiTysiecy)
 
                             If d <> 10 Then
                                 'jednosci milionow
                                 jednosciMilionow = Val(jednosciMilionow)
-                                bufor(9) = naScianeMA(jednosciMilionow)
+                                bufor(9) = naMiliony(jednosciMilionow)
 
                                 If d <> 11 Then
                                     'dziesiatki milionow
                                     dziesiatkiMilionow = Val(dziesiatkiMilionow)
                                     If dziesiatkiMilionow = 1 Then
-                                        bufor(9) = naScianePO(jednosciMilionow) & "milionów "
+                                        bufor(9) = naNastki(jednosciMilionow) & "milionów "
                                     Else
-                                        bufor(10) = naScianeTR(dziesiatkiMilionow)
+                                        bufor(10) = naDziesiatki(dziesiatkiMilionow)
                                     End If
                                     If jednosciMilionow = 0 Then
-                                        bufor(10) = naScianeTR(dziesiatkiMilionow) & "milionów "
+                                        bufor(10) = naDziesiatki(dziesiatkiMilionow) & "milionów "
                                     End If
                                 End If
                             End If

@@ -212,7 +212,7 @@ Public Class wydrukWPrzelewZUS
     ''' million.
     ''' </summary>
     Private Function Slownie(ByVal r As Decimal) As String
-        Dim Tabsetki(10) As String
+        Dim wynik(10) As String
         Dim TabdziesGr(10) As String
         Dim TabZl(10) As String
         Dim Tabgr(10) As String
@@ -246,7 +246,7 @@ Public Class wydrukWPrzelewZUS
         End If
 
         For i = 1 To 10
-            Tabsetki(i) = ""
+            wynik(i) = ""
         Next i
 
         '-groszy----
@@ -366,23 +366,23 @@ Public Class wydrukWPrzelewZUS
         v10 = Mid(prX, 3, 1)
 
         v1 = Val(v1)
-        Tabsetki(1) = Tabgr(v1)
+        wynik(1) = Tabgr(v1)
         v2 = Val(v2)
 
         ' A grosze tens digit of 1 takes the teen form, so 0.15 gives "piętnaście groszy". 0.00
         ' gives "zero groszy".
         If v2 = 1 Then
-            Tabsetki(1) = TabdziesGr(v1)
+            wynik(1) = TabdziesGr(v1)
         Else
             If v1 = 0 Then ' 2 ostatnie zera
                 If v2 = 0 Then
-                    Tabsetki(2) = "zero groszy"
+                    wynik(2) = "zero groszy"
                 Else
-                    Tabsetki(2) = TabdziesZl(v2)
+                    wynik(2) = TabdziesZl(v2)
                 End If
             Else
                 If v2 <> 0 Then
-                    Tabsetki(2) = TabdziesZl(v2)
+                    wynik(2) = TabdziesZl(v2)
                 End If
             End If
         End If
@@ -391,18 +391,18 @@ Public Class wydrukWPrzelewZUS
         ' With no grosze units the tens word carries "groszy", so 0.20 gives "dwadzieścia groszy".
         If v1 = 0 Then
             If v2 > 1 Then
-                Tabsetki(2) = TabdziesZl(v2) & "groszy"
+                wynik(2) = TabdziesZl(v2) & "groszy"
             End If
         End If
         ' "jeden grosz" takes "y" after tens of 2 to 9, so 0.21 gives "dwadzieścia jeden groszy".
-        If v1 = 1 And v2 > 1 Then Tabsetki(1) = Tabsetki(1) & "y"
+        If v1 = 1 And v2 > 1 Then wynik(1) = wynik(1) & "y"
         v3 = Val(v3)
-        Tabsetki(3) = TabZl(v3)
+        wynik(3) = TabZl(v3)
 
         ' Drops the six characters "złoty " and appends "złotych " in a whole amount above 1, so 21
         ' gives "dwadzieścia jeden złotych".
         If v3 = 1 And Int(r) > 1 Then
-            Tabsetki(3) = Strings.Left(Tabsetki(3), Len(Tabsetki(3)) - 6) & "złotych "
+            wynik(3) = Strings.Left(wynik(3), Len(wynik(3)) - 6) & "złotych "
         End If
 
         If l = 5 Then GoTo koniec
@@ -410,15 +410,15 @@ Public Class wydrukWPrzelewZUS
         ' A tens digit of 1 replaces the units word with a teen, so 15 gives "piętnaście złotych
         ' ".
         If v4 = 1 Then
-            Tabsetki(3) = TabDzies(v3) & "złotych "
+            wynik(3) = TabDzies(v3) & "złotych "
         Else
-            Tabsetki(4) = TabdziesZl(v4) ' p1=0 i  p2=1 dziesiatki zlotych
+            wynik(4) = TabdziesZl(v4) ' p1=0 i  p2=1 dziesiatki zlotych
         End If
 
         ' With no units the tens word carries the currency, so 20 gives "dwadzieścia złotych ".
         If v3 = 0 Then
             If v4 > 1 Then
-                Tabsetki(4) = TabdziesZl(v4) & "złotych "
+                wynik(4) = TabdziesZl(v4) & "złotych "
             End If
         End If
         If l = 6 Then GoTo koniec
@@ -427,31 +427,31 @@ Public Class wydrukWPrzelewZUS
         ' When units and tens are both zero, slot 4 holds only the currency, so 300 gives "trzysta
         ' złotych ".
         If v3 = 0 And v4 = 0 Then
-            Tabsetki(4) = "złotych "
+            wynik(4) = "złotych "
         End If
-        Tabsetki(5) = TabSto(v5) ' p3 = 0 rozrzad setek zlotych
+        wynik(5) = TabSto(v5) ' p3 = 0 rozrzad setek zlotych
 
         If l = 7 Then GoTo koniec
         v6 = Val(v6)
-        Tabsetki(6) = TabTys(v6)
+        wynik(6) = TabTys(v6)
 
         ' "tysiąc " is seven characters. It becomes "tysięcy " when a tens- or
         ' hundreds-of-thousands digit is present.
         If v6 = 1 And Val(v8 & v7) > 0 Then
-            Tabsetki(6) = Strings.Left(Tabsetki(6), Len(Tabsetki(6)) - 7) & "tysięcy "
+            wynik(6) = Strings.Left(wynik(6), Len(wynik(6)) - 7) & "tysięcy "
         End If
 
         If l = 8 Then GoTo koniec
         v7 = Val(v7)
 
         If v7 = 1 Then
-            Tabsetki(6) = TabDzies(v6) & "tysięcy "
+            wynik(6) = TabDzies(v6) & "tysięcy "
         Else
-            Tabsetki(7) = TabdziesZl(v7) ' p5 = 1 dziesiatki tys p4 = 0 - tys
+            wynik(7) = TabdziesZl(v7) ' p5 = 1 dziesiatki tys p4 = 0 - tys
         End If
         If v6 = 0 Then
             If v7 > 1 Then
-                Tabsetki(7) = TabdziesZl(v7) & "tysięcy "
+                wynik(7) = TabdziesZl(v7) & "tysięcy "
             End If
         End If
 
@@ -462,29 +462,29 @@ Public Class wydrukWPrzelewZUS
         v8 = Val(v8)
 
         If v7 = 0 And v6 = 0 And v8 <> 0 Then
-            Tabsetki(7) = "tysięcy "
+            wynik(7) = "tysięcy "
         End If
-        Tabsetki(8) = TabSto(v8) ' p7 = 1 setki tys
+        wynik(8) = TabSto(v8) ' p7 = 1 setki tys
         If l = 10 Then GoTo koniec
         v9 = Val(v9)
-        Tabsetki(9) = TabMil(v9) ' p10 = 1 milio
+        wynik(9) = TabMil(v9) ' p10 = 1 milio
         If l = 11 Then GoTo koniec
         v10 = Val(v10)
 
         If v10 = 1 Then
-            Tabsetki(9) = TabDzies(v9) & "milionów "
+            wynik(9) = TabDzies(v9) & "milionów "
         Else
-            Tabsetki(10) = TabdziesZl(v10)
+            wynik(10) = TabdziesZl(v10)
             ' p9 = 1 dziesia miliuny p8 = 0
         End If
 
         If v9 = 0 Then
-            Tabsetki(10) = TabdziesZl(v10) & "milionów "
+            wynik(10) = TabdziesZl(v10) & "milionów "
         End If
 
 koniec:
         ' Slots are joined from 10 down to 1, so tens of millions come first and grosze last.
-        Return Tabsetki(10) & Tabsetki(9) & Tabsetki(8) & Tabsetki(7) & Tabsetki(6) & Tabsetki(5) & Tabsetki(4) & Tabsetki(3) & Tabsetki(2) & Tabsetki(1)
+        Return wynik(10) & wynik(9) & wynik(8) & wynik(7) & wynik(6) & wynik(5) & wynik(4) & wynik(3) & wynik(2) & wynik(1)
 
     End Function
 

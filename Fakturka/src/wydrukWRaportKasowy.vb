@@ -169,11 +169,11 @@ Public Class wydrukWRaportKasowy
         Dim rk As cRekord
         Dim d As Date, ds As String
         rk = New cRekord(mBaza)
-        Dim sql, ssss As String
+        Dim sql, typ As String
         If Rodzaj = 0 Then
-            ssss = "select id from typdok where  typ_dok=4"
+            typ = "select id from typdok where  typ_dok=4"
         Else
-            ssss = "select id from typdok where  typ_dok=5"
+            typ = "select id from typdok where  typ_dok=5"
         End If
 
         If oddnia <> "" Then
@@ -189,7 +189,7 @@ Public Class wydrukWRaportKasowy
 
         ' Only entries of the single day ds are selected, limited to the cash or bank document
         ' types chosen by Rodzaj.
-        sql = "SELECT * FROM  finanse  where (data=#" & ds & "#)  and finanse.typ in (" & ssss & ") ORDER BY data , nr ;"
+        sql = "SELECT * FROM  finanse  where (data=#" & ds & "#)  and finanse.typ in (" & typ & ") ORDER BY data , nr ;"
         rk.otworzRs(sql)
         Dim table As DataTable, col As DataColumn
         table = New DataTable("wyniki")
@@ -236,8 +236,8 @@ Public Class wydrukWRaportKasowy
         End While
 
         If oddnia <> "" Then
-            Dim licznik100XXX As Decimal
-            licznik100XXX = 0
+            Dim poprzednio As Decimal
+            poprzednio = 0
             Dim rk2 As cRekord
             rk2 = New cRekord(mBaza)
             ' The opening balance is the closing amount of the latest report of the same type
@@ -245,9 +245,9 @@ Public Class wydrukWRaportKasowy
             sql = "SELECT top 1 data, zamkniecia FROM  raport_kasowy  where typ= " & CStr(Rodzaj) & " and  data" & "<#" & ds & "#   order by data desc;"
             rk2.otworzRs(sql)
             If rk2.czyKoniec = False Then
-                licznik100XXX = rk2.WartoscS("zamkniecia")
+                poprzednio = rk2.WartoscS("zamkniecia")
             End If
-            Report1.SetParameterValue("poprzednio", licznik100XXX)
+            Report1.SetParameterValue("poprzednio", poprzednio)
         Else
             Report1.SetParameterValue("poprzednio", 0)
         End If

@@ -60,11 +60,11 @@ Public Class wydrukWSprzedazHandlowiec
 
         Report1.SetParameterValue("firma", c)
 
-        Dim A As New cHandlowiec(mBaza)
-        A.Id = m_id
-        A.CzyJest()
+        Dim hand As New cHandlowiec(mBaza)
+        hand.Id = m_id
+        hand.CzyJest()
 
-        c = "Prowizje handlowca " & A.Nazwa
+        c = "Prowizje handlowca " & hand.Nazwa
 
 
         NazwaPliku(c)
@@ -94,7 +94,7 @@ Public Class wydrukWSprzedazHandlowiec
         strona = Report1.FindObject("Page1")
         strona.Landscape = Landscape
 
-        Dim dziesietny As Decimal = 3.93700787D
+        Dim mm As Decimal = 3.93700787D
 
         ' Margins come in hundredths of an inch and are turned into millimetres, so 100 becomes
         ' about 25.6.
@@ -106,16 +106,16 @@ Public Class wydrukWSprzedazHandlowiec
         If Landscape = True Then
             ' In landscape the paper's width becomes the page height. PaperSize is in hundredths
             ' of an inch, so 827 / 3.937 rounds to 210 mm.
-            strona.PaperHeight = Math.Round(papier.Width / dziesietny)
-            strona.PaperWidth = Math.Round(papier.Height / dziesietny)
+            strona.PaperHeight = Math.Round(papier.Width / mm)
+            strona.PaperWidth = Math.Round(papier.Height / mm)
 
             ' Printable width times 3.78. For example, A4 portrait with 25.64 mm side margins
             ' gives (210 - 51.28) * 3.78, which rounds to 600.
             Dim w As Integer = Math.Round((strona.PaperWidth - strona.LeftMargin - strona.RightMargin) * 3.78)
             Report1.SetParameterValue("sSzerokoscStrony", w)
         Else
-            strona.PaperWidth = Math.Round(papier.Width / dziesietny)
-            strona.PaperHeight = Math.Round(papier.Height / dziesietny)
+            strona.PaperWidth = Math.Round(papier.Width / mm)
+            strona.PaperHeight = Math.Round(papier.Height / mm)
 
             Dim w As Integer = Math.Round((strona.PaperWidth - strona.LeftMargin - strona.RightMargin) * 3.78)
             Report1.SetParameterValue("sSzerokoscStrony", w)
@@ -155,7 +155,7 @@ Public Class wydrukWSprzedazHandlowiec
         strona = Report1.FindObject("Page1")
         strona.Landscape = Landscape
 
-        Dim dziesietny As Decimal = 3.93700787D
+        Dim mm As Decimal = 3.93700787D
 
         strona.LeftMargin = mar.Left / 3.9
         strona.RightMargin = mar.Right / 3.9
@@ -163,14 +163,14 @@ Public Class wydrukWSprzedazHandlowiec
         strona.BottomMargin = mar.Bottom / 3.9
 
         If Landscape = True Then
-            strona.PaperHeight = Math.Round(papier.Width / dziesietny)
-            strona.PaperWidth = Math.Round(papier.Height / dziesietny)
+            strona.PaperHeight = Math.Round(papier.Width / mm)
+            strona.PaperWidth = Math.Round(papier.Height / mm)
 
             Dim w As Integer = Math.Round((strona.PaperWidth - strona.LeftMargin - strona.RightMargin) * 3.78)
             Report1.SetParameterValue("sSzerokoscStrony", w)
         Else
-            strona.PaperWidth = Math.Round(papier.Width / dziesietny)
-            strona.PaperHeight = Math.Round(papier.Height / dziesietny)
+            strona.PaperWidth = Math.Round(papier.Width / mm)
+            strona.PaperHeight = Math.Round(papier.Height / mm)
 
             Dim w As Integer = Math.Round((strona.PaperWidth - strona.LeftMargin - strona.RightMargin) * 3.78)
             Report1.SetParameterValue("sSzerokoscStrony", w)

@@ -34,34 +34,34 @@ Public Class wydrukWSprzedazKontahenta
         Else
             Report1.SetParameterValue("stopka", "DRUK: Mega Fakturka - program do wystawiania faktur  www.program.example")
         End If
-        Dim copy As String = Firma.Nazwa & vbLf
-        copy &= Firma.Ulica & vbLf
-        copy &= Firma.KodPoczt & " " & Firma.Miejscowosc & vbLf
+        Dim tekst As String = Firma.Nazwa & vbLf
+        tekst &= Firma.Ulica & vbLf
+        tekst &= Firma.KodPoczt & " " & Firma.Miejscowosc & vbLf
         Dim nip As String = ""
         ' The second NIP field, when present, is printed before the main number.
         If Firma.Nip2 <> "" Then
             nip = Firma.Nip2 & " "
         End If
 
-        copy &= "NIP: " & nip & Firma.Nip & vbLf
-        Report1.SetParameterValue("firma", copy)
+        tekst &= "NIP: " & nip & Firma.Nip & vbLf
+        Report1.SetParameterValue("firma", tekst)
 
-        copy = "Zestawienie sprzedaży"
-        Report1.SetParameterValue("zestawienie", copy)
+        tekst = "Zestawienie sprzedaży"
+        Report1.SetParameterValue("zestawienie", tekst)
 
         ' "przedzial" is set only when at least one bound is given; otherwise it keeps its
         ' previous value.
         If oddnia <> "" Or dodnia <> "" Then
 
             If oddnia <> "" And dodnia = "" Then
-                copy = "Od dnia " & oddnia
+                tekst = "Od dnia " & oddnia
             ElseIf oddnia = "" And dodnia <> "" Then
-                copy = "Do dnia " & dodnia
+                tekst = "Do dnia " & dodnia
             Else
-                copy = "Od dnia " & oddnia & " do " & dodnia
+                tekst = "Od dnia " & oddnia & " do " & dodnia
             End If
 
-            Report1.SetParameterValue("przedzial", copy)
+            Report1.SetParameterValue("przedzial", tekst)
         End If
     End Sub
     Public Sub Podglad(ByVal mar As Margins, ByVal PrinterName As String, ByVal Landscape As Boolean, ByVal papier As PaperSize)
@@ -70,7 +70,7 @@ Public Class wydrukWSprzedazKontahenta
         Dim page As ReportPage
         page = CType(Me.Report1.FindObject("Page1"), ReportPage)
         page.Landscape = Landscape
-        Dim jakikolwiek As Decimal = 3.93700787D
+        Dim mm As Decimal = 3.93700787D
         ' Margins are in hundredths of an inch, and dividing by 3.9 gives roughly millimetres,
         ' e.g. 100 → about 25.6.
         page.LeftMargin = mar.Left / 3.9
@@ -82,16 +82,16 @@ Public Class wydrukWSprzedazKontahenta
             ' PaperSize gives portrait dimensions in hundredths of an inch, so landscape swaps
             ' them. Dividing by 3.937 converts to millimetres, e.g. 827 / 3.937 ≈ 210 mm for A4
             ' width.
-            page.PaperHeight = Math.Round(papier.Width / jakikolwiek)
-            page.PaperWidth = Math.Round(papier.Height / jakikolwiek)
+            page.PaperHeight = Math.Round(papier.Width / mm)
+            page.PaperWidth = Math.Round(papier.Height / mm)
             Dim sz As Integer
             ' Printable width in mm times 3.78 gives pixels at 96 dpi, e.g. (210 − 25.6 − 25.6) ×
             ' 3.78 ≈ 600.
             sz = CInt(Math.Round((page.PaperWidth - page.LeftMargin - page.RightMargin) * 3.78))
             Report1.SetParameterValue("sSzerokoscStrony", sz)
         Else
-            page.PaperWidth = Math.Round(papier.Width / jakikolwiek)
-            page.PaperHeight = Math.Round(papier.Height / jakikolwiek)
+            page.PaperWidth = Math.Round(papier.Width / mm)
+            page.PaperHeight = Math.Round(papier.Height / mm)
             Dim sz As Integer
             sz = CInt(Math.Round((page.PaperWidth - page.LeftMargin - page.RightMargin) * 3.78))
             Report1.SetParameterValue("sSzerokoscStrony", sz)
@@ -120,21 +120,21 @@ Public Class wydrukWSprzedazKontahenta
         Dim page As ReportPage
         page = CType(Me.Report1.FindObject("Page1"), ReportPage)
         page.Landscape = Landscape
-        Dim jakikolwiek As Decimal = 3.93700787D
+        Dim mm As Decimal = 3.93700787D
         page.LeftMargin = mar.Left / 3.9
         page.RightMargin = mar.Right / 3.9
         page.TopMargin = mar.Top / 3.9
         page.BottomMargin = mar.Bottom / 3.9
 
         If Landscape = True Then
-            page.PaperHeight = Math.Round(papier.Width / jakikolwiek)
-            page.PaperWidth = Math.Round(papier.Height / jakikolwiek)
+            page.PaperHeight = Math.Round(papier.Width / mm)
+            page.PaperWidth = Math.Round(papier.Height / mm)
             Dim sz As Integer
             sz = CInt(Math.Round((page.PaperWidth - page.LeftMargin - page.RightMargin) * 3.78))
             Report1.SetParameterValue("sSzerokoscStrony", sz)
         Else
-            page.PaperWidth = Math.Round(papier.Width / jakikolwiek)
-            page.PaperHeight = Math.Round(papier.Height / jakikolwiek)
+            page.PaperWidth = Math.Round(papier.Width / mm)
+            page.PaperHeight = Math.Round(papier.Height / mm)
             Dim sz As Integer
             sz = CInt(Math.Round((page.PaperWidth - page.LeftMargin - page.RightMargin) * 3.78))
             Report1.SetParameterValue("sSzerokoscStrony", sz)

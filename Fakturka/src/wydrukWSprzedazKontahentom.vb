@@ -86,7 +86,7 @@ Public Class wydrukWSprzedazKontahentom
         Page.RightMargin = mar.Right / 3.9
         Page.TopMargin = mar.Top / 3.9
         Page.BottomMargin = mar.Bottom / 3.9
-        Dim sz, wys As Integer
+        Dim sz, szer As Integer
         ' In landscape the paper's width and height are swapped before being given to the page.
         If Landscape Then
             Page.PaperHeight = Math.Round(papier.Width / dz)
@@ -98,8 +98,8 @@ Public Class wydrukWSprzedazKontahentom
         Else
             Page.PaperWidth = Math.Round(papier.Width / dz)
             Page.PaperHeight = Math.Round(papier.Height / dz)
-            wys = Math.Round((Page.PaperWidth - Page.LeftMargin - Page.RightMargin) * 3.78)
-            Report1.SetParameterValue("sSzerokoscStrony", wys)
+            szer = Math.Round((Page.PaperWidth - Page.LeftMargin - Page.RightMargin) * 3.78)
+            Report1.SetParameterValue("sSzerokoscStrony", szer)
 
         End If
 
@@ -130,7 +130,7 @@ Public Class wydrukWSprzedazKontahentom
         Page.RightMargin = mar.Right / 3.9
         Page.TopMargin = mar.Top / 3.9
         Page.BottomMargin = mar.Bottom / 3.9
-        Dim sz, wys As Integer
+        Dim sz, szer As Integer
         If Landscape Then
             Page.PaperHeight = Math.Round(papier.Width / dz)
             Page.PaperWidth = Math.Round(papier.Height / dz)
@@ -139,8 +139,8 @@ Public Class wydrukWSprzedazKontahentom
         Else
             Page.PaperWidth = Math.Round(papier.Width / dz)
             Page.PaperHeight = Math.Round(papier.Height / dz)
-            wys = Math.Round((Page.PaperWidth - Page.LeftMargin - Page.RightMargin) * 3.78)
-            Report1.SetParameterValue("sSzerokoscStrony", wys)
+            szer = Math.Round((Page.PaperWidth - Page.LeftMargin - Page.RightMargin) * 3.78)
+            Report1.SetParameterValue("sSzerokoscStrony", szer)
 
         End If
 

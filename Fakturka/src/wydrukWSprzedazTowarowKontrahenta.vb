@@ -54,7 +54,7 @@ Public Class wydrukWSprzedazTowarowKontrahenta
         kontr.Id = m_Id
         kontr.CzyJest()
         '
-        Dim Adres As String
+        Dim nip2 As String
         Dim pom As String
         Dim tekst As String
         '
@@ -62,12 +62,12 @@ Public Class wydrukWSprzedazTowarowKontrahenta
         pom = Firma.Nazwa & vbLf
         pom &= Firma.Ulica & vbLf
         pom &= Firma.KodPoczt & " " & Firma.Miejscowosc & vbLf
-        Adres = ""
+        nip2 = ""
         ' The second NIP part and its space are printed only when it is filled in.
         If Firma.Nip2 <> "" Then
-            Adres = Firma.Nip2 + " "
+            nip2 = Firma.Nip2 + " "
         End If
-        pom &= "NIP: " & Adres & Firma.Nip & vbLf
+        pom &= "NIP: " & nip2 & Firma.Nip & vbLf
         Report1.SetParameterValue("firma", pom)
         '
         If (Rodz = 0) Then
@@ -266,12 +266,12 @@ Public Class wydrukWSprzedazTowarowKontrahenta
         Dim dt As DataTable
         Dim col As DataColumn
         Dim row As DataRow
-        Dim WWW As String
+        Dim typ As String
         ' Only documents of types with finanse=1 and the matching rodzaj are counted.
         If Rodz = 0 Then
-            WWW = " (select id from typdok where finanse=1  and rodzaj=0)"
+            typ = " (select id from typdok where finanse=1  and rodzaj=0)"
         Else
-            WWW = " (select id from typdok where finanse=1 and rodzaj=" + Rodz.ToString + ")"
+            typ = " (select id from typdok where finanse=1 and rodzaj=" + Rodz.ToString + ")"
         End If
 
         If (oddnia <> "") And (dodnia <> "") Then
@@ -279,22 +279,22 @@ Public Class wydrukWSprzedazTowarowKontrahenta
             ' Equal dates compare wyst for equality instead of using a range.
             If oddnia = dodnia Then
 
-                sql = "SELECT dane.nazwa, dane.netto,dane.brutto,dane.jm, dok.wyst, dok.nazwa AS nazwad,dok.nrdokdos, dane.ilosc, (dane.netto/dane.ilosc) as cena ,dane2.netto as nettok,dane2.ilosc as ilosck,dane2.brutto as bruttok  FROM (dane left join dane as dane2 on dane2.id=dane.korekta) INNER JOIN dok ON dane.nrdok = dok.id where (dok.wyst=" + c1 + ") and dok.typ in " + WWW + " and dok.idkontr= " & m_Id & "  order by dane.id desc"
+                sql = "SELECT dane.nazwa, dane.netto,dane.brutto,dane.jm, dok.wyst, dok.nazwa AS nazwad,dok.nrdokdos, dane.ilosc, (dane.netto/dane.ilosc) as cena ,dane2.netto as nettok,dane2.ilosc as ilosck,dane2.brutto as bruttok  FROM (dane left join dane as dane2 on dane2.id=dane.korekta) INNER JOIN dok ON dane.nrdok = dok.id where (dok.wyst=" + c1 + ") and dok.typ in " + typ + " and dok.idkontr= " & m_Id & "  order by dane.id desc"
             Else
-                sql = "SELECT dane.nazwa, dane.netto,dane.brutto,dane.jm, dok.wyst, dok.nazwa AS nazwad,dok.nrdokdos, dane.ilosc, (dane.netto/dane.ilosc) as cena,dane2.netto as nettok,dane2.ilosc as ilosck,dane2.brutto as bruttok  FROM (dane left join dane as dane2 on dane2.id=dane.korekta) INNER JOIN dok ON dane.nrdok = dok.id  where ((dok.wyst>=" + c1 + ") and (dok.wyst<=" + c2 + ")) and dok.typ in " + WWW + " and dok.idkontr= " & m_Id & " order by dane.id desc"
+                sql = "SELECT dane.nazwa, dane.netto,dane.brutto,dane.jm, dok.wyst, dok.nazwa AS nazwad,dok.nrdokdos, dane.ilosc, (dane.netto/dane.ilosc) as cena,dane2.netto as nettok,dane2.ilosc as ilosck,dane2.brutto as bruttok  FROM (dane left join dane as dane2 on dane2.id=dane.korekta) INNER JOIN dok ON dane.nrdok = dok.id  where ((dok.wyst>=" + c1 + ") and (dok.wyst<=" + c2 + ")) and dok.typ in " + typ + " and dok.idkontr= " & m_Id & " order by dane.id desc"
 
             End If
 
         ElseIf (oddnia <> "") And (dodnia = "") Then
 
-            sql = "SELECT dane.nazwa, dane.netto,dane.brutto,dane.jm, dok.wyst, dok.nazwa AS nazwad,dok.nrdokdos, dane.ilosc, (dane.netto/dane.ilosc) as cena ,dane2.netto as nettok,dane2.ilosc as ilosck,dane2.brutto as bruttok  FROM (dane left join dane as dane2 on dane2.id=dane.korekta) INNER JOIN dok ON dane.nrdok = dok.id  where (dok.wyst>=" + c1 + ") and dok.typ in " + WWW + " and dok.idkontr= " & m_Id & " order by dane.id desc"
+            sql = "SELECT dane.nazwa, dane.netto,dane.brutto,dane.jm, dok.wyst, dok.nazwa AS nazwad,dok.nrdokdos, dane.ilosc, (dane.netto/dane.ilosc) as cena ,dane2.netto as nettok,dane2.ilosc as ilosck,dane2.brutto as bruttok  FROM (dane left join dane as dane2 on dane2.id=dane.korekta) INNER JOIN dok ON dane.nrdok = dok.id  where (dok.wyst>=" + c1 + ") and dok.typ in " + typ + " and dok.idkontr= " & m_Id & " order by dane.id desc"
 
         ElseIf (oddnia = "") And (dodnia <> "") Then
 
-            sql = "SELECT dane.nazwa, dane.netto,dane.brutto,dane.jm, dok.wyst, dok.nazwa AS nazwad,dok.nrdokdos, dane.ilosc, (dane.netto/dane.ilosc) as cena,dane2.netto as nettok,dane2.ilosc as ilosck,dane2.brutto as bruttok  FROM (dane left join dane as dane2 on dane2.id=dane.korekta) INNER JOIN dok ON dane.nrdok = dok.id  where (dok.wyst<=" + c2 + ") and dok.typ in " + WWW + " and dok.idkontr= " & m_Id & " order by dane.id desc"
+            sql = "SELECT dane.nazwa, dane.netto,dane.brutto,dane.jm, dok.wyst, dok.nazwa AS nazwad,dok.nrdokdos, dane.ilosc, (dane.netto/dane.ilosc) as cena,dane2.netto as nettok,dane2.ilosc as ilosck,dane2.brutto as bruttok  FROM (dane left join dane as dane2 on dane2.id=dane.korekta) INNER JOIN dok ON dane.nrdok = dok.id  where (dok.wyst<=" + c2 + ") and dok.typ in " + typ + " and dok.idkontr= " & m_Id & " order by dane.id desc"
 
         Else
-            sql = "SELECT dane.nazwa, dane.netto,dane.brutto,dane.jm, dok.wyst, dok.nazwa AS nazwad,dok.nrdokdos, dane.ilosc as ilosc, (dane.netto/dane.ilosc) as cena ,dane2.netto as nettok,dane2.ilosc as ilosck,dane2.brutto as bruttok  FROM (dane left join dane as dane2 on dane2.id=dane.korekta) INNER JOIN dok ON dane.nrdok = dok.id  where dok.typ in " + WWW + " and dok.idkontr= " & m_Id & " order by dane.id desc"
+            sql = "SELECT dane.nazwa, dane.netto,dane.brutto,dane.jm, dok.wyst, dok.nazwa AS nazwad,dok.nrdokdos, dane.ilosc as ilosc, (dane.netto/dane.ilosc) as cena ,dane2.netto as nettok,dane2.ilosc as ilosck,dane2.brutto as bruttok  FROM (dane left join dane as dane2 on dane2.id=dane.korekta) INNER JOIN dok ON dane.nrdok = dok.id  where dok.typ in " + typ + " and dok.idkontr= " & m_Id & " order by dane.id desc"
 
         End If
 

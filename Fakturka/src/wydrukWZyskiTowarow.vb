@@ -181,27 +181,27 @@ Public Class wydrukWZyskiTowarow
             Dim m As Date = dodnia
             dod = m.Year & "-" & m.Month & "-" & m.Day
         End If
-        Dim wartosc As String
+        Dim daty As String
         If oddnia <> "" And dodnia <> "" Then
             ' When both dates are equal, an exact match on Dok.wyst is used instead of a range.
             If oddnia = dodnia Then
 
-                wartosc = " and (Dok.wyst=#" & od & "#)"
+                daty = " and (Dok.wyst=#" & od & "#)"
             Else
-                wartosc = "  and ((Dok.wyst>=#" & od & "#) and (Dok.wyst<=#" & dod & "#))"
+                daty = "  and ((Dok.wyst>=#" & od & "#) and (Dok.wyst<=#" & dod & "#))"
             End If
         ElseIf oddnia <> "" And dodnia = "" Then
-            wartosc = " and ((dok.wyst>=#" & od & "#) )"
+            daty = " and ((dok.wyst>=#" & od & "#) )"
         ElseIf oddnia = "" And dodnia <> "" Then
-            wartosc = " and ((dok.wyst<=#" & dod & "#))"
+            daty = " and ((dok.wyst<=#" & dod & "#))"
 
         Else
-            wartosc = ""
+            daty = ""
         End If
 
         sql = "SELECT Dane.indeks, Dane.nazwa, Dane.jm,dane.idtow, SUM(Dane.ilosc) AS ilosc2, SUM(Dane.netto) AS netto2 " & _
            "   FROM  Dane  INNER JOIN Dok ON Dane.nrdok = Dok.id WHERE (Dok.korekta < 1)  " & _
-           wartosc & " " & war & _
+           daty & " " & war & _
            "  and dok.typ in (select id from typdok where finanse=1  and rodzaj=0 and stan=1)  and dane.fz=0" & _
            " GROUP BY dane.idtow, Dane.indeks, Dane.nazwa, Dane.jm"
         sql = sql & " order by dane.nazwa"

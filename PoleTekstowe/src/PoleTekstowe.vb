@@ -272,9 +272,8 @@ Public Class PoleTekstowe
     End Sub
 
     Private Sub TextBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox1.KeyPress
-        Dim blad As Boolean = True
         ' Typing while the hint is shown switches back to TextBox1.
-        If Me.TextBox2.Visible = blad Then
+        If Me.TextBox2.Visible = True Then
             Me.TextBox1.Visible = True : Me.TextBox2.Visible = False
         End If
         ' The key events are raised again on this control, so handlers attached to PoleTekstowe
