@@ -38,22 +38,22 @@ Partial Public Class frmGlo
         Dim mTDok As cTypDok
         Dim mUzyt As cUzytkownik
 
-        Dim mWerp As cWer
-        mWerp = New cWer(mBaza)
-        mWerp.Odswierz()
+        Dim mWer As cWer
+        mWer = New cWer(mBaza)
+        mWer.Odswierz()
         ' Nazwa is set before the insert-or-update choice, so both paths store the running
         ' ProductVersion.
-        mWerp.Nazwa = Application.ProductVersion
+        mWer.Nazwa = Application.ProductVersion
 
-        ' With CzyKoniec true a new version record is added; otherwise the record at mWerp.Id is
+        ' With CzyKoniec true a new version record is added; otherwise the record at mWer.Id is
         ' overwritten.
-        If mWerp.CzyKoniec Then
-            mWerp.Nowy()
+        If mWer.CzyKoniec Then
+            mWer.Nowy()
             If prz <> 0 Then
                 prz = 1
             End If
         Else
-            mWerp.Popraw(mWerp.Id)
+            mWer.Popraw(mWer.Id)
         End If
 
         '-------------------------

@@ -78,7 +78,7 @@ Public Class frmListaDokZak
     Private Przelew As wydrukPrzelewunaPaczke
 
     Public Sub NoweDane()
-        Dim ReckorDok As New Recordset
+        Dim rsDok As New Recordset
         Dim DaDok As OleDb.OleDbDataAdapter
         Dim param As String = ""
 
@@ -95,7 +95,7 @@ Public Class frmListaDokZak
         ' Only types whose rodzaj is 1 are listed. rozl is "Tak" only when zaplacony = 1; null or
         ' any other value shows "Nie". Rows are ordered by newest issue date first, then by higher
         ' number within a date.
-        ReckorDok.Open("select id,nazwa,nrdokdos,sprz as data,termin,nazwak as kontrahent,nip,brutto,IIf(IsNull([zaplacony]), 'Nie',IIf(([zaplacony]=1), 'Tak','Nie' ) ) as rozl,korekta,skorygowany from dok " & _
+        rsDok.Open("select id,nazwa,nrdokdos,sprz as data,termin,nazwak as kontrahent,nip,brutto,IIf(IsNull([zaplacony]), 'Nie',IIf(([zaplacony]=1), 'Tak','Nie' ) ) as rozl,korekta,skorygowany from dok " & _
            "where typ in (select id from typdok where rodzaj=1) " & param & " order by wyst desc, nr desc ", Glo.conect, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockReadOnly)
         Try
             myDataSet = New DataSet()
@@ -105,7 +105,7 @@ Public Class frmListaDokZak
         ' The table name "Customers" must match the MappingName in StylTabeli and the table Szukaj
         ' filters. Each reload builds a new DataSet, so any search filter is dropped until the
         ' next keystroke.
-        DaDok.Fill(myDataSet, ReckorDok, "Customers")
+        DaDok.Fill(myDataSet, rsDok, "Customers")
         Tabelka.Focus()
         Tabelka.SetDataBinding(myDataSet, "Customers")
     End Sub

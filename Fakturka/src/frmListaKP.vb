@@ -93,10 +93,10 @@ Public Class frmListaKP
         Tabelka.SetDataBinding(myDataSet, "Customers")
     End Sub
     Private Sub btDrukuj_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btDrukuj.Click
-        Dim plocook As Point
-        plocook.X = -20
-        plocook.Y = 42
-        ContextMenu1.Show(sender, plocook)
+        Dim punkt As Point
+        punkt.X = -20
+        punkt.Y = 42
+        ContextMenu1.Show(sender, punkt)
     End Sub
 
 
@@ -574,12 +574,12 @@ Public Class frmListaKP
                 End If
                 UsunC()
             Case Keys.F12
-                Dim plocook As Point
-                plocook.X = -20
-                plocook.Y = 42
+                Dim punkt As Point
+                punkt.X = -20
+                punkt.Y = 42
                 ' Same placement as btDrukuj_Click, but the button is passed explicitly because
                 ' the sender here is the form.
-                ContextMenu1.Show(btDrukuj, plocook)
+                ContextMenu1.Show(btDrukuj, punkt)
         End Select
     End Sub
 

@@ -893,40 +893,40 @@ Public Class frmListaPrzelwow
             pageSetup = New PageSetupDialog
             pageSetup.Document = _PDoc
 
-            Dim mardin As New Margins
+            Dim marginesy As New Margins
             Dim margin As String
 
             margin = mDanePodstawowe.mParametry.CzyJest("lewymarginp", idUzytkownik)
             Try
                 ' Margins are in hundredths of an inch. An empty saved value, or one CInt cannot
                 ' convert, falls back to 100, which is one inch.
-                If margin <> "" Then mardin.Left = CInt(margin) Else mardin.Left = 100
+                If margin <> "" Then marginesy.Left = CInt(margin) Else marginesy.Left = 100
             Catch
-                mardin.Left = 100
+                marginesy.Left = 100
             End Try
 
             margin = mDanePodstawowe.mParametry.CzyJest("prawymarginp", idUzytkownik)
             Try
-                If margin <> "" Then mardin.Right = CInt(margin) Else mardin.Right = 100
+                If margin <> "" Then marginesy.Right = CInt(margin) Else marginesy.Right = 100
             Catch
-                mardin.Right = 100
+                marginesy.Right = 100
             End Try
 
             margin = mDanePodstawowe.mParametry.CzyJest("goramarginp", idUzytkownik)
             Try
-                If margin <> "" Then mardin.Top = CInt(margin) Else mardin.Top = 100
+                If margin <> "" Then marginesy.Top = CInt(margin) Else marginesy.Top = 100
             Catch
-                mardin.Top = 100
+                marginesy.Top = 100
             End Try
 
             margin = mDanePodstawowe.mParametry.CzyJest("dolmarginp", idUzytkownik)
             Try
-                If margin <> "" Then mardin.Bottom = CInt(margin) Else mardin.Bottom = 100
+                If margin <> "" Then marginesy.Bottom = CInt(margin) Else marginesy.Bottom = 100
             Catch
-                mardin.Bottom = 100
+                marginesy.Bottom = 100
             End Try
 
-            _PDoc.DefaultPageSettings.Margins = mardin
+            _PDoc.DefaultPageSettings.Margins = marginesy
 
             ' When the printer is chosen in this dialog, AllowPrinter is turned off so the page
             ' setup dialog offers no second printer choice.
@@ -947,11 +947,11 @@ Public Class frmListaPrzelwow
 
             ' The margins are read back from the document because the page setup dialog edits its
             ' DefaultPageSettings. The settings are saved before the printout opens.
-            mardin = _PDoc.DefaultPageSettings.Margins
-            mParametry.Zapisz("lewymarginp", CLng(mardin.Left / 3.94) * 10, idUzytkownik)
-            mParametry.Zapisz("prawymarginp", CLng(mardin.Right / 3.94) * 10, idUzytkownik)
-            mParametry.Zapisz("goramarginp", CLng(mardin.Top / 3.94) * 10, idUzytkownik)
-            mParametry.Zapisz("dolmarginp", CLng(mardin.Bottom / 3.94) * 10, idUzytkownik)
+            marginesy = _PDoc.DefaultPageSettings.Margins
+            mParametry.Zapisz("lewymarginp", CLng(marginesy.Left / 3.94) * 10, idUzytkownik)
+            mParametry.Zapisz("prawymarginp", CLng(marginesy.Right / 3.94) * 10, idUzytkownik)
+            mParametry.Zapisz("goramarginp", CLng(marginesy.Top / 3.94) * 10, idUzytkownik)
+            mParametry.Zapisz("dolmarginp", CLng(marginesy.Bottom / 3.94) * 10, idUzytkownik)
             mParametry.Zapisz("drukprzelew", _PDoc.PrinterSettings.PrinterName, idUzytkownik)
             mParametry.Zapisz("drukprzelewlandscape", _PDoc.DefaultPageSettings.Landscape, idUzytkownik)
             mParametry.Zapisz("drukprzelewPaperSize", _PDoc.DefaultPageSettings.PaperSize.Kind, idUzytkownik)
@@ -962,17 +962,17 @@ Public Class frmListaPrzelwow
                     ' Glo becomes the MDI parent, so it has to be a Form with IsMdiContainer set.
                     ' Otherwise this line throws and the Catch below runs.
                     dPrzelew.MdiParent = Glo
-                    dPrzelew.Podglad(mardin, _PDoc.PrinterSettings.PrinterName, _PDoc.DefaultPageSettings.Landscape, _PDoc.DefaultPageSettings.PaperSize)
+                    dPrzelew.Podglad(marginesy, _PDoc.PrinterSettings.PrinterName, _PDoc.DefaultPageSettings.Landscape, _PDoc.DefaultPageSettings.PaperSize)
                     dPrzelew.Show()
                 Case 2
                     Dim dPrzelew As New wydrukWPrzelewUrzad(mBaza, Glo, Val(Tabelka(Tabelka.CurrentRowIndex, 0)))
                     dPrzelew.MdiParent = Glo
-                    dPrzelew.Podglad(mardin, _PDoc.PrinterSettings.PrinterName, _PDoc.DefaultPageSettings.Landscape, _PDoc.DefaultPageSettings.PaperSize)
+                    dPrzelew.Podglad(marginesy, _PDoc.PrinterSettings.PrinterName, _PDoc.DefaultPageSettings.Landscape, _PDoc.DefaultPageSettings.PaperSize)
                     dPrzelew.Show()
                 Case 3
                     Dim dPrzelew As New wydrukWPrzelewZUS(mBaza, Glo, Val(Tabelka(Tabelka.CurrentRowIndex, 0)))
                     dPrzelew.MdiParent = Glo
-                    dPrzelew.Podglad(mardin, _PDoc.PrinterSettings.PrinterName, _PDoc.DefaultPageSettings.Landscape, _PDoc.DefaultPageSettings.PaperSize)
+                    dPrzelew.Podglad(marginesy, _PDoc.PrinterSettings.PrinterName, _PDoc.DefaultPageSettings.Landscape, _PDoc.DefaultPageSettings.PaperSize)
                     dPrzelew.Show()
             End Select
 

@@ -258,7 +258,7 @@ Public Class frmListaTrasy
         ' Any failing step is ignored and the remaining steps still run.
         On Error Resume Next
         Dim myGridstyle1 As New DataGridTableStyle
-        Dim cononacol As DataGridLabelColumn
+        Dim idCol As DataGridLabelColumn
         Dim itemlist1 As DataGridLabelColumn
         Dim itemlist2 As DataGridLabelColumn
         myGridstyle1.MappingName = "Customers"
@@ -268,12 +268,12 @@ Public Class frmListaTrasy
         myGridstyle1.ReadOnly = True
         myGridstyle1.RowHeadersVisible = False
 
-        cononacol = New DataGridLabelColumn
-        cononacol.MappingName = "id"
-        cononacol.HeaderText = "id"
+        idCol = New DataGridLabelColumn
+        idCol.MappingName = "id"
+        idCol.HeaderText = "id"
         ' Width 0 hides the id but keeps it at column index 0, where every handler expects it.
-        cononacol.Width = 0
-        myGridstyle1.GridColumnStyles.Add(cononacol)
+        idCol.Width = 0
+        myGridstyle1.GridColumnStyles.Add(idCol)
 
         itemlist1 = New DataGridLabelColumn
         itemlist1.MappingName = "opis"
