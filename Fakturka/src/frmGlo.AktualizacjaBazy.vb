@@ -393,19 +393,19 @@ Partial Public Class frmGlo
         End If
 
         pr.Step()
-        ' cashback stays 0 unless the version is exactly 1230 and KP yields a nonzero Id. In that
-        ' case every block that tests "cashback = 0", from here through ZMO, is skipped. The
+        ' idKP stays 0 unless the version is exactly 1230 and KP yields a nonzero Id. In that
+        ' case every block that tests "idKP = 0", from here through ZMO, is skipped. The
         ' blocks from 1303 on run regardless.
-        Dim cashback As Integer = 0
+        Dim idKP As Integer = 0
         If Wersja = 1230 Then
             Dim i1230 As New cTypDok(mBaza)
             i1230.Skrot = "KP"
             i1230.CzyJest()
-            cashback = i1230.Id
+            idKP = i1230.Id
         End If
         pr.Step()
         ' This bound is inclusive, unlike the other thresholds.
-        If Wersja <= 1240 And cashback = 0 Then
+        If Wersja <= 1240 And idKP = 0 Then
             Dim i1240 As New cTypDok(mBaza)
             If i1240.CzyJest("KP") = False Then
                 i1240.Skrot = "KP"
@@ -422,7 +422,7 @@ Partial Public Class frmGlo
         End If
 
         pr.Step()
-        If Wersja < 1245 And cashback = 0 Then
+        If Wersja < 1245 And idKP = 0 Then
             Dim dataakt As DateTime = Now
             ' Now is concatenated into the SQL in the current culture's date format. Every row of
             ' dok, klienci and towar gets the same stamp.
@@ -432,12 +432,12 @@ Partial Public Class frmGlo
         End If
 
         pr.Step()
-        If Wersja < 1246 And cashback = 0 Then
+        If Wersja < 1246 And idKP = 0 Then
             baza.Kolumna("firma", "logo", cBazaDanych.TypZnaku.varchar, 255)
         End If
 
         pr.Step()
-        If Wersja < 1247 And cashback = 0 Then
+        If Wersja < 1247 And idKP = 0 Then
             Dim i1247 As New cTypDok(mBaza)
             If i1247.CzyJest("WDT") = False Then
                 i1247.Skrot = "WDT"
@@ -454,7 +454,7 @@ Partial Public Class frmGlo
         End If
 
         pr.Step()
-        If Wersja < 1251 And cashback = 0 Then
+        If Wersja < 1251 And idKP = 0 Then
             ' Inner join on towar.vat = slownik.id, with cenab = cena × (1 + wartosc): 100 at 0.23
             ' gives 123. Products whose vat matches no slownik row are left unchanged.
             mBaza.wykonajSQL("update towar,slownik set towar.cenab= towar.cena * (1+slownik.wartosc) , towar.cenab2= towar.cena2 * (1+slownik.wartosc) ,towar.cenab3= towar.cena3 * (1+slownik.wartosc) ,towar.cenab4= towar.cena4 * (1+slownik.wartosc) where Towar.vat = slownik.id")
@@ -463,7 +463,7 @@ Partial Public Class frmGlo
         End If
 
         pr.Step()
-        If Wersja < 1261 And cashback = 0 Then
+        If Wersja < 1261 And idKP = 0 Then
             ' cena 90 with rabat 10 becomes 100. cenab is rebuilt after this from the new cena, so
             ' the two statements must stay in this order. Running the statement a second time
             ' divides again.
@@ -472,7 +472,7 @@ Partial Public Class frmGlo
         End If
 
         pr.Step()
-        If Wersja < 1262 And cashback = 0 Then
+        If Wersja < 1262 And idKP = 0 Then
             Dim plik1 As New System.Xml.XmlDocument
             ' No external DTDs or entities are fetched while the file loads.
             plik1.XmlResolver = Nothing
@@ -498,17 +498,17 @@ Partial Public Class frmGlo
         End If
 
         pr.Step()
-        If Wersja < 1265 And cashback = 0 Then
+        If Wersja < 1265 And idKP = 0 Then
             mBaza.wykonajSQL("update typdok set nazwa='Kasa przyjmie' where  skrot like 'KP'")
         End If
 
         pr.Step()
-        If Wersja < 1269 And cashback = 0 Then
+        If Wersja < 1269 And idKP = 0 Then
             mBaza.wykonajSQL("update typdok set Rejestr=1 where  skrot like 'WDT'")
         End If
 
         pr.Step()
-        If Wersja < 1274 And cashback = 0 Then
+        If Wersja < 1274 And idKP = 0 Then
             Dim i1274 As New cTypDok(mBaza)
             If i1274.CzyJest("NOT") = False Then
                 i1274.Skrot = "NOT"
@@ -525,7 +525,7 @@ Partial Public Class frmGlo
         End If
 
         pr.Step()
-        If Wersja < 1282 And cashback = 0 Then
+        If Wersja < 1282 And idKP = 0 Then
             Dim i1282 As New cTypDok(mBaza)
             If i1282.CzyJest("KWDT") = False Then
                 i1282.Skrot = "KWDT"
@@ -542,14 +542,14 @@ Partial Public Class frmGlo
         End If
 
         pr.Step()
-        If Wersja < 1286 And cashback = 0 Then
+        If Wersja < 1286 And idKP = 0 Then
             ' Boolean True concatenates as the text True. Nothing checks for an existing row, so
             ' only the version threshold keeps this row from being inserted twice.
             mBaza.wykonajSQL("Insert into kategorie (idk,usun,przesun,nazwa,nazwafull,broot,sort) values (-1," & True & "," & True & ",'Wszystko','Wszystko'," & True & ",0)")
         End If
 
         pr.Step()
-        If Wersja < 1288 And cashback = 0 Then
+        If Wersja < 1288 And idKP = 0 Then
             Dim i1288 As New cTypDok(mBaza)
             If i1288.CzyJest("FVW") = False Then
                 i1288.Skrot = "FVW"
@@ -578,7 +578,7 @@ Partial Public Class frmGlo
         End If
 
         pr.Step()
-        If Wersja < 1294 And cashback = 0 Then
+        If Wersja < 1294 And idKP = 0 Then
             Dim i1294 As New cTypDok(mBaza)
             If i1294.CzyJest("BP") = False Then
                 i1294.Skrot = "BP"
@@ -596,7 +596,7 @@ Partial Public Class frmGlo
 
         pr.Step()
         ' ZMO is created only when Sklep is 1.
-        If Sklep = 1 And Wersja < 1295 And cashback = 0 Then
+        If Sklep = 1 And Wersja < 1295 And idKP = 0 Then
             Dim i1295 As New cTypDok(mBaza)
             If i1295.CzyJest("ZMO") = False Then
                 i1295.Skrot = "ZMO"
@@ -613,7 +613,7 @@ Partial Public Class frmGlo
         End If
 
         pr.Step()
-        ' From here on, the blocks no longer test cashback.
+        ' From here on, the blocks no longer test idKP.
         If Wersja < 1303 Then
             mBaza.wykonajSQL("update dok set status=0")
             mBaza.wykonajSQL("update towar set status=0")

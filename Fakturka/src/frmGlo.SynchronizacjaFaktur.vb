@@ -34,7 +34,7 @@ Partial Public Class frmGlo
         If ret = 1 Then
             Dim conn As New ADODB.Connection
             Dim rs, rs1 As ADODB.Recordset
-            Dim lastNoteId As Long
+            Dim idFaktury As Long
             alokacji = openMDB.FileName
             With conn
                 .Provider = "microsoft.jet.oledb.4.0"
@@ -44,7 +44,7 @@ Partial Public Class frmGlo
             rs = New ADODB.Recordset
             rs1 = New ADODB.Recordset
             Dim adp, adp2 As New OleDb.OleDbDataAdapter
-            lastNoteId = 0
+            idFaktury = 0
             b = New cBaza(alokacji, "admin", "")
             b.otworzBaze()
 
@@ -79,18 +79,18 @@ Partial Public Class frmGlo
 
                         ' The CzyJest result is treated as the id of the local invoice with this
                         ' name, and 0 when there is none.
-                        lastNoteId = d.CzyJest
+                        idFaktury = d.CzyJest
 
                         ' A local invoice with the same name that was entered here (Obcy = 0) must
                         ' not be overwritten. The incoming one is looked up again under an "s-"
                         ' prefix, so "FV/1" becomes "s-FV/1", and the user is warned.
-                        If lastNoteId > 0 AndAlso d.Obcy = 0 Then
+                        If idFaktury > 0 AndAlso d.Obcy = 0 Then
                             d.Nazwa = "s-" & d2.Nazwa
                             MsgBox("Kod faktury " & d2.Nazwa & " jest identyczny , nie można wykonać poprawnie synchronizacji. Zmienić faktury")
                             pref = "s-"
-                            lastNoteId = d.CzyJest
+                            idFaktury = d.CzyJest
                         End If
-                        If lastNoteId > 0 Then
+                        If idFaktury > 0 Then
 
 
                             ' Existing local invoices are only refreshed when they were imported

@@ -1154,9 +1154,9 @@ Public Class frmKorekta
             cbZaplacone.Checked = rsD.Zaplacony
             txtZmiana.Text = rsD.Przyczyna
         Else
-            txtDataSp.Text = CDate(Now.Date)
-            txtDataWy.Text = CDate(Now.Date)
-            txtTermin.Text = CDate(Now.Date)
+            txtDataSp.Text = Now.Date
+            txtDataWy.Text = Now.Date
+            txtTermin.Text = Now.Date
             cbPlatnosc.Text = "Gotówka"
             cbZaplacone.Checked = False
             txtZmiana.Text = ""

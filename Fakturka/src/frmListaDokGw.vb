@@ -940,7 +940,7 @@ Public Class frmListaDokGw
 
 				' F12 opens the same menu, at the same spot, as clicking btDrukuj.
 				Dim punkt As New Point(-20, 42)
-				ContextMenu1.Show(CType(btDrukuj, Control), punkt)
+				ContextMenu1.Show(btDrukuj, punkt)
 		End Select
 	End Sub
 

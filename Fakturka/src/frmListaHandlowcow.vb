@@ -524,7 +524,7 @@ Public Class frmListaHandlowcow
     End Sub
 
     Private Sub lbSzukaj_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles lbSzukaj.KeyUp
-        If Not Asc(CStr(CInt(e.KeyCode))) = 13 Then
+        If Not Asc(CStr(e.KeyCode)) = 13 Then
             ' Copies the box text into mSzukana so typing on the form continues from it once focus
             ' leaves the box.
             mSzukana = lbSzukaj.Text

@@ -139,8 +139,8 @@ Public Class frmListaKilometry
         'id sie zgadza, przystepujemy do usuwania, ale najpierw pytamy czy jestes pewien, bo to napuwaznniejsza decyzja w Twoim zyciu
         If MessageBox.Show("Czy jesteś pewien, że chcesz usunąć wpis " & Tabelka.Item(Tabelka.CurrentRowIndex, 1) & " - " & Tabelka.Item(Tabelka.CurrentRowIndex, 3) & "?", "Pytanie", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
             'jesli jestes pewien to usuwaj 
-            Dim klienci As New cKilometry(mBaza)
-            If klienci.Usun(Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))) = True Then
+            Dim kilometry As New cKilometry(mBaza)
+            If kilometry.Usun(Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))) = True Then
                 ' The local row is removed only after the database delete reports success, so no
                 ' re-query is needed.
                 myDataSet.Tables(0).Rows.Remove(CType(BindingContext(Tabelka.DataSource, Tabelka.DataMember).Current, DataRowView).Row)

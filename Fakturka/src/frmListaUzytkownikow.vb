@@ -114,10 +114,10 @@ Public Class frmListaUzytkownikow
         ' Column 0 holds the hidden id; a value of 0 means no usable record is selected.
         If Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0)) = 0 Then Exit Sub
         If MessageBox.Show("Czy jesteś pewien, że chcesz usunąć wybranego użytkownika " & Tabelka.Item(Tabelka.CurrentRowIndex, 1) & " - " & Tabelka.Item(Tabelka.CurrentRowIndex, 2) & "?", "Pytanie", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
-            Dim mFaktura As New cUzytkownik(mBaza)
+            Dim uzytkownik As New cUzytkownik(mBaza)
 
             ' The grid row is removed only after the database delete reports success.
-            If mFaktura.Usun(Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))) Then
+            If uzytkownik.Usun(Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))) Then
                 myDataSet.Tables(0).Rows.Remove(CType(BindingContext(Tabelka.DataSource, Tabelka.DataMember).Current, DataRowView).Row)
                 Tabelka.Focus()
             End If
@@ -338,12 +338,12 @@ Public Class frmListaUzytkownikow
             head.NullText = ""
             .GridColumnStyles.Add(head)
 
-            Dim adres As New DataGridLabelColumn
-            adres.MappingName = "admin"
-            adres.HeaderText = "Administrator"
-            adres.Width = 100
-            adres.NullText = ""
-            .GridColumnStyles.Add(adres)
+            Dim admin As New DataGridLabelColumn
+            admin.MappingName = "admin"
+            admin.HeaderText = "Administrator"
+            admin.Width = 100
+            admin.NullText = ""
+            .GridColumnStyles.Add(admin)
 
         End With
 
