@@ -205,23 +205,11 @@ Public Class frmListaDokGw
 		' Single quotes are doubled so the text stays inside the RowFilter string literal. For
 		' example, O'Neil becomes O''Neil. nip and nazwa match as prefixes, and kontrahent matches
 		' anywhere in the text.
-		Dim szukanyTekst As String = Replace(WzorLike(lbSzukaj.Text), "'", "''")
+		Dim szukanyTekst As String = frmListaTowarow.EscapeLike(lbSzukaj.Text)
 		myDataSet.Tables("Customers").DefaultView.RowFilter = "nip like '" & szukanyTekst & "%' or nazwa like '" & szukanyTekst & "%' or kontrahent like '%" & szukanyTekst & "%'"
 
 		Tabelka.DataSource = myDataSet.Tables("Customers").DefaultView
 	End Sub
-
-	Private Function WzorLike(ByVal tekst As String) As String
-		Dim wynik As New System.Text.StringBuilder
-		For Each c As Char In tekst
-			If c = "*"c OrElse c = "%"c OrElse c = "["c OrElse c = "]"c Then
-				wynik.Append("[").Append(c).Append("]")
-			Else
-				wynik.Append(c)
-			End If
-		Next
-		Return wynik.ToString()
-	End Function
 
 
 	Private Sub Tabelka_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Tabelka.DoubleClick

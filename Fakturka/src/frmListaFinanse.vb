@@ -246,7 +246,7 @@ Handles btUsun.Click
 
         Dim pol As String = "nazwa"
         ' Quotes are doubled so a ' typed by the user does not break the filter expression.
-        Dim tekst As String = Replace(EscapeLike(lbSzukaj.Text), "'", "''")
+        Dim tekst As String = frmListaTowarow.EscapeLike(lbSzukaj.Text)
         ' Number and description match from the start, while the contractor matches anywhere. For
         ' example, "ab" finds number "ab12" and contractor "xaby".
         myDataSet.Tables("Customers").DefaultView.RowFilter = "opis like '" & tekst & "%' or nazwa like '" & tekst & "%' or kontrahent like '%" & tekst & "%'"
@@ -254,18 +254,6 @@ Handles btUsun.Click
         Tabelka.DataSource = myDataSet.Tables("Customers").DefaultView
 
     End Sub
-
-    Private Function EscapeLike(ByVal s As String) As String
-        Dim sb As New System.Text.StringBuilder
-        For Each c As Char In s
-            If c = "*"c Or c = "%"c Or c = "["c Or c = "]"c Then
-                sb.Append("[").Append(c).Append("]")
-            Else
-                sb.Append(c)
-            End If
-        Next
-        Return sb.ToString()
-    End Function
 
     Private Sub Tabelka_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Tabelka.DoubleClick
         If Tabelka.CurrentRowIndex < 0 Then Exit Sub

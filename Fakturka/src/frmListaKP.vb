@@ -262,7 +262,7 @@ Public Class frmListaKP
 
     Private Sub Szukaj()
         Dim poleszukiwane As String = "nazwa"
-        Dim szukany As String = Wzorzec(lbSzukaj.Text)
+        Dim szukany As String = frmListaTowarow.EscapeLike(lbSzukaj.Text)
 
         mSzukana2 = mSzukana
         ' Single quotes are doubled so the typed text stays one RowFilter literal. NIP and number
@@ -273,21 +273,6 @@ Public Class frmListaKP
         ' filter must be reapplied after a refresh.
         Tabelka.DataSource = myDataSet.Tables("Customers").DefaultView
     End Sub
-
-    Private Function Wzorzec(ByVal tekst As String) As String
-        Dim sb As New System.Text.StringBuilder
-        For Each c As Char In tekst
-            Select Case c
-                Case "["c, "]"c, "*"c, "%"c
-                    sb.Append("[").Append(c).Append("]")
-                Case "'"c
-                    sb.Append("''")
-                Case Else
-                    sb.Append(c)
-            End Select
-        Next
-        Return sb.ToString()
-    End Function
 
     Private Sub Tabelka_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Tabelka.DoubleClick
         If Tabelka.CurrentRowIndex < 0 Then

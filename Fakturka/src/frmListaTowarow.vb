@@ -254,7 +254,7 @@ Public Class frmListaTowarow
     ''' brackets are wrapped in brackets, and a quote is doubled. Example: 50% becomes 50[%], and
     ''' O'Neil becomes O''Neil.
     ''' </summary>
-    Private Function EscapeLike(ByVal tekst As String) As String
+    Friend Shared Function EscapeLike(ByVal tekst As String) As String
         Dim sb As New System.Text.StringBuilder
         For Each znak As Char In tekst
             Select Case znak
