@@ -304,11 +304,12 @@ Public Class cBaza
             Dim JRO As JRO.JetEngine = New JRO.JetEngine()
             ' Replace ignores case here, so c:\dane\f.mdb becomes c:\dane\f_new.mdb. A leftover
             ' target is removed because CompactDatabase needs a destination that does not exist.
-            If Dir(Replace(m_nazwaBazy, ".mdb", "_new.mdb", , , CompareMethod.Text)) <> "" Then
-                Kill(Replace(m_nazwaBazy, ".mdb", "_new.mdb", , , CompareMethod.Text))
+            Dim nowaBaza As String = Replace(m_nazwaBazy, ".mdb", "_new.mdb", , , CompareMethod.Text)
+            If Dir(nowaBaza) <> "" Then
+                Kill(nowaBaza)
             End If
             ' Engine Type=5 writes the Jet 4.0 format.
-            JRO.CompactDatabase("Provider=microsoft.jet.oledb.4.0;Data Source=" & m_nazwaBazy, "Provider=microsoft.jet.oledb.4.0;Data Source=" & Replace(m_nazwaBazy, ".mdb", "_new.mdb", , , CompareMethod.Text) & ";Jet OLEDB:Engine Type=5")
+            JRO.CompactDatabase("Provider=microsoft.jet.oledb.4.0;Data Source=" & m_nazwaBazy, "Provider=microsoft.jet.oledb.4.0;Data Source=" & nowaBaza & ";Jet OLEDB:Engine Type=5")
 
             If Not IO.Directory.Exists(Application.StartupPath & "/archiwum") Then
                 IO.Directory.CreateDirectory(Application.StartupPath & "/archiwum")
@@ -316,12 +317,12 @@ Public Class cBaza
             ' The archive holds the file before compaction, named fakturka yyyyMMdd HHmmss.mdb, so
             ' two runs in the same second overwrite one archive.
             IO.File.Copy(m_nazwaBazy, Application.StartupPath & "/archiwum/fakturka " & Format(Now, "yyyyMMdd HHmmss") & ".mdb", overwrite:=True)
-            If Dir(Replace(m_nazwaBazy, ".mdb", "_new.mdb", , , CompareMethod.Text)) <> "" Then
+            If Dir(nowaBaza) <> "" Then
                 ' The original is replaced only when compaction produced a file.
-                My.Computer.FileSystem.CopyFile(Replace(m_nazwaBazy, ".mdb", "_new.mdb", , , CompareMethod.Text), m_nazwaBazy, True)
+                My.Computer.FileSystem.CopyFile(nowaBaza, m_nazwaBazy, True)
             End If
-            If Dir(Replace(m_nazwaBazy, ".mdb", "_new.mdb", , , CompareMethod.Text)) <> "" Then
-                Kill(Replace(m_nazwaBazy, ".mdb", "_new.mdb", , , CompareMethod.Text))
+            If Dir(nowaBaza) <> "" Then
+                Kill(nowaBaza)
             End If
             otworzBaze()
         Catch ex As Exception
