@@ -90,6 +90,9 @@ Partial Public Class frmGlo
                             pref = "s-"
                             idFaktury = d.CzyJest
                         End If
+                        ' d3 is reused, so references a correction set are cleared for the next invoice.
+                        d3.Skorygowany = 0
+                        d3.Korekta = 0
                         If idFaktury > 0 Then
 
 

@@ -323,6 +323,10 @@ Public Class OperacjeTests
         obca.wykonajSQL("update towar set id=id+1000")
         Dim nowy As String = Klucz("FV/")
         NowyDokument(obca, nowy, fv, klient, towar, 5)
+        ' A correction of it comes before the next invoice, which must not take its reference.
+        Dim korekta As String = Klucz("KFV/")
+        NowyDokument(obca, korekta, fv, klient, towar, 3)
+        obca.wykonajSQL("update dok set skorygowany=" & CLng(obca.Wartosc("id", "dok", "where nazwa='" & nowy & "'")) & " where nazwa='" & korekta & "'")
         NowyDokument(obca, wspolny, fv, klient, towar, 7)
         obca.zamknijBaze()
 
@@ -334,13 +338,14 @@ Public Class OperacjeTests
         Dim idKlienta As Long = CLng(baza.Wartosc("id", "klienci", "where indeks='" & klient & "'"))
         ' Each invoice is stored once, marked as taken, with the local customer and product and
         ' its own line; the local original keeps its line.
-        For Each d As String() In {New String() {nowy, "5"}, New String() {"s-" & wspolny, "7"}, New String() {wspolny, "1"}}
+        For Each d As String() In {New String() {nowy, "5"}, New String() {korekta, "3"}, New String() {"s-" & wspolny, "7"}, New String() {wspolny, "1"}}
             Dim id As Long = CLng(baza.Wartosc("id", "dok", "where nazwa='" & d(0) & "'"))
             Assert.Equal(If(d(0) = wspolny, 0L, 1L), CLng(Val(baza.Wartosc("obcy", "dok", "where id=" & id) & "")))
             Assert.Equal(idKlienta, CLng(baza.Wartosc("idkontr", "dok", "where id=" & id)))
             Assert.Equal(1L, CLng(baza.Wartosc("count(*)", "dane", "where nrdok=" & id)))
             Assert.Equal(CDec(d(1)), CDec(baza.Wartosc("ilosc", "dane", "where nrdok=" & id)))
             Assert.Equal(idTowaru, CLng(baza.Wartosc("idtow", "dane", "where nrdok=" & id)))
+            Assert.Equal(If(d(0) = korekta, CLng(baza.Wartosc("id", "dok", "where nazwa='" & nowy & "'")), 0L), CLng(Val(baza.Wartosc("skorygowany", "dok", "where id=" & id) & "")))
         Next
         baza.zamknijBaze()
         File.Delete(plik)
