@@ -902,8 +902,12 @@ Public Class cFinanse
         sql2 = sql2 & ",'" & mKwota_waluta & "'"
         sql = sql & ",rozliczono"
         sql2 = sql2 & ",'" & mRozliczono & "'"
+        sql = sql & ",rozliczono_waluta"
+        sql2 = sql2 & ",'" & mRozliczono_waluta & "'"
         sql = sql & ",dorozliczenia"
         sql2 = sql2 & ",'" & mDorozliczenia & "'"
+        sql = sql & ",dorozliczenia_waluta"
+        sql2 = sql2 & ",'" & mDorozliczenia_waluta & "'"
         sql = sql & ",rozlicz"
         sql2 = sql2 & ",'" & mRozlicz & "'"
         sql = sql & ",wystawil"
@@ -985,7 +989,9 @@ Public Class cFinanse
         sql = sql & ",kwota='" & mKwota & "'"
         sql = sql & ",kwota_waluta='" & mKwota_waluta & "'"
         sql = sql & ",rozliczono='" & mRozliczono & "'"
+        sql = sql & ",rozliczono_waluta='" & mRozliczono_waluta & "'"
         sql = sql & ",dorozliczenia='" & mDorozliczenia & "'"
+        sql = sql & ",dorozliczenia_waluta='" & mDorozliczenia_waluta & "'"
         sql = sql & ",rozlicz='" & mRozlicz & "'"
         sql = sql & ",wystawil='" & mWystawil & "'"
         sql = sql & ",wplacil='" & mWplacil & "'"
@@ -999,13 +1005,23 @@ Public Class cFinanse
         sql = sql & ",zdnia='" & mZDnia & "'"
         sql = sql & " where id=" & Id
 
+        ' The date and type the document had are read before the update, as Usun reads them, so
+        ' the report it leaves is recalculated too.
+        CzyJest(Id)
+        Dim staraData As Date = Data
+        Dim staryTyp As Long = Typ
         mBaza.wykonajSQL(sql)
-        ' Only the report for the current mData and type, and the later reports of that type, are
-        ' recalculated here.
+        ' The report for the new mData and type and the later reports of that type are
+        ' recalculated, then the same for the old date and type.
         If mTyp = JakiTyp("KW") Or mTyp = JakiTyp("KP") Then
             Raport_kasowy(mData)
         Else
             Raport_bankowy(mData)
+        End If
+        If staryTyp = JakiTyp("KW") Or staryTyp = JakiTyp("KP") Then
+            Raport_kasowy(staraData)
+        Else
+            Raport_bankowy(staraData)
         End If
 
     End Sub

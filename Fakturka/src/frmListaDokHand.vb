@@ -67,6 +67,8 @@ Public Class frmListaDokHand
             mDokHand.ShowDialog(Me)
         End Try
 
+        ' The list is reloaded from the database after the dialog closes, so a saved entry appears
+        ' through the query and is not added to the table a second time.
         NoweDane()
         If mDokHand.Zapisane Then
             Dim myDataRow As DataRow = myDataSet.Tables(0).NewRow()
@@ -86,7 +88,6 @@ Public Class frmListaDokHand
             ' column 0 reads as 0.
             myDokhand.CzyJest(mDokHand.IdDok)
             myDataRow("id") = myDokhand.Id
-            myDataSet.Tables(0).Rows.Add(myDataRow)
         End If
     End Sub
     Private Sub StylTabeli()

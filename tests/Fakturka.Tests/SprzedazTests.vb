@@ -353,6 +353,49 @@ Public Class SprzedazTests
     End Sub
 
     <Fact>
+    Public Sub EditingAnAdvanceOrItsCorrectionKeepsItsPayment()
+        Dim z As Fakturka.frmDokument = Otworz("mnuZamowienie")
+        Dodaj(z, mTowar1, "3", "0")
+        Dim zam As Long = Zapisz(z, "0")
+        Pole(Of MenuItem)(Wspolne.Glowne(), "_mnuListaDok").PerformClick()
+        Dim zal As New Fakturka.frmZaliczka(Wspolne.Baza(), CInt(zam), 0)
+        Czekaj(Of Fakturka.frmZaliczka)(Sub(f)
+                                            Pole(Of TextBox)(f, "_txtZaliczka").Text = "20,00"
+                                            Zdarzenie(f, "txtZaliczka_Leave")
+                                            Zdarzenie(f, "btWystaw_Click")
+                                        End Sub)
+        zal.ShowDialog()
+        Dim idZal As String = Wartosc("max(id)", "dok", " where idzam=" & zam & " and iszaliczka=1")
+        Dim kp As String = Wartosc("poz_f_id", "finanse_poz", " where dok_id=" & idZal)
+        ' As the document list's Edycja opens an advance invoice: saved again unchanged, it stays
+        ' paid by its receipt, and the receipt stays settled.
+        zal = New Fakturka.frmZaliczka(Wspolne.Baza(), CInt(idZal), 1)
+        Czekaj(Of Fakturka.frmZaliczka)(Sub(f) Zdarzenie(f, "btWystaw_Click"))
+        zal.ShowDialog()
+        Assert.Equal(kp, Wartosc("poz_f_id", "finanse_poz", " where dok_id=" & idZal))
+        Assert.Equal(20D, CDec(Wartosc("zaplacono", "dok", " where id=" & idZal)))
+        Assert.Equal(0D, CDec(Wartosc("dorozliczenia", "finanse", " where id=" & kp)))
+
+        ' The same for a correction of the advance, opened for editing and saved again.
+        Dim k As New Fakturka.frmZaliczkaKorekta(Wspolne.Baza(), CInt(idZal), 0)
+        Czekaj(Of Fakturka.frmZaliczkaKorekta)(Sub(f)
+                                                   Pole(Of TextBox)(f, "_txtZaliczkaKorekta").Text = "15"
+                                                   Zdarzenie(f, "txtZaliczkaKorekta_Leave")
+                                                   Pole(Of TextBox)(f, "_txtPrzyczyna").Text = "Mniejsza zaliczka"
+                                                   Zdarzenie(f, "btWystaw_Click")
+                                               End Sub)
+        k.ShowDialog()
+        Dim kid As String = Wartosc("korekta", "dok", " where id=" & idZal)
+        Dim kw As String = Wartosc("poz_f_id", "finanse_poz", " where dok_id=" & kid)
+        k = New Fakturka.frmZaliczkaKorekta(Wspolne.Baza(), CInt(kid), 1)
+        Czekaj(Of Fakturka.frmZaliczkaKorekta)(Sub(f) Zdarzenie(f, "btWystaw_Click"))
+        k.ShowDialog()
+        Assert.Equal(kw, Wartosc("poz_f_id", "finanse_poz", " where dok_id=" & kid))
+        Assert.Equal(-5D, CDec(Wartosc("zaplacono", "dok", " where id=" & kid)))
+        Assert.Equal(0D, CDec(Wartosc("dorozliczenia", "finanse", " where id=" & kw)))
+    End Sub
+
+    <Fact>
     Public Sub CurrencyInvoiceNeedsRateAndStoresBothCurrencies()
         Dim d As Fakturka.frmDokument = Otworz("mnuFaktwwalucie")
         Pole(Of TextBox)(d, "_txtWaluta").Text = "EUR"
