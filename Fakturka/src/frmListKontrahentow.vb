@@ -741,6 +741,7 @@ Public Class frmListKontrahentow
 
     Private Sub SzukajP()
         mSzukana = InputBox("Szukaj kontrahenta po nazwie lub nipie", "Szukaj", "", 100, 100)
+        lbSzukaj.Text = mSzukana
         Szukaj()
     End Sub
 

@@ -801,6 +801,7 @@ Public Class frmListaDokZak
     ''' be loaded. Tytul is set along the way.
     ''' </summary>
     Public Sub Drukuj()
+        Lp = 0 : Lpk = 0
         Html += "<html>"
         Html += "<head>"
         Html += "<meta http-equiv=Content-Language content=pl>"

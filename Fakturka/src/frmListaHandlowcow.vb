@@ -419,6 +419,7 @@ Public Class frmListaHandlowcow
 
     Private Sub SzukajP()
         mSzukana = InputBox("Szukaj handlowca po nazwie ", "Szukaj", "", 100, 100)
+        lbSzukaj.Text = mSzukana
         Szukaj()
     End Sub
 

@@ -455,6 +455,7 @@ Public Class frmListaKilometry
                 If myDataSet.Tables.Count < 1 Then : Exit Sub : End If
                 UsunC()
             Case Keys.F12
+                If Tabelka.CurrentRowIndex < 0 Then : Exit Sub : End If
                 Dim wydruk As New frmWKilometry(mBaza, Glo, Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0)))
                 wydruk.MdiParent = _MDI
                 wydruk.Show()

@@ -78,6 +78,7 @@ Public Class frmListaNot
                 mNota = New frmNota(mBaza, Glo)
                 mNota.MdiParent = Glo
             End If
+            mNota.ID = 0
             mNota.Typ = mTyp
             mNota.ShowDialog(Me)
         Catch
@@ -142,7 +143,7 @@ Public Class frmListaNot
                 mNota = New frmNota(mBaza, Glo)
                 mNota.ID = Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))
             End If
-            If mNota.ID = 0 Then mNota.ID = Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))
+            mNota.ID = Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))
             mNota.ShowDialog(Me)
             mNota.Focus()
         Catch

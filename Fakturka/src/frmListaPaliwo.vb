@@ -347,7 +347,9 @@ Public Class frmListaPaliwo
             ' Edit and delete need loaded data.
             Case Keys.F4 : If myDataSet.Tables.Count < 1 Then Exit Sub Else EdytujC()
             Case Keys.F8 : If myDataSet.Tables.Count < 1 Then Exit Sub Else UsunC()
-            Case Keys.F12 : Dim mAut As New frmWPaliwa(mBaza, Glo, Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))) : mAut.MdiParent = mDanePodstawowe._MDI : mAut.Show()
+            Case Keys.F12
+                If Tabelka.CurrentRowIndex < 0 Then Exit Sub
+                Dim mAut As New frmWPaliwa(mBaza, Glo, Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))) : mAut.MdiParent = mDanePodstawowe._MDI : mAut.Show()
         End Select
     End Sub
 

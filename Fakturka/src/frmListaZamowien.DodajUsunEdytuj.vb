@@ -177,9 +177,7 @@ Partial Public Class frmListaZamowien
                 End If
                 Me.korekta.Wywolanie = Me
                 Me.korekta.MdiParent = mDanePodstawowe._MDI
-                ' The ID is only set on a form that has no document yet, so an already open
-                ' correction keeps its own document rather than switching to the selected row.
-                If Me.korekta.ID = 0 Then Me.korekta.ID = Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))
+                Me.korekta.ID = Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))
                 Me.korekta.Show()
                 Me.korekta.Odpal()
                 Me.korekta.Focus()
@@ -204,9 +202,7 @@ Partial Public Class frmListaZamowien
                 End If
                 Glo.mDokument.Wywolanie = Me
                 Glo.mDokument.MdiParent = mDanePodstawowe._MDI
-                ' The same rule applies here: a document form that is already open keeps its
-                ' current document.
-                If Glo.mdokument.id = 0 Then Glo.mDokument.ID = Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))
+                Glo.mDokument.ID = Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))
                 Glo.mDokument.Show()
                 Glo.mdokument.odpal()
                 Glo.mDokument.Focus()

@@ -137,10 +137,7 @@ Partial Public Class frmListaZamowien
             End If
             Me.korekta.Wywolanie = Me
             Me.korekta.MdiParent = _MDI
-            ' ID is only set when it is still 0, so an open correction window keeps its first
-            ' document; selecting another row retargets it only after that window has been closed
-            ' and rebuilt.
-            If Me.korekta.ID = 0 Then Me.korekta.ID = Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))
+            Me.korekta.ID = Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))
             Me.korekta.Show()
             Me.korekta.Odpal()
             Me.korekta.Focus()

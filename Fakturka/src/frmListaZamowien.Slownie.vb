@@ -345,8 +345,7 @@ PoNapisach:
         d = New cDok(mBaza)
         d.CzyJest(Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0)))
 
-        ' One warranty window is shared through Glo. A closed window is replaced. An open window
-        ' keeps its ID when that ID is nonzero, so it shows its earlier document.
+        ' One warranty window is shared through Glo. A closed window is replaced.
         Try
             If Glo.mDokumentGw.IsDisposed = True Then
                 Glo.mDokumentGw = Nothing
@@ -355,7 +354,7 @@ PoNapisach:
             End If
             Glo.mDokumentGw.Wywolanie = Me
             Glo.mDokumentGw.MdiParent = mDanePodstawowe._MDI
-            If Glo.mDokumentGw.ID = 0 Then Glo.mDokumentGw.ID = Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))
+            Glo.mDokumentGw.ID = Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0))
             Glo.mDokumentGw.Show()
             Glo.mDokumentGw.Odpal()
             Glo.mDokumentGw.ZPRO()

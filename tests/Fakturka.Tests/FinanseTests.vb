@@ -357,6 +357,51 @@ Public Class FinanseTests
         lista.Close()
     End Sub
 
+    ''' <summary>
+    ''' The note window closed after one edit is used again: the next Edytuj opens the note then
+    ''' selected, and Dodaj a new note, each leaving the first note as it was.
+    ''' </summary>
+    <Fact>
+    Public Sub ReusedNoteWindowOpensTheSelectedNote()
+        Dim b = Baza()
+        Dim znak As String = CStr(Now.Ticks)
+        For Each n As String In {"A", "B"}
+            b.wykonajSQL("insert into nota (nazwa, nabywca, sprzedawca, numer, data, sprzedaz, wystawienie) values ('NOT " & n & znak & "', 'Nabywca " & n & znak & "', 'Firma Testowa', 'FV/" & n & "', #2026-11-10#, #2026-11-10#, #2026-11-10#)")
+        Next
+        Dim idA As Long = CLng(Wartosc(b, "select id from nota where nabywca='Nabywca A" & znak & "'", "id"))
+        Dim idB As Long = CLng(Wartosc(b, "select id from nota where nabywca='Nabywca B" & znak & "'", "id"))
+        Dim glo = Wspolne.Glowne()
+        Dim lista As New Fakturka.frmListaNot(b, glo)
+        lista.MdiParent = glo
+        lista.Show()
+        Wybierz(lista.Tabelka, idA)
+        Okna.Obsluz(Of Fakturka.frmNota)(Sub(f) Kliknij(f, "btAnuluj"))
+        Kliknij(lista, "btEdycja")
+
+        Wybierz(lista.Tabelka, idB)
+        Dim pokazany As String = Nothing
+        Okna.Obsluz(Of Fakturka.frmNota)(Sub(f)
+                                             pokazany = f.Controls.Find("txtNabywca", True)(0).Text
+                                             Ustaw(f, "txtTresc_k", "Jan B")
+                                             Kliknij(f, "btDrukuj")
+                                         End Sub)
+        Kliknij(lista, "btEdycja")
+        Assert.Equal("Nabywca B" & znak, pokazany)
+        Assert.Equal("Jan B", Wartosc(b, "select tresc_k from nota where id=" & idB, "tresc_k"))
+        Assert.Equal("Nabywca B" & znak, CStr(lista.Tabelka(lista.Tabelka.CurrentRowIndex, 3)))
+
+        Okna.Obsluz(Of Fakturka.frmNota)(Sub(f)
+                                             pokazany = f.Controls.Find("txtNabywca", True)(0).Text
+                                             Ustaw(f, "txtNabywca", "Nowy " & znak)
+                                             Kliknij(f, "btDrukuj")
+                                         End Sub)
+        Kliknij(lista, "btDodaj")
+        Assert.Equal("", pokazany)
+        Assert.Equal("Nabywca B" & znak, Wartosc(b, "select nabywca from nota where id=" & idB, "nabywca"))
+        Assert.Equal(1, CInt(Wartosc(b, "select count(*) as ile from nota where nabywca='Nowy " & znak & "'", "ile")))
+        lista.Close()
+    End Sub
+
     <Fact>
     Public Sub EveryPrintAndReportMenuOfTheFinanceListRuns()
         Dim b = Baza()
@@ -444,6 +489,49 @@ Public Class FinanseTests
         f.CzyJest(kp)
         f.Usun(kp)
         Assert.Equal(o + 70D, Raport(b, 0, d1.AddDays(2), "zamkniecia"))
+    End Sub
+
+    <Fact>
+    Public Sub EditingACashDocumentToAnotherDayRecalculatesTheDayItLeft()
+        Dim b = Baza()
+        Dim d1 As New Date(1997, 4, 14)
+        Dim kp As Long = Kasa(b, "KP", d1, 40D)
+        Dim o As Decimal = Raport(b, 0, d1, "otwarcia")
+        Assert.Equal(o + 40D, Raport(b, 0, d1, "zamkniecia"))
+        Dim f As New Fakturka.cFinanse(b)
+        f.CzyJest(kp)
+        f.Nazwa = f.Nazwa
+        f.Nr = f.Nr
+        f.Typ = f.Typ
+        f.Kwota = f.Kwota
+        f.Data = d1.AddDays(1)
+        f.Popraw(kp)
+        ' The receipt moved to the next day: the first day's report no longer counts it.
+        Assert.Equal(0D, Raport(b, 0, d1, "wplaty"))
+        Assert.Equal(o, Raport(b, 0, d1, "zamkniecia"))
+        Assert.Equal(o + 40D, Raport(b, 0, d1.AddDays(1), "zamkniecia"))
+    End Sub
+
+    <Fact>
+    Public Sub CurrencySettledAmountsOfAFinanceDocumentAreSaved()
+        Dim b = Baza()
+        Dim f As New Fakturka.cFinanse(b)
+        f.Nazwa = "BP/WAL/" & Now.Ticks
+        f.Typ = f.JakiTyp("BP")
+        f.Data = New Date(1997, 6, 2)
+        f.Waluta = "EUR" : f.Kurs = 4D
+        f.Kwota = 400D : f.Kwota_waluta = 100D
+        f.Rozliczono = 200D : f.Rozliczono_wauta = 50D
+        f.Dorozliczenia = 200D : f.Dorozliczenia_Waluta = 50D
+        f.Nowy()
+        Dim id As Long = f.CzyJest()
+        Dim sql As String = "select * from finanse where id=" & id
+        Assert.Equal(50D, CDec(Wartosc(b, sql, "rozliczono_waluta")))
+        Assert.Equal(50D, CDec(Wartosc(b, sql, "dorozliczenia_waluta")))
+        f.Rozliczono_wauta = 100D : f.Dorozliczenia_Waluta = 0D
+        f.Popraw(id)
+        Assert.Equal(100D, CDec(Wartosc(b, sql, "rozliczono_waluta")))
+        Assert.Equal(0D, CDec(Wartosc(b, sql, "dorozliczenia_waluta")))
     End Sub
 
     <Fact>

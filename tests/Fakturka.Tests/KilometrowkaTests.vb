@@ -321,4 +321,28 @@ Public Class KilometrowkaTests
         handlowcy.Close()
     End Sub
 
+    ''' <summary>Lista handlowców > Szukaj: the name typed into the box it asks with narrows the list to the matching salesmen.</summary>
+    <Fact>
+    Public Sub HandlowiecSzukanyPoNazwie()
+        Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
+        Dim skrot As String = "N" & (Now.Ticks Mod 100)
+        Dim baza As Fakturka.cBaza = Wspolne.Baza()
+        Dim h As New Fakturka.cHandlowiec(baza)
+        h.Nazwa = "Szukany " & skrot : h.Skrot = skrot : h.Procent = 5
+        h.Nowy()
+        h.Nazwa = "Inny " & skrot : h.Skrot = skrot & "I"
+        h.Nowy()
+        baza.zamknijBaze()
+        Menu(glo, "MenuItem17_Click")
+        Dim handlowcy As Fakturka.frmListaHandlowcow = glo.mListaHandlowcow
+        handlowcy.Odswierz()
+        Okna.Wpisz("Szukaj", "Szukany " & skrot)
+        ' The Szukaj button is hidden in the designer; its handler runs as its click does.
+        Zdarzenie(handlowcy, "btSzukaj_Click")
+        Dim widok As DataView = CType(handlowcy.Tabelka.DataSource, DataView)
+        Assert.Equal(1, widok.Count)
+        Assert.Equal("Szukany " & skrot, CStr(widok(0)("nazwa")))
+        handlowcy.Close()
+    End Sub
+
 End Class

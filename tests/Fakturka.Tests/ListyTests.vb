@@ -302,6 +302,37 @@ Public Class ListyTests
         End Try
     End Sub
 
+    ''' <summary>Two purchases e-mailed one after the other from the open list: each numbers its lines from 1.</summary>
+    <Fact>
+    Public Sub KolejnyEmailZListyZakupowNumerujeOdJednego()
+        Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
+        Dim b As Fakturka.cBaza = Wspolne.Baza()
+        b.wykonajSQL("update firma set email='biuro@firma.example'")
+        b.zamknijBaze()
+        Dim klient As Long = NowyKlient("Kappa Sp", "kappa@klient.example")
+        Dim ids As New List(Of Long)
+        For Each nazwa As String In {"FZ 11/L/2026", "FZ 12/L/2026"}
+            ids.Add(NowyDok("FZ", nazwa, "Kappa Sp", Now.Date, klient))
+            b = Wspolne.Baza()
+            Dim p As New Fakturka.cPozycja(b)
+            p.NrDok = CStr(ids.Last()) : p.Nazwa = "Towar " & nazwa : p.Jm = "szt" : p.Ilosc = 3
+            p.Cena = 10 : p.Cenab = 12.3D : p.Netto = 10 : p.Brutto = 12.3D : p.Vatw = 0.23D : p.NazwaVat = "23%"
+            p.Nowy(0, 0, 0)
+            b.zamknijBaze()
+        Next
+        glo.mnuListaZakupów.PerformClick()
+        Dim zak As Fakturka.frmListaDokZak = Okno(Of Fakturka.frmListaDokZak)()
+        zak.NoweDane()
+        For Each id As Long In ids
+            Wybierz(zak.Tabelka, id)
+            zak.MenuItem18.PerformClick()
+        Next
+        Dim html As String = CStr(Odebrana("FZ 12/L/2026", "html")("html"))
+        Assert.Contains("Towar FZ 12/L/2026", html)
+        Assert.Contains(">1</td>", html)
+        Assert.DoesNotContain(">2</td>", html)
+    End Sub
+
     Private Shared Function Wartosc(ByVal pole As String, ByVal tabela As String, ByVal warunek As String) As String
         Dim b As Fakturka.cBaza = Wspolne.Baza()
         Dim w As String = CStr(b.Wartosc(pole, tabela, warunek))
@@ -357,6 +388,25 @@ Public Class ListyTests
         Assert.Equal("PRO 5/L/2026", Wartosc("nazwa", "dok", " where id=" & pro))
     End Sub
 
+    ''' <summary>The order list's Edytuj, with the document window still open on another pro forma, opens the selected one.</summary>
+    <Fact>
+    Public Sub EdytujZListyZamowienOtwieraWybrany()
+        Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
+        Dim pierwszy As Long = NowyDok("FPV", "PRO 21/L/2026", "Sigma Sp", Now.Date)
+        Dim drugi As Long = NowyDok("FPV", "PRO 22/L/2026", "Tau Sp", Now.Date)
+        glo.mnuListaZamowien.PerformClick()
+        Dim lista As Fakturka.frmListaZamowien = Okno(Of Fakturka.frmListaZamowien)()
+        lista.NoweDane()
+        Wybierz(lista.Tabelka, pierwszy)
+        lista.btEdycja.PerformClick()
+        Wybierz(lista.Tabelka, drugi)
+        lista.btEdycja.PerformClick()
+        Application.DoEvents()
+        Assert.Equal(drugi, glo.mDokument.ID)
+        Assert.Equal("Tau Sp", Pole(Of Control)(glo.mDokument, "_txtNazwa").Text)
+        glo.mDokument.Close()
+    End Sub
+
     ''' <summary>
     ''' The salesmen list's Prowizje opens that salesman's commission documents only; Edytuj
     ''' changes one through frmDokHand and the list shows the new commission.
@@ -407,6 +457,39 @@ Public Class ListyTests
         Dim inny As New Fakturka.frmListaDokHand(Wspolne.Baza(), glo, idM)
         Assert.DoesNotContain(wpis, Widoczne(inny.Tabelka))
         inny.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' F2 on a salesman's commissions list adds an entry through frmDokHand; once saved, the list
+    ''' shows it once. (The sale date field is disabled on a new entry, so it is filled here as the
+    ''' document would fill it.)
+    ''' </summary>
+    <Fact>
+    Public Sub NowaProwizjaPojawiaSieNaLiscieRaz()
+        Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
+        Dim b As Fakturka.cBaza = Wspolne.Baza()
+        Dim h As New Fakturka.cHandlowiec(b)
+        h.Nazwa = "Handlowiec N" : h.Skrot = "HN" : h.Procent = 5
+        h.Nowy()
+        Dim idH As Long = CLng(b.Wartosc("max(id)", "handlowiec", ""))
+        b.zamknijBaze()
+        Dim l As New Fakturka.frmListaDokHand(Wspolne.Baza(), glo, idH)
+        l.Show()
+        Okna.Obsluz(Of Fakturka.frmDokHand)(Sub(d)
+                                                d.txtDataSP.Text = Now.Date.ToShortDateString
+                                                d.txtDataZp.Text = Now.Date.ToShortDateString
+                                                d.txtRozliczenie.Text = Now.Date.ToShortDateString
+                                                d.txtWartość.Text = "1000"
+                                                d.txtKoszt.Text = "600"
+                                                d.txtProwizja.Text = "5"
+                                                d.btZapisz.PerformClick()
+                                            End Sub)
+        Zdarzenie(l, "frmListaDokHand_KeyDown", New KeyEventArgs(Keys.F2))
+        Dim wpis As Long = CLng(Wartosc("max(id)", "dokhand", " where idhand=" & idH))
+        Dim pokazane As List(Of Long) = Widoczne(l.Tabelka)
+        l.Close()
+        Assert.Equal(1, pokazane.Count)
+        Assert.Equal(wpis, pokazane(0))
     End Sub
 
     ''' <summary>

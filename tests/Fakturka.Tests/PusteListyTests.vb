@@ -163,6 +163,24 @@ Public Class PusteListyTests
         dokument.Close()
     End Sub
 
+    ''' <summary>F12 (print) on the costs and trips lists narrowed by a search to no row does nothing.</summary>
+    <Fact>
+    Public Sub F12NaPustejLiscieNicNieRobi()
+        Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
+        For Each lista As Form In {New Fakturka.frmListaPaliwo(Wspolne.Baza(), glo), New Fakturka.frmListaKilometry(Wspolne.Baza(), glo)}
+            lista.MdiParent = glo
+            lista.Show()
+            Dim szukaj As Control = lista.Controls.Find("lbSzukaj", True)(0)
+            szukaj.Text = Unikalny("Brak")
+            Zdarzenie(lista, "lbSzukaj_KeyUp", New KeyEventArgs(Keys.A))
+            Assert.Equal(-1, Pole(Of Fakturka.DataGridLista)(lista, "_Tabelka").CurrentRowIndex)
+            Dim ile As Integer = glo.MdiChildren.Length
+            Zdarzenie(lista, lista.GetType().Name & "_KeyDown", New KeyEventArgs(Keys.F12))
+            Assert.Equal(ile, glo.MdiChildren.Length)
+            lista.Close()
+        Next
+    End Sub
+
     ''' <summary>A part of the grid as the screen shows it.</summary>
     Private Shared Function Obraz(ByVal siatka As Control, ByVal obszar As Drawing.Rectangle) As Byte()
         For i As Integer = 1 To 5

@@ -176,6 +176,30 @@ Public Class TowaryKontrahenciTests
         End Using
     End Sub
 
+    ''' <summary>Lista kontrahentów > Szukaj: the name typed into the box it asks with narrows the list.</summary>
+    <Fact>
+    Public Sub KontrahentSzukanyPoNazwie()
+        Dim glo = Wspolne.Glowne()
+        Dim nazwa = Unikalny("Szukany")
+        Dim b = Wspolne.Baza()
+        For Each n As String In {nazwa, Unikalny("Inny")}
+            Dim k As New Fakturka.cKontrahent(b)
+            k.Indeks = n : k.Nazwa = n : k.Aktualizacja = Now
+            k.Nowy()
+        Next
+        b.zamknijBaze()
+        glo.mnuListaKon.PerformClick()
+        Dim lista = Application.OpenForms.OfType(Of Fakturka.frmListKontrahentow)().First()
+        lista.Odswierz()
+        Okna.Wpisz("Szukaj", nazwa)
+        ' The Szukaj button is hidden in the designer; its handler runs as its click does.
+        Zdarzenie(lista, "btSzukaj_Click")
+        Dim widok = DirectCast(lista.Tabelka.DataSource, Data.DataView)
+        Assert.Equal(1, widok.Count)
+        Assert.Equal(nazwa, CStr(widok(0)("nazwa")))
+        lista.Close()
+    End Sub
+
     <Fact>
     Public Sub ZestawienieSprzedazyKontrahentaSumujeJegoFaktury()
         Dim glo = Wspolne.Glowne()
