@@ -222,6 +222,48 @@ Public Class cFinansePoz
     End Sub
 
     ''' <summary>
+    ''' The lines of the sales document with the settled state of their finance entries, read before
+    ''' UsunDokumentSprzedazy so that Przywroc can put both back once the document is rewritten.
+    ''' </summary>
+    Public Function LinieDokumentu(ByVal Id As Long) As DataTable
+        Dim czytaj As New ADODB.Command
+        czytaj.ActiveConnection = mBaza.podajBaze()
+        czytaj.CommandText = "select finanse_poz.*, finanse.rozlicz, finanse.rozliczono, finanse.dorozliczenia from finanse_poz inner join finanse on finanse_poz.poz_f_id = finanse.id where finanse_poz.dok_id = ?"
+        czytaj.Parameters.Append(czytaj.CreateParameter("dok_id", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, , Id))
+        LinieDokumentu = New DataTable
+        Dim wczytaj As New System.Data.OleDb.OleDbDataAdapter
+        wczytaj.Fill(LinieDokumentu, czytaj.Execute())
+    End Function
+    ''' <summary>
+    ''' Makes each line read by LinieDokumentu again, which adds its amount to the document's
+    ''' zaplacono, and gives its finance entry back the settled state it had.
+    ''' </summary>
+    Public Sub Przywroc(ByVal linie As DataTable)
+        For Each linia As DataRow In linie.Rows
+            Poz_F_id = linia("poz_f_id")
+            Dok_id = linia("dok_id")
+            Koszt_id = linia("koszt_id")
+            Nazwa = linia("nazwa")
+            Kwota = linia("poz_kwota")
+            Kwota_Waluta = linia("poz_kwota_waluta")
+            Termin = linia("poz_termin")
+            Data = linia("poz_data")
+            Suma_odsetek = linia("poz_suma_odsetek")
+            Suma_odsetek_Waluta = linia("poz_suma_odsetek_waluta")
+            Rozliczono = linia("poz_rozliczono")
+            Rozliczono_Waluta = linia("poz_rozliczono_waluta")
+            Nowy()
+            Dim przywroc As New ADODB.Command
+            przywroc.ActiveConnection = mBaza.podajBaze()
+            przywroc.CommandText = "update finanse set rozlicz = ?, rozliczono = ?, dorozliczenia = ? where id = ?"
+            przywroc.Parameters.Append(przywroc.CreateParameter("rozlicz", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, , linia("rozlicz")))
+            przywroc.Parameters.Append(przywroc.CreateParameter("rozliczono", ADODB.DataTypeEnum.adCurrency, ADODB.ParameterDirectionEnum.adParamInput, , linia("rozliczono")))
+            przywroc.Parameters.Append(przywroc.CreateParameter("dorozliczenia", ADODB.DataTypeEnum.adCurrency, ADODB.ParameterDirectionEnum.adParamInput, , linia("dorozliczenia")))
+            przywroc.Parameters.Append(przywroc.CreateParameter("id", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, , linia("poz_f_id")))
+            przywroc.Execute()
+        Next
+    End Sub
+    ''' <summary>
     ''' Removes every finance line tied to the sales document and recalculates each affected finance
     ''' entry. The document's own zaplacono is not changed here.
     ''' </summary>

@@ -142,43 +142,13 @@ Public Class frmZaliczka
             zal.IdZam = zal.IdZam
             zal.IsZaliczka = 1
             Dim cFinZal As New cFinansePoz(mBaza)
-            ' The lines paying this advance and the settled state of their receipts are read
-            ' first, so that both are put back once the document is rewritten.
-            Dim czytaj As New ADODB.Command
-            czytaj.ActiveConnection = mBaza.podajBaze()
-            czytaj.CommandText = "select finanse_poz.*, finanse.rozlicz, finanse.rozliczono, finanse.dorozliczenia from finanse_poz inner join finanse on finanse_poz.poz_f_id = finanse.id where finanse_poz.dok_id = ?"
-            czytaj.Parameters.Append(czytaj.CreateParameter("dok_id", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, , iddok))
-            Dim linie As New DataTable
-            Dim wczytaj As New System.Data.OleDb.OleDbDataAdapter
-            wczytaj.Fill(linie, czytaj.Execute())
+            ' The lines paying this advance are read first, so they are put back once it is rewritten.
+            Dim linie As DataTable = cFinZal.LinieDokumentu(iddok)
             ' Financial entries tied to this advance are deleted before the document is rewritten.
             cFinZal.UsunDokumentSprzedazy(iddok)
             zal.Popraw(iddok)
             ' Popraw leaves the advance with nothing paid; each line made again adds its amount back.
-            For Each linia As DataRow In linie.Rows
-                cFinZal = New cFinansePoz(mBaza)
-                cFinZal.Poz_F_id = linia("poz_f_id")
-                cFinZal.Dok_id = iddok
-                cFinZal.Koszt_id = linia("koszt_id")
-                cFinZal.Nazwa = linia("nazwa")
-                cFinZal.Kwota = linia("poz_kwota")
-                cFinZal.Kwota_Waluta = linia("poz_kwota_waluta")
-                cFinZal.Termin = linia("poz_termin")
-                cFinZal.Data = linia("poz_data")
-                cFinZal.Suma_odsetek = linia("poz_suma_odsetek")
-                cFinZal.Suma_odsetek_Waluta = linia("poz_suma_odsetek_waluta")
-                cFinZal.Rozliczono = linia("poz_rozliczono")
-                cFinZal.Rozliczono_Waluta = linia("poz_rozliczono_waluta")
-                cFinZal.Nowy()
-                Dim przywroc As New ADODB.Command
-                przywroc.ActiveConnection = mBaza.podajBaze()
-                przywroc.CommandText = "update finanse set rozlicz = ?, rozliczono = ?, dorozliczenia = ? where id = ?"
-                przywroc.Parameters.Append(przywroc.CreateParameter("rozlicz", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, , linia("rozlicz")))
-                przywroc.Parameters.Append(przywroc.CreateParameter("rozliczono", ADODB.DataTypeEnum.adCurrency, ADODB.ParameterDirectionEnum.adParamInput, , linia("rozliczono")))
-                przywroc.Parameters.Append(przywroc.CreateParameter("dorozliczenia", ADODB.DataTypeEnum.adCurrency, ADODB.ParameterDirectionEnum.adParamInput, , linia("dorozliczenia")))
-                przywroc.Parameters.Append(przywroc.CreateParameter("id", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, , linia("poz_f_id")))
-                przywroc.Execute()
-            Next
+            cFinZal.Przywroc(linie)
 
             'utworz zaliczke dla vat
             Dim nowyVat As New cZapiszVat

@@ -227,44 +227,15 @@ Public Class frmZaliczkaKorekta
             Dok3.Przyczyna = txtPrzyczyna.Text
             Dok3.IsZaliczka = 1
             Dim finanse As New cFinansePoz(mBaza)
-            ' The finance lines of this correction and the settled state of their entries are
-            ' read first, so that both are put back once the document is rewritten.
-            Dim czytaj As New ADODB.Command
-            czytaj.ActiveConnection = mBaza.podajBaze()
-            czytaj.CommandText = "select finanse_poz.*, finanse.rozlicz, finanse.rozliczono, finanse.dorozliczenia from finanse_poz inner join finanse on finanse_poz.poz_f_id = finanse.id where finanse_poz.dok_id = ?"
-            czytaj.Parameters.Append(czytaj.CreateParameter("dok_id", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, , iddok))
-            Dim linie As New DataTable
-            Dim wczytaj As New System.Data.OleDb.OleDbDataAdapter
-            wczytaj.Fill(linie, czytaj.Execute())
+            ' The finance lines of this correction are read first, so they are put back once it is
+            ' rewritten.
+            Dim linie As DataTable = finanse.LinieDokumentu(iddok)
             ' Finance lines linked to this document are removed before it is rewritten.
             finanse.UsunDokumentSprzedazy(iddok)
             Dok3.Popraw(iddok)
             ' Popraw leaves the correction with nothing paid; each line made again adds its amount
             ' back.
-            For Each linia As DataRow In linie.Rows
-                finanse = New cFinansePoz(mBaza)
-                finanse.Poz_F_id = linia("poz_f_id")
-                finanse.Dok_id = iddok
-                finanse.Koszt_id = linia("koszt_id")
-                finanse.Nazwa = linia("nazwa")
-                finanse.Kwota = linia("poz_kwota")
-                finanse.Kwota_Waluta = linia("poz_kwota_waluta")
-                finanse.Termin = linia("poz_termin")
-                finanse.Data = linia("poz_data")
-                finanse.Suma_odsetek = linia("poz_suma_odsetek")
-                finanse.Suma_odsetek_Waluta = linia("poz_suma_odsetek_waluta")
-                finanse.Rozliczono = linia("poz_rozliczono")
-                finanse.Rozliczono_Waluta = linia("poz_rozliczono_waluta")
-                finanse.Nowy()
-                Dim przywroc As New ADODB.Command
-                przywroc.ActiveConnection = mBaza.podajBaze()
-                przywroc.CommandText = "update finanse set rozlicz = ?, rozliczono = ?, dorozliczenia = ? where id = ?"
-                przywroc.Parameters.Append(przywroc.CreateParameter("rozlicz", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, , linia("rozlicz")))
-                przywroc.Parameters.Append(przywroc.CreateParameter("rozliczono", ADODB.DataTypeEnum.adCurrency, ADODB.ParameterDirectionEnum.adParamInput, , linia("rozliczono")))
-                przywroc.Parameters.Append(przywroc.CreateParameter("dorozliczenia", ADODB.DataTypeEnum.adCurrency, ADODB.ParameterDirectionEnum.adParamInput, , linia("dorozliczenia")))
-                przywroc.Parameters.Append(przywroc.CreateParameter("id", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, , linia("poz_f_id")))
-                przywroc.Execute()
-            Next
+            finanse.Przywroc(linie)
             'poprawa odpowiedniego wpisu do zapisow vat
             Dim vat As New cZapiszVat
             'wcześniejsze dodanie
