@@ -336,7 +336,11 @@ Public Class KilometrowkaTests
         Menu(glo, "MenuItem17_Click")
         Dim handlowcy As Fakturka.frmListaHandlowcow = glo.mListaHandlowcow
         handlowcy.Odswierz()
-        Okna.Wpisz("Szukaj", "Szukany " & skrot)
+        ' The input box Szukaj asks with: the name is typed and OK pressed.
+        Okna.Obsluz(Of Form)(Sub(f)
+                                 f.Controls.OfType(Of TextBox)().First().Text = "Szukany " & skrot
+                                 f.AcceptButton.PerformClick()
+                             End Sub)
         ' The Szukaj button is hidden in the designer; its handler runs as its click does.
         Zdarzenie(handlowcy, "btSzukaj_Click")
         Dim widok As DataView = CType(handlowcy.Tabelka.DataSource, DataView)

@@ -24,26 +24,6 @@ Friend Module Okna
         Return zegar
     End Function
 
-    ''' <summary>Types tekst into the next input box (InputBox) titled tytul and presses OK.</summary>
-    Friend Function Wpisz(ByVal tytul As String, ByVal tekst As String) As Timer
-        Dim zegar As New Timer With {.Interval = 200}
-        AddHandler zegar.Tick,
-            Sub()
-                For Each f As Form In Application.OpenForms
-                    If f.Visible AndAlso f.Modal AndAlso f.Text = tytul AndAlso f.AcceptButton IsNot Nothing Then
-                        zegar.Stop()
-                        For Each c As Control In f.Controls
-                            If TypeOf c Is TextBox Then c.Text = tekst
-                        Next
-                        f.AcceptButton.PerformClick()
-                        Exit For
-                    End If
-                Next
-            End Sub
-        zegar.Start()
-        Return zegar
-    End Function
-
     ''' <summary>Answers the toolkit's own modal dialogs (page setup, print) with wynik until stopped.</summary>
     Friend Function Odpowiadaj(ByVal wynik As DialogResult) As Timer
         Dim zegar As New Timer With {.Interval = 300}

@@ -191,7 +191,11 @@ Public Class TowaryKontrahenciTests
         glo.mnuListaKon.PerformClick()
         Dim lista = Application.OpenForms.OfType(Of Fakturka.frmListKontrahentow)().First()
         lista.Odswierz()
-        Okna.Wpisz("Szukaj", nazwa)
+        ' The input box Szukaj asks with: the name is typed and OK pressed.
+        Okna.Obsluz(Of Form)(Sub(f)
+                                 f.Controls.OfType(Of TextBox)().First().Text = nazwa
+                                 f.AcceptButton.PerformClick()
+                             End Sub)
         ' The Szukaj button is hidden in the designer; its handler runs as its click does.
         Zdarzenie(lista, "btSzukaj_Click")
         Dim widok = DirectCast(lista.Tabelka.DataSource, Data.DataView)
