@@ -41,7 +41,7 @@ Public Class cSzablon
         MyBase.New(baza)
     End Sub
     Public Sub Odswierz()
-        Dim sql As String = "select * from szablony order by id"
+        Dim sql As String = "select * from szablon order by id"
         rs.otworzRs(sql)
         Poczatek()
     End Sub

@@ -28,8 +28,8 @@ Public Class frmWDObrotyKlientowKolowy
         Me.Close()
     End Sub
     Friend Sub MenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem1.Click
-        txtOd.Text = ""
-        txtDo.Text = ""
+        txtOd.Value = txtOd.MinDate
+        txtDo.Value = txtDo.MaxDate
     End Sub
     Friend Sub MenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem2.Click
         txtOd.Text = Now.Date

@@ -24,8 +24,8 @@ Public Class frmWDObrotyTowarow
 
 
 	Friend Sub MenuItem1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem1.Click
-		txtOd.Text = ""
-		txtDo.Text = ""
+		txtOd.Value = txtOd.MinDate
+		txtDo.Value = txtDo.MaxDate
 	End Sub
 
 

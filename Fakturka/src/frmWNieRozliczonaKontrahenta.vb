@@ -204,14 +204,14 @@ Public Class frmWNieRozliczonaKontrahenta
     Private Sub MenuItem11_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem11.Click
         Dim dz As Date = Now.Date
         dz = dz.AddDays(-1)
-        txtOd.Text = dz
-        txtDo.Text = ""
+        txtOd.Text = ""
+        txtDo.Text = dz
     End Sub
 
     Private Sub MenuItem12_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem12.Click
         Dim dz As Date = Now.Date
-        txtOd.Text = ""
-        txtDo.Text = dz
+        txtOd.Text = dz
+        txtDo.Text = ""
     End Sub
 
     Private Sub MenuItem13_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem13.Click

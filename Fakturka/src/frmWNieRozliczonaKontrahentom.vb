@@ -167,13 +167,13 @@ Public Class frmWNieRozliczonaKontrahentom
         Dim Today As Date = Now.Date
         Today = Today.AddDays(-1)
         ' The date is written as text in the current culture's date format.
-        txtOd.Text = Today
-        txtDo.Text = ""
+        txtOd.Text = ""
+        txtDo.Text = Today
     End Sub
     Private Sub MenuItem12_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem12.Click
         Dim Today As Date = Now.Date
-        txtOd.Text = ""
-        txtDo.Text = Today
+        txtOd.Text = Today
+        txtDo.Text = ""
     End Sub
     Private Sub MenuItem13_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem13.Click
         txtDo.Text = ""

@@ -196,16 +196,16 @@ Public Class frmWNieRozliczonaProforma
     End Sub
 
     Private Sub MenuItem11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem11.Click
-        ' "Terminowe" starts the range at yesterday and leaves the end open. CStr formats the date
-        ' in the current culture.
+        ' "Terminowe" starts the range at today and leaves the end open. CStr formats the date in
+        ' the current culture.
         Dim dz As Date = Now.Date
-        dz = dz.AddDays(-1)
         txtOd.Text = CStr(dz)
         txtDo.Text = ""
     End Sub
 
     Private Sub MenuItem12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem12.Click
         Dim dz As Date = Now.Date
+        dz = dz.AddDays(-1)
         txtOd.Text = ""
         txtDo.Text = CStr(dz)
     End Sub

@@ -145,13 +145,13 @@ Partial Public Class frmWNieRozliczoneZakupy
     Private Sub MenuItem11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem11.Click
         Dim dtd As DateTime = Now.Date
         dtd = dtd.AddDays(-1)
-        txtOd.Text = CStr(dtd)
-        txtDo.Text = ""
+        txtOd.Text = ""
+        txtDo.Text = CStr(dtd)
     End Sub
     Private Sub MenuItem12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem12.Click
         Dim dtd As DateTime = Now.Date
-        txtOd.Text = ""
-        txtDo.Text = CStr(dtd)
+        txtOd.Text = CStr(dtd)
+        txtDo.Text = ""
     End Sub
     Private Sub MenuItem13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem13.Click
         txtDo.Text = ""

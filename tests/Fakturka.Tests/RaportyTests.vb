@@ -3,7 +3,8 @@ Imports System.IO
 ''' <summary>
 ''' Reports: the sales summary opened from the document list's menu shows in its preview the
 ''' documents its code read from the database, with the header parameters its code set; an
-''' invoice's preview exports each of its values whole.
+''' invoice's preview exports each of its values whole; a customer's turnover chart and unsettled
+''' sales take the periods their menus name.
 ''' </summary>
 Public Class RaportyTests
 
@@ -103,6 +104,73 @@ Public Class RaportyTests
             Assert.Contains(wartosc, tekst)
         Next
         w.Close()
+    End Sub
+
+    ''' <summary>
+    ''' A customer's turnover chart over "Wszystkie daty" takes in a document issued years ago.
+    ''' </summary>
+    <Fact>
+    Public Sub ObrotyKlientaZaWszystkieDatyObejmujaDawnyDokument()
+        Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
+        Dim baza As Fakturka.cBaza = Wspolne.Baza()
+        Dim nazwa As String = "Klient Obrotow " & Guid.NewGuid().ToString("N").Substring(0, 6)
+        Dim k As New Fakturka.cKontrahent(baza) With {.Nazwa = nazwa, .Indeks = nazwa}
+        k.Nowy()
+        Assert.True(k.CzyJest(nazwa))
+        Dim typ As New Fakturka.cTypDok(baza)
+        Assert.True(typ.CzyJest("FV"))
+        Dim dok As New Fakturka.cDok(baza) With {.Typ = typ.Id, .Nazwa = "FV 904/RAP", .IdK = k.Id, .NazwaK = nazwa, .Wyst = New Date(2020, 1, 15), .Netto = 77D}
+        dok.Nowy()
+
+        Dim okres As New Fakturka.frmWDObrotyKlientow(baza, glo, k.Id)
+        okres.MdiParent = glo
+        okres.Show()
+        okres.MenuItem1.PerformClick()
+        Dim zegar As Timer = Okna.Odpowiadaj(DialogResult.OK)
+        DirectCast(okres.Controls("btWykonaj"), Button).PerformClick()
+        zegar.Stop()
+
+        Dim wykres As Fakturka.wydrukWykresObrotyKlienta = Okno(Of Fakturka.wydrukWykresObrotyKlienta)(glo)
+        Assert.Equal({77D}, From r As DataRow In wykres.dataSet.Tables("wyniki").Rows Select CDec(r("netto")))
+        wykres.Close()
+        okres.Close()
+    End Sub
+
+    ''' <summary>
+    ''' A customer's unsettled sales by due date: "Przeterminowane" lists the invoice past its due
+    ''' date, "Terminowe" the one not yet due.
+    ''' </summary>
+    <Fact>
+    Public Sub NierozliczonaSprzedazPrzeterminowanaITerminowa()
+        Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
+        Dim baza As Fakturka.cBaza = Wspolne.Baza()
+        Dim nazwa As String = "Klient Terminow " & Guid.NewGuid().ToString("N").Substring(0, 6)
+        Dim k As New Fakturka.cKontrahent(baza) With {.Nazwa = nazwa, .Indeks = nazwa}
+        k.Nowy()
+        Assert.True(k.CzyJest(nazwa))
+        Dim typ As New Fakturka.cTypDok(baza)
+        Assert.True(typ.CzyJest("FV"))
+        For Each d As Object() In {New Object() {"FV 905/RAP", -10}, New Object() {"FV 906/RAP", 10}}
+            Dim dok As New Fakturka.cDok(baza) With {.Typ = typ.Id, .Nazwa = d(0), .IdK = k.Id, .NazwaK = nazwa, .Wyst = Today.AddDays(-20), .Termin = Today.AddDays(d(1)), .Brutto = 100D}
+            dok.Nowy()
+        Next
+
+        Dim wybor As New Fakturka.frmWNieRozliczonaKontrahenta(baza, glo, CInt(k.Id), 0)
+        wybor.MdiParent = glo
+        wybor.Show()
+        Dim pokazane As New List(Of String)
+        For Each pozycja As MenuItem In {wybor.MenuItem11, wybor.MenuItem12}
+            Assert.Equal({"Przeterminowane", "Terminowe"}(pokazane.Count), pozycja.Text)
+            pozycja.PerformClick()
+            Dim zegar As Timer = Okna.Odpowiadaj(DialogResult.OK)
+            DirectCast(wybor.Controls.Find("btPodglad", True)(0), Button).PerformClick()
+            zegar.Stop()
+            Dim wydruk As Fakturka.wydrukWNieRozliczonaKontrahenta = Okno(Of Fakturka.wydrukWNieRozliczonaKontrahenta)(glo)
+            pokazane.Add(String.Join(" ", From r As DataRow In wydruk.dataSet.Tables("wyniki").Rows Select CStr(r("nazwa"))))
+            wydruk.Close()
+        Next
+        wybor.Close()
+        Assert.Equal({"FV 905/RAP", "FV 906/RAP"}, pokazane)
     End Sub
 
     ''' <summary>The newest open child window of the main window of type T.</summary>

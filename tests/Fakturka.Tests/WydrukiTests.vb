@@ -1,6 +1,7 @@
 ''' <summary>
 ''' Prints: the margins the page setup dialog shows are the ones stored and shown again, print after
-''' print (the cash report's preview, its page setup confirmed as it stands).
+''' print (the cash report's preview, its page setup confirmed as it stands); the print templates
+''' saved are listed.
 ''' </summary>
 Public Class WydrukiTests
 
@@ -34,6 +35,21 @@ Public Class WydrukiTests
         Next
         raport.Close()
         Assert.Equal({marginesy(0), marginesy(0)}, {marginesy(1), marginesy(2)})
+    End Sub
+
+    ''' <summary>The print templates saved are the ones the template list reads.</summary>
+    <Fact>
+    Public Sub ZapisanySzablonJestNaLiscieSzablonow()
+        Dim s As New Fakturka.cSzablon(Wspolne.Baza())
+        s.Nazwa = "Szablon testowy" : s.Tresc = "<p>zamówienie</p>" : s.Typ = 99 : s.Status = 0
+        s.Zapisz()
+        s.Odswierz()
+        Dim nazwy As New List(Of String)
+        While Not s.CzyKoniec()
+            nazwy.Add(s.Nazwa)
+            s.Nastepny()
+        End While
+        Assert.Contains("Szablon testowy", nazwy)
     End Sub
 
 End Class
