@@ -510,9 +510,9 @@ Koniec:
         End Select
         ' When Dok.Mc is set, the sale date prints as month name and year only.
         If Dok.Mc = True Then
-            LeftText(ee.Graphics, Dok.Nazwa_dok & " Nr " & Dok.Nazwa & " z dnia " & Format(Dok.Sprz, "MMMM yyyy"), _headerFont, _defaultBrush, ReportheaderR)
+            LeftText(ee.Graphics, Dok.Nazwa_dok & " Nr " & Dok.Nazwa & " z dnia " & Format(Dok.Sprz, "MMMM yyyy") & "          " & ORG, _headerFont, _defaultBrush, ReportheaderR)
         Else
-            LeftText(ee.Graphics, Dok.Nazwa_dok & " Nr " & Dok.Nazwa & " z dnia " & Dok.Sprz, _headerFont, _defaultBrush, ReportheaderR)
+            LeftText(ee.Graphics, Dok.Nazwa_dok & " Nr " & Dok.Nazwa & " z dnia " & Dok.Sprz & "          " & ORG, _headerFont, _defaultBrush, ReportheaderR)
         End If
 
 

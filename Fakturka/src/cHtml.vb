@@ -800,13 +800,13 @@ KoniecPoz:
             ' grosze. Passing 0 selects the złoty words unless Dok.Typ itself is 0.
             If Dok.Typ = TypWDT Then
                 PrintLine(1, "<td colspan=""2""><font class=""text_opis"">Słownie : </font>" & Slownie(Dok.Brutto / Kurs, TypWDT) & " ")
-                PrintLine(1, "(" & Slownie(Dok.Brutto / Kurs, 0) & ")<BR>")
+                PrintLine(1, "(" & Slownie(Dok.Brutto, 0) & ")<BR>")
             ElseIf Dok.Typ = TypKFVW Then
                 PrintLine(1, "<td colspan=""2""><font class=""text_opis"">Słownie : </font>" & Slownie(Dok.Brutto / Kurs, TypKFVW) & " ")
 
             ElseIf Dok.Typ = TypKWDT Then
                 PrintLine(1, "<td colspan=""2""><font class=""text_opis"">Słownie : </font>" & Slownie(Dok.Brutto / Kurs, TypKWDT) & " ")
-                PrintLine(1, "(" & Slownie(Dok.Brutto / Kurs, 0) & ")<BR>")
+                PrintLine(1, "(" & Slownie(Dok.Brutto, 0) & ")<BR>")
 
             ElseIf Dok.Typ = TypfKFVW Then
                 PrintLine(1, "<td colspan=""2""><font class=""text_opis"">Słownie : </font>" & Slownie(Dok.Brutto / Kurs, TypfKFVW) & " ")
@@ -859,7 +859,7 @@ KoniecPoz:
                     End If
                 Else
                     If Dok.Typ = TypWDT Or Dok.Typ = TypKWDT Then
-                        PrintLine(1, "Pozostało do zwrotu: " & Format$(-((Dok.Brutto / Kurs) - (Dok.Zaplacono / Kurs)), "##,##0.00 " & Dok.Waluta) & " (" & Format$(-((Dok.Brutto / Kurs) - (Dok.Zaplacono / Kurs)), "##,##0.00 zł") & ")")
+                        PrintLine(1, "Pozostało do zwrotu: " & Format$(-((Dok.Brutto / Kurs) - (Dok.Zaplacono / Kurs)), "##,##0.00 " & Dok.Waluta) & " (" & Format$(-(Dok.Brutto - Dok.Zaplacono), "##,##0.00 zł") & ")")
                     ElseIf Dok.Typ = TypKFVW Or Dok.Typ = TypfKFVW Then
                         PrintLine(1, "Pozostało do zwrotu: " & Format$(-((Dok.Brutto / Kurs) - (Dok.Zaplacono / Kurs)), "##,##0.00 " & Dok.Waluta))
                     Else

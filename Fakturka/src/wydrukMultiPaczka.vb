@@ -137,10 +137,10 @@ Public Class wydrukMultiPaczka
         wierszWyniki("nadawca_ulica") = _dane.Nadawca_ulica
         wierszWyniki("nadawca_kod") = _dane.Nadawca_kod
         wierszWyniki("nadawca_miasto") = _dane.Nadawca_Miasto
-        ' Cash on delivery fields are filled only when Razem is set. Val reads only a leading
-        ' number with a dot separator, so "12,50" is read as 12.
+        ' Cash on delivery fields are filled only when Razem is set. CDec reads it in the current
+        ' culture, so "12,50" is read as 12.50.
         If _dane.Razem <> "" Then
-            wierszWyniki("slownie") = Slownie(Val(_dane.Razem))
+            wierszWyniki("slownie") = Slownie(CDec(_dane.Razem))
             wierszWyniki("pobranie") = _dane.Razem
             wierszWyniki("x_pobranie") = "x"
             wierszWyniki("rachunek") = _dane.Konto

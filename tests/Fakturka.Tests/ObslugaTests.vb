@@ -201,22 +201,111 @@ Public Class ObslugaTests
         zegar.Stop()
 
         ' The queue writes to ~/PDF, where other prints land too: this one is the file naming the addressee.
-        Dim tekst As String = ""
-        Dim koniec As Date = Now.AddSeconds(60)
-        While Not tekst.Contains(znak) AndAlso Now < koniec
-            Threading.Thread.Sleep(500)
-            For Each plik In New IO.DirectoryInfo(Environment.GetEnvironmentVariable("HOME") & "/PDF").GetFiles("*.pdf").Where(Function(p) p.LastWriteTime > Now.AddSeconds(-60) AndAlso p.LastWriteTime < Now.AddSeconds(-1))
-                Dim p = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & plik.FullName & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-                Dim t As String = p.StandardOutput.ReadToEnd()
-                If t.Contains(znak) Then tekst = t
-            Next
-        End While
+        Dim tekst As String = TekstPdf(znak)
         Assert.Contains(znak, tekst)
         For Each s In {"POTWIERDZENIE NADANIA", "ul. Długa 7", "Firma Testowa", "Nr nadawczy"}
             Assert.Contains(s, tekst)
         Next
         okno.Close()
         lista.Close()
+        baza.zamknijBaze()
+    End Sub
+
+    ''' <summary>The text pdftotext reads from a file in ~/PDF that holds znak (other prints land there too).</summary>
+    Private Shared Function TekstPdf(ByVal znak As String) As String
+        Dim koniec As Date = Now.AddSeconds(60)
+        While Now < koniec
+            Threading.Thread.Sleep(500)
+            For Each plik In New IO.DirectoryInfo(Environment.GetEnvironmentVariable("HOME") & "/PDF").GetFiles("*.pdf").Where(Function(p) p.LastWriteTime > Now.AddSeconds(-60) AndAlso p.LastWriteTime < Now.AddSeconds(-1))
+                Dim p = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & plik.FullName & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                Dim t As String = p.StandardOutput.ReadToEnd()
+                If t.Contains(znak) Then Return t
+            Next
+        End While
+        Return ""
+    End Function
+
+    ''' <summary>
+    ''' An invoice printed with Drukuj to the default queue (the PDF one): the page header, beside
+    ''' the number and date, carries the ORYGINAŁ mark.
+    ''' </summary>
+    <Fact>
+    Public Sub NaglowekFakturyNiesieOznaczenieOryginalu()
+        Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
+        Dim baza As Fakturka.cBaza = Wspolne.Baza()
+        Dim numer As String = "NG/" & Now.Ticks
+        Dim d As New Fakturka.cDok(baza)
+        d.Nazwa = numer
+        d.Typ = Typ(baza, "FV")
+        d.NazwaK = "Odbiorca nagłówka"
+        d.Wyst = Now.Date : d.Sprz = Now.Date : d.Termin = Now.Date : d.Zdnia = Now.Date : d.Otrzymano = Now.Date
+        d.Kurs = 1
+        d.Nowy()
+        Dim bez As Boolean = Fakturka.mDanePodstawowe.BezOryginal
+        Fakturka.mDanePodstawowe.BezOryginal = False
+        ' The printer and page setup dialogs are answered with OK.
+        Dim zegar As New Timer With {.Interval = 100}
+        AddHandler zegar.Tick, Sub() Application.OpenForms.OfType(Of Form)().Where(Function(f) f.Modal AndAlso f.AcceptButton IsNot Nothing).ToList().ForEach(Sub(f) f.AcceptButton.PerformClick())
+        zegar.Start()
+        Try
+            Dim druk As New Fakturka.cDrukuj(baza, CLng(baza.Wartosc("max(id)", "dok", "")), glo)
+            druk.Drukuj()
+        Finally
+            zegar.Stop()
+            Fakturka.mDanePodstawowe.BezOryginal = bez
+        End Try
+        Dim naglowek As String = TekstPdf(numer).Split(ChrW(10)).FirstOrDefault(Function(l) l.Contains(" Nr " & numer & " z dnia "))
+        Assert.NotNull(naglowek)
+        Assert.Contains("ORYGINAŁ", naglowek)
+        baza.zamknijBaze()
+    End Sub
+
+    ''' <summary>
+    ''' A KWDT at a rate of 4 written as HTML: the złoty amounts in brackets (in words, and the sum
+    ''' left to return) are the document's złoty amounts.
+    ''' </summary>
+    <Fact>
+    Public Sub KorektaWdtWHtmlPodajeKwotyWZlotych()
+        Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
+        Dim baza As Fakturka.cBaza = Wspolne.Baza()
+        Dim korygowana As String = "WDT/H/" & Now.Ticks
+        Dim wdt As New Fakturka.cDok(baza)
+        wdt.Nazwa = korygowana
+        wdt.Typ = Typ(baza, "WDT")
+        wdt.NazwaK = "Odbiorca WDT"
+        wdt.Wyst = New Date(2026, 3, 31) : wdt.Sprz = New Date(2026, 3, 15) : wdt.Termin = wdt.Wyst : wdt.Zdnia = wdt.Wyst : wdt.Otrzymano = wdt.Wyst
+        wdt.Kurs = 4 : wdt.Waluta = "EUR"
+        wdt.Nowy()
+        Dim kwdt As New Fakturka.cDok(baza)
+        kwdt.Nazwa = "KWDT/H/" & Now.Ticks
+        kwdt.Typ = Typ(baza, "KWDT")
+        kwdt.NazwaK = "Odbiorca WDT"
+        kwdt.Wyst = Now.Date : kwdt.Sprz = Now.Date : kwdt.Termin = Now.Date : kwdt.Zdnia = Now.Date : kwdt.Otrzymano = Now.Date
+        kwdt.Skorygowany = CLng(baza.Wartosc("max(id)", "dok", ""))
+        kwdt.Kurs = 4 : kwdt.Waluta = "EUR"
+        kwdt.Brutto = -400 : kwdt.Zaplacono = -200
+        kwdt.Nowy()
+        Dim html As New Fakturka.cHtml(baza, CLng(baza.Wartosc("max(id)", "dok", "")), glo)
+        Dim plik As String = IO.Path.Combine(IO.Path.GetTempPath(), "ObslugaTests" & Now.Ticks & ".html")
+        ' The file dialog Drukuj opens is answered with plik, as a user types it.
+        Dim cechy As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+        Dim zegar As New Timer With {.Interval = 150}
+        AddHandler zegar.Tick,
+            Sub()
+                Dim dialog As SaveFileDialog = Wspolne.Pole(Of SaveFileDialog)(html, "Zapis")
+                Dim okno As Form = If(dialog Is Nothing, Nothing, TryCast(GetType(CommonDialog).GetField("form", cechy).GetValue(dialog), Form))
+                If okno IsNot Nothing AndAlso okno.Visible Then
+                    zegar.Stop()
+                    DirectCast(GetType(FileDialog).GetField("fileNameComboBox", cechy).GetValue(dialog), ComboBox).Text = plik
+                    DirectCast(GetType(FileDialog).GetField("openSaveButton", cechy).GetValue(dialog), Button).PerformClick()
+                End If
+            End Sub
+        zegar.Start()
+        Komunikaty(Sub() html.Drukuj())
+        zegar.Stop()
+        Dim tekst As String = IO.File.ReadAllText(plik)
+        Assert.Contains("(czterysta złotych", tekst)
+        Assert.Contains("Pozostało do zwrotu: 50,00 EUR (200,00 zł)", tekst)
         baza.zamknijBaze()
     End Sub
 

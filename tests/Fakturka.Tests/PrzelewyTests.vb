@@ -286,4 +286,20 @@ Public Class PrzelewyTests
         b.zamknijBaze()
     End Sub
 
+    ''' <summary>
+    ''' The parcel form's cash on delivery, passed on as the form shows it ("12,50"): the amount in
+    ''' words carries its grosze.
+    ''' </summary>
+    <Fact>
+    Public Sub PobranieSlownieZGroszami()
+        Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
+        Dim b As Fakturka.cBaza = Wspolne.Baza()
+        Dim wydruk As New Fakturka.wydrukMultiPaczka(b, glo, New Fakturka.DaneMultiPaczka With {.Razem = Kwota(12.5D)})
+        wydruk.dataSet = New DataSet
+        wydruk.oblicz()
+        Assert.EndsWith("pięćdziesiąt groszy", CStr(wydruk.dataSet.Tables("wyniki").Rows(0)("slownie")).Trim())
+        wydruk.Dispose()
+        b.zamknijBaze()
+    End Sub
+
 End Class
