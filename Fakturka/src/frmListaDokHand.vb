@@ -70,25 +70,6 @@ Public Class frmListaDokHand
         ' The list is reloaded from the database after the dialog closes, so a saved entry appears
         ' through the query and is not added to the table a second time.
         NoweDane()
-        If mDokHand.Zapisane Then
-            Dim myDataRow As DataRow = myDataSet.Tables(0).NewRow()
-            myDataRow("iddok") = mDokHand.IdDok
-            myDataRow("nazwa") = mDokHand.Nazwa
-
-            myDataRow("wartosc") = Format(mDokHand.Wartosc, "0.00")
-            myDataRow("koszt") = Format(mDokHand.Koszt, "0.00")
-            myDataRow("datasp") = mDokHand.DataSP
-            myDataRow("datazp2") = mDokHand.DataZP
-            myDataRow("prowizja") = Format(mDokHand.Prowizja * (mDokHand.Wartosc - mDokHand.Koszt) / 100, "0.00")
-            myDataRow("DataRoz2") = mDokHand.DataRoz
-
-            Dim myDokhand As New cDokHand(mBaza)
-
-            ' The id column has to be filled, because edit, delete and pick all skip rows whose
-            ' column 0 reads as 0.
-            myDokhand.CzyJest(mDokHand.IdDok)
-            myDataRow("id") = myDokhand.Id
-        End If
     End Sub
     Private Sub StylTabeli()
         ' Column order is a contract. Tabelka.Item(row, n) in the edit, double-click and delete
