@@ -1012,16 +1012,18 @@ Public Class cFinanse
         Dim staryTyp As Long = Typ
         mBaza.wykonajSQL(sql)
         ' The report for the new mData and type and the later reports of that type are
-        ' recalculated, then the same for the old date and type.
+        ' recalculated, then, where the edit moved the document, the same for the old date and type.
         If mTyp = JakiTyp("KW") Or mTyp = JakiTyp("KP") Then
             Raport_kasowy(mData)
         Else
             Raport_bankowy(mData)
         End If
-        If staryTyp = JakiTyp("KW") Or staryTyp = JakiTyp("KP") Then
-            Raport_kasowy(staraData)
-        Else
-            Raport_bankowy(staraData)
+        If staraData <> mData Or staryTyp <> mTyp Then
+            If staryTyp = JakiTyp("KW") Or staryTyp = JakiTyp("KP") Then
+                Raport_kasowy(staraData)
+            Else
+                Raport_bankowy(staraData)
+            End If
         End If
 
     End Sub
