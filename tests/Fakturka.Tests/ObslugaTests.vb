@@ -17,10 +17,10 @@ Public Class ObslugaTests
         Return t.Id
     End Function
 
-    ''' <summary>A document of the given kind for the given contractor, issued today.</summary>
-    Private Shared Function Dokument(ByVal baza As Fakturka.cBaza, ByVal skrot As String, ByVal idK As Long) As Long
+    ''' <summary>A document of the given kind for the given contractor, issued today, numbered nazwa when given.</summary>
+    Private Shared Function Dokument(ByVal baza As Fakturka.cBaza, ByVal skrot As String, ByVal idK As Long, Optional ByVal nazwa As String = Nothing) As Long
         Dim d As New Fakturka.cDok(baza)
-        d.Nazwa = "OT/" & skrot & "/" & idK
+        d.Nazwa = If(nazwa, "OT/" & skrot & "/" & idK)
         d.Typ = Typ(baza, skrot)
         d.IdK = idK
         d.NazwaK = "Odbiorca testów obsługi"
@@ -234,21 +234,13 @@ Public Class ObslugaTests
         Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
         Dim baza As Fakturka.cBaza = Wspolne.Baza()
         Dim numer As String = "NG/" & Now.Ticks
-        Dim d As New Fakturka.cDok(baza)
-        d.Nazwa = numer
-        d.Typ = Typ(baza, "FV")
-        d.NazwaK = "Odbiorca nagłówka"
-        d.Wyst = Now.Date : d.Sprz = Now.Date : d.Termin = Now.Date : d.Zdnia = Now.Date : d.Otrzymano = Now.Date
-        d.Kurs = 1
-        d.Nowy()
+        Dim id As Long = Dokument(baza, "FV", 0, numer)
         Dim bez As Boolean = Fakturka.mDanePodstawowe.BezOryginal
         Fakturka.mDanePodstawowe.BezOryginal = False
         ' The printer and page setup dialogs are answered with OK.
-        Dim zegar As New Timer With {.Interval = 100}
-        AddHandler zegar.Tick, Sub() Application.OpenForms.OfType(Of Form)().Where(Function(f) f.Modal AndAlso f.AcceptButton IsNot Nothing).ToList().ForEach(Sub(f) f.AcceptButton.PerformClick())
-        zegar.Start()
+        Dim zegar As Timer = Okna.Odpowiadaj(DialogResult.OK)
         Try
-            Dim druk As New Fakturka.cDrukuj(baza, CLng(baza.Wartosc("max(id)", "dok", "")), glo)
+            Dim druk As New Fakturka.cDrukuj(baza, id, glo)
             druk.Drukuj()
         Finally
             zegar.Stop()
