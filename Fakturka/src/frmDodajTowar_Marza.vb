@@ -567,14 +567,15 @@ Public Class frmDodajTowar_marza
         ' price from the discount. Every case ends with a full Przelicz.
         Select Case co
             Case 1
-                If Me.txtIlosc.Text <> "" Then
+                ' A lone minus or separator, which the key filter lets through, counts as 0.
+                If IsNumeric(Me.txtIlosc.Text) Then
                     mIlosc = Me.txtIlosc.Text
                 Else
                     mIlosc = 0
                 End If
             Case 2
                 'Z Ceny sprzedazy wyliczamy rabat
-                If txtSprzedaz.Text <> "" Then
+                If IsNumeric(txtSprzedaz.Text) Then
                     If czyBrutto = False Then
                         mSprzedaz = Convert.ToDecimal(Convert.ToDecimal(Me.txtSprzedaz.Text).ToString(mDanePodstawowe.Maska))
                         mSprzedazb = Convert.ToDecimal((mSprzedazb * (1 + V)).ToString(mDanePodstawowe.Maska))
@@ -588,10 +589,10 @@ Public Class frmDodajTowar_marza
                 End If
                 If czyBrutto = False Then
                     ' Discount is (1 - sale / list) * 100 against the price of the current mode,
-                    ' e.g. list 50 and sale 45 give 10.0000.
-                    mRabat = Format((1 - (mSprzedaz / mCena)) * 100, "0.0000")
+                    ' e.g. list 50 and sale 45 give 10.0000. A zero list price gives 0.
+                    If mCena <> 0 Then mRabat = Format((1 - (mSprzedaz / mCena)) * 100, "0.0000") Else mRabat = 0
                 Else
-                    mRabat = Format((1 - (mSprzedazb / mCenab)) * 100, "0.0000")
+                    If mCenab <> 0 Then mRabat = Format((1 - (mSprzedazb / mCenab)) * 100, "0.0000") Else mRabat = 0
                 End If
                 txtRabat.Text = Format(mRabat, "0.0000")
             ' Sale prices are rebuilt from the list prices, net from mCena and gross from mCenab,

@@ -277,6 +277,45 @@ Public Class SprzedazTests
         Assert.Equal(25.5D, CDec(Wartosc("brutto_zakup", "dane", " where nrdok=" & id & " and idtow=" & mTowar1)))
     End Sub
 
+    ''' <summary>
+    ''' The margin item dialog takes a lone minus left in the quantity or the sale price as 0, and
+    ''' a sale price typed against an unreadable list price as no discount, without throwing.
+    ''' </summary>
+    <Fact>
+    Public Sub MarginItemDialogTakesALoneMinusAndNoListPrice()
+        Dim d As Fakturka.frmDokument = Otworz("mnuMarza")
+        ' In gross prices, as margin documents open, and then in net prices.
+        For Each tryb As Integer In {1, 0}
+            Pole(Of ComboBox)(d, "_cbCzyBrutto").SelectedIndex = tryb
+            Dim blad As Exception = Nothing
+            Dim rabat As String = Nothing
+            Czekaj(Of Fakturka.frmListaTowarow)(
+                Sub(l)
+                    Wybierz(Pole(Of DataGrid)(l, "_Tabelka"), mTowar1)
+                    Czekaj(Of Fakturka.frmDodajTowar_marza)(Sub(t)
+                                                                Try
+                                                                    Pole(Of Control)(t, "_txtIlosc").Text = "-"
+                                                                    Zdarzenie(t, "txtIlosc_Leave")
+                                                                    Pole(Of Control)(t, "_txtSprzedaz").Text = "-"
+                                                                    Zdarzenie(t, "txtSprzedaz_Leave")
+                                                                    Pole(Of Control)(t, "_txtCena").Text = ""
+                                                                    Zdarzenie(t, "txtCena_Leave")
+                                                                    Pole(Of Control)(t, "_txtSprzedaz").Text = "5"
+                                                                    Zdarzenie(t, "txtSprzedaz_Leave")
+                                                                    rabat = Pole(Of Control)(t, "_txtRabat").Text
+                                                                Catch ex As Exception
+                                                                    blad = ex
+                                                                End Try
+                                                                Zdarzenie(t, "btAnuluj_Click")
+                                                            End Sub)
+                    Zdarzenie(l, "btUzyj_Click")
+                End Sub)
+            Zdarzenie(d, "btDodaj_Click")
+            Assert.Null(blad)
+            Assert.Equal("0,0000", rabat)
+        Next
+    End Sub
+
     <Fact>
     Public Sub AdvanceInvoiceAndFinalInvoiceOfAnOrder()
         Dim z As Fakturka.frmDokument = Otworz("mnuZamowienie")
