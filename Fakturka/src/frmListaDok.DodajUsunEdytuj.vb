@@ -344,8 +344,8 @@ Partial Public Class frmListaDok
         mSzukana2 = mSzukana
         Dim v As DataView = myDataSet.Tables("Customers").DefaultView
         ' Doubling apostrophes keeps the search text inside the quoted RowFilter literal. For
-        ' example, O'Neil becomes O''Neil.
-        Dim fraza As String = Replace(lbSzukaj.Text, "'", "''")
+        ' example, O'Neil becomes O''Neil. LIKE wildcards and brackets match literally.
+        Dim fraza As String = frmListaTowarow.EscapeLike(lbSzukaj.Text)
         ' Tax number, personal ID and name match as a prefix. The contractor matches anywhere in
         ' the text.
         v.RowFilter = "nip like '" & fraza & "%' or pesel like '" & fraza & "%' or nazwa like '" & fraza & "%' or kontrahent like '%" & fraza & "%'"

@@ -254,8 +254,9 @@ Public Class frmListaDokHand
         SzukIn = "nazwa"
         mSzukana2 = mSzukana
         ' Apostrophes are doubled so typed text cannot end the quoted literal. For example, typing
-        ' ab gives the filter nazwa like '%ab%'. Only the nazwa column is searched.
-        myDataSet.Tables("Customers").DefaultView.RowFilter = SzukIn & " like '%" & Replace(lbSzukaj.Text, "'", "''") & "%'"
+        ' ab gives the filter nazwa like '%ab%'. Only the nazwa column is searched. LIKE wildcards
+        ' and brackets match literally.
+        myDataSet.Tables("Customers").DefaultView.RowFilter = SzukIn & " like '%" & frmListaTowarow.EscapeLike(lbSzukaj.Text) & "%'"
 
         Tabelka.DataSource = myDataSet.Tables("Customers").DefaultView
     End Sub

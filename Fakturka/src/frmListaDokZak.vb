@@ -324,8 +324,8 @@ Public Class frmListaDokZak
     Private Sub Szukaj()
         Dim kolumna As String = "nrdokdos"
         ' Single quotes are doubled so the text stays inside the RowFilter string literal: a'b
-        ' becomes a''b.
-        Dim tekst As String = lbSzukaj.Text.Replace("'", "''")
+        ' becomes a''b. LIKE wildcards and brackets match literally.
+        Dim tekst As String = frmListaTowarow.EscapeLike(lbSzukaj.Text)
         mSzukana2 = mSzukana
         myDataSet.Tables("Customers").DefaultView.RowFilter = "nip like '" & tekst & "%' or nrdokdos like '" & tekst & "%' or kontrahent like '%" & tekst & "%'"
         Tabelka.DataSource = myDataSet.Tables("Customers").DefaultView

@@ -218,8 +218,8 @@ Public Class frmListaHandlowcow
             mSzukana2 = lbSzukaj.Text
 
             ' Single quotes are doubled so the text stays a valid filter literal. For example, A'B
-            ' becomes nazwa like '%A''B%'.
-            myDataSet.Tables("Customers").DefaultView.RowFilter = "nazwa like '%" & lbSzukaj.Text.Replace("'", "''") & "%' "
+            ' becomes nazwa like '%A''B%'. LIKE wildcards and brackets match literally.
+            myDataSet.Tables("Customers").DefaultView.RowFilter = "nazwa like '%" & frmListaTowarow.EscapeLike(lbSzukaj.Text) & "%' "
 
             Tabelka.DataSource = myDataSet.Tables("Customers").DefaultView
 

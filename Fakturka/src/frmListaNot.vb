@@ -181,8 +181,9 @@ Public Class frmListaNot
     Private Sub Szukaj()
         Dim Filtr As String = "nazwa"
         mSzukana2 = mSzukana
-        ' Quotes are doubled so that the typed text stays inside the RowFilter string literal.
-        Dim Wzorzec As String = lbSzukaj.Text.Replace("'", "''")
+        ' Quotes are doubled so that the typed text stays inside the RowFilter string literal, and
+        ' LIKE wildcards and brackets are bracketed so they match literally.
+        Dim Wzorzec As String = frmListaTowarow.EscapeLike(lbSzukaj.Text)
         ' This is a prefix match on sprzedawca, numer and nazwa, and a contains match on nabywca.
         ' For "ab" it gives "sprzedawca like 'ab%' ... or nabywca like '%ab%'".
         myDataSet.Tables("Customers").DefaultView.RowFilter = "sprzedawca like '" & Wzorzec & "%' or numer like '" & Wzorzec & "%' or nazwa like '" & Wzorzec & "%' or nabywca like '%" & Wzorzec & "%'"

@@ -193,8 +193,9 @@ Public Class frmListaTrasy
 
         mSzukana2 = mSzukana
         ' Prefix match on the description. Quotes are doubled so an apostrophe cannot break the
-        ' filter expression, e.g. O'Brien becomes opis like 'O''Brien%'.
-        myDataSet.Tables("Customers").DefaultView.RowFilter = "opis like '" & Replace(lbSzukaj.Text, "'", "''") & "%' "
+        ' filter expression, e.g. O'Brien becomes opis like 'O''Brien%'. LIKE wildcards and
+        ' brackets match literally.
+        myDataSet.Tables("Customers").DefaultView.RowFilter = "opis like '" & frmListaTowarow.EscapeLike(lbSzukaj.Text) & "%' "
         ' Rebinding to the DefaultView is what makes the RowFilter visible in the grid.
         Tabelka.DataSource = myDataSet.Tables("Customers").DefaultView
     End Sub

@@ -291,8 +291,8 @@ Partial Public Class frmListaZamowien
         mSzukana2 = mSzukana
 
         ' Apostrophes are doubled so they don't end the filter literal, e.g. O'Neil becomes
-        ' O''Neil.
-        Dim tekst As String = lbSzukaj.Text.Replace("'", "''")
+        ' O''Neil. LIKE wildcards and brackets match literally.
+        Dim tekst As String = frmListaTowarow.EscapeLike(lbSzukaj.Text)
         ' nip and nazwa match by prefix, and kontrahent matches anywhere in the text.
         myDataSet.Tables("Customers").DefaultView.RowFilter = "nip like '" & tekst & "%'" & " or nazwa like '" & tekst & "%'" & " or kontrahent like '%" & tekst & "%'"
         Tabelka.DataSource = myDataSet.Tables("Customers").DefaultView

@@ -408,6 +408,47 @@ Public Class ListyTests
     End Sub
 
     ''' <summary>
+    ''' Typing a bracket or an asterisk into a list's search filters on it as plain text in each
+    ''' list that searches with LIKE, with no error raised or shown. Each list has a row, as the
+    ''' filter is only read against rows.
+    ''' </summary>
+    <Fact>
+    Public Sub SzukanieZNawiasemIGwiazdka()
+        Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
+        Dim fv As Long = NowyDok("FV", "FV 7/L/2026", "Sigma Sp", Now.Date)
+        NowyDok("FZ", "FZ 7/L/2026", "Sigma Sp", Now.Date)
+        Dim b As Fakturka.cBaza = Wspolne.Baza()
+        Dim n As New Fakturka.cNota(b) With {.Nazwa = "NOTA 7/L/2026"}
+        n.Nowy()
+        Dim km As New Fakturka.cKilometry(b) With {.Cel = "Cel L", .Dzien = Now.Date}
+        km.Nowy()
+        Dim t As New Fakturka.cTrasy(b) With {.Opis = "Trasa L", .Cel = "Cel L"}
+        t.Nowy()
+        Dim h As New Fakturka.cHandlowiec(b) With {.Nazwa = "Handlowiec S", .Skrot = "HS", .Procent = 5}
+        h.Nowy()
+        Dim dh As New Fakturka.cDokHand(b) With {.IdDok = fv, .idHand = CLng(b.Wartosc("max(id)", "handlowiec", "")), .Wartosc = 100, .DataSP = Now.Date, .DataZP = Now.Date, .DataRoz = Now.Date}
+        dh.Nowy()
+        Dim komunikaty As New List(Of String)
+        Dim zamykaj As Timer = ZamykajKomunikaty(komunikaty)
+        Dim listy As Form() = {New Fakturka.frmListaNot(b, glo), New Fakturka.frmListaDok(b, glo), New Fakturka.frmListaDokZak(b, glo),
+            New Fakturka.frmListaKilometry(b, glo), New Fakturka.frmListaZamowien(b, glo), New Fakturka.frmListaHandlowcow(b, glo),
+            New Fakturka.frmListaDokHand(b, glo, 0), New Fakturka.frmListaTrasy(b, glo)}
+        For Each lista As Form In listy
+            lista.MdiParent = glo
+            lista.Show()
+            For Each znak As Char In "[*"
+                Zdarzenie(lista, lista.GetType().Name & "_KeyPress", New KeyPressEventArgs(znak))
+            Next
+            Application.DoEvents()
+            Assert.Equal(0, CType(Pole(Of DataGrid)(lista, "_Tabelka").DataSource, DataView).Count)
+            lista.Close()
+        Next
+        zamykaj.Stop()
+        Assert.Empty(komunikaty)
+        b.zamknijBaze()
+    End Sub
+
+    ''' <summary>
     ''' The salesmen list's Prowizje opens that salesman's commission documents only; Edytuj
     ''' changes one through frmDokHand and the list shows the new commission.
     ''' </summary>
