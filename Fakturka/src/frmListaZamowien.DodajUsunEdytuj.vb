@@ -154,8 +154,9 @@ Partial Public Class frmListaZamowien
     End Sub
 
     ''' <summary>
-    ''' KFV documents open in the correction form and all other types open in the shared document
-    ''' form. Both forms are rebuilt when disposed or when using them throws.
+    ''' KFV, KWDT and KFVW documents open in the correction form, as on a double-click, and all
+    ''' other types open in the shared document form. Both forms are rebuilt when disposed or
+    ''' when using them throws.
     ''' </summary>
     Private Sub EdytujC()
         If Tabelka.CurrentRowIndex < 0 Then Exit Sub
@@ -163,12 +164,18 @@ Partial Public Class frmListaZamowien
         Dim dok As New cDok(mBaza)
         dok.CzyJest(Val(Tabelka.Item(Tabelka.CurrentRowIndex, 0)))
         Dim korekta As cTypDok
-        Dim typ As Long
+        Dim typ, korektaWDT, korektaFVW As Long
         korekta = New cTypDok(mBaza)
         korekta.Skrot = "KFV"
         korekta.CzyJest()
         typ = korekta.Id
-        If dok.Typ = typ Then
+        korekta.Skrot = "KWDT"
+        korekta.CzyJest()
+        korektaWDT = korekta.Id
+        korekta.Skrot = "KFVW"
+        korekta.CzyJest()
+        korektaFVW = korekta.Id
+        If dok.Typ = typ Or dok.Typ = korektaWDT Or dok.Typ = korektaFVW Then
 
             Try
                 If Me.korekta.IsDisposed = True Then

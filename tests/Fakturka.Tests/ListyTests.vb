@@ -20,6 +20,7 @@ Public Class ListyTests
         d.Wyst = wyst
         d.Sprz = wyst
         d.Termin = wyst
+        d.Zdnia = wyst : d.Otrzymano = wyst : d.Kurs = 1
         d.Brutto = 123
         d.Nowy()
         Dim rs As New ADODB.Recordset
@@ -388,7 +389,10 @@ Public Class ListyTests
         Assert.Equal("PRO 5/L/2026", Wartosc("nazwa", "dok", " where id=" & pro))
     End Sub
 
-    ''' <summary>The order list's Edytuj, with the document window still open on another pro forma, opens the selected one.</summary>
+    ''' <summary>
+    ''' The order list's Edytuj, with the document window still open on another pro forma, opens
+    ''' the selected one; on a KWDT it opens the correction window, as a double-click does.
+    ''' </summary>
     <Fact>
     Public Sub EdytujZListyZamowienOtwieraWybrany()
         Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
@@ -405,6 +409,13 @@ Public Class ListyTests
         Assert.Equal(drugi, glo.mDokument.ID)
         Assert.Equal("Tau Sp", Pole(Of Control)(glo.mDokument, "_txtNazwa").Text)
         glo.mDokument.Close()
+        Dim kwdt As Long = NowyDok("KWDT", "KWDT 1/L/2026", "Tau Sp", Now.Date)
+        lista.NoweDane()
+        Wybierz(lista.Tabelka, kwdt)
+        lista.btEdycja.PerformClick()
+        Dim korekta As Fakturka.frmKorekta = Okno(Of Fakturka.frmKorekta)()
+        Assert.Equal(kwdt, korekta.ID)
+        korekta.Close()
     End Sub
 
     ''' <summary>
