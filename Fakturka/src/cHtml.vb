@@ -692,7 +692,8 @@ KoniecPoz:
                         PrintLine(1, "<td colspan=" & Colspan & ">&nbsp;</td>")
                         Dim s As Decimal
                         ' With SumowanieVAT on, the VAT column sums the VAT already rounded per
-                        ' position, and gross is net plus that sum.
+                        ' position, and gross is net plus that sum converted back by Kurs to the
+                        ' net's currency.
                         If mDanePodstawowe.SumowanieVAT Then
 
                             ' Convert.ToInt64 on a Decimal rounds half to even. For example,
@@ -710,7 +711,7 @@ KoniecPoz:
                             PrintLine(1, "<td width=""7%"" class=""ramka2"" align=""center"">" & nazwavat(i - 1) & "</td>")
                             s = Convert.ToInt64(100 * sumavat(i - 1))
                             PrintLine(1, "<td width=""9%"" class=""ramka2"" align=""right"">" & Format$(s / 100, "##,##0.00") & "</td>")
-                            s = Convert.ToInt64(100 * suma(i - 1) + 100 * sumavat(i - 1))
+                            s = Convert.ToInt64(100 * suma(i - 1) + 100 * sumavat(i - 1) / Kurs)
                         Else
                             ' Without SumowanieVAT, VAT is recomputed once from the rate total
                             ' instead of being summed per position.
@@ -1649,7 +1650,7 @@ KoniecPoz:
         Slowa(3) = Zlote(ZlJ)
         If Dok.Typ = typ Then
             If ZlJ = 1 And Val(ZlS) > 0 Then
-                Slowa(3) = Left(Slowa(3), Len(Slowa(3)) - 6) & Dok.Waluta & " "
+                Slowa(3) = Left(Slowa(3), Len(Slowa(3)) - Len(Dok.Waluta) - 1) & Dok.Waluta & " "
             End If
         ElseIf ZlJ = 1 And Int(r) > 1 Then
             Slowa(3) = Left(Slowa(3), Len(Slowa(3)) - 6) & "złotych "

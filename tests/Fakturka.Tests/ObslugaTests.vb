@@ -254,7 +254,8 @@ Public Class ObslugaTests
 
     ''' <summary>
     ''' A KWDT at a rate of 4 written as HTML: the złoty amounts in brackets (in words, and the sum
-    ''' left to return) are the document's złoty amounts.
+    ''' left to return) are the document's złoty amounts, 101 EUR reads "sto jeden EUR", and the
+    ''' per-rate gross of the corrected 23% item is its net plus its złoty VAT divided by the rate.
     ''' </summary>
     <Fact>
     Public Sub KorektaWdtWHtmlPodajeKwotyWZlotych()
@@ -268,6 +269,10 @@ Public Class ObslugaTests
         wdt.Wyst = New Date(2026, 3, 31) : wdt.Sprz = New Date(2026, 3, 15) : wdt.Termin = wdt.Wyst : wdt.Zdnia = wdt.Wyst : wdt.Otrzymano = wdt.Wyst
         wdt.Kurs = 4 : wdt.Waluta = "EUR"
         wdt.Nowy()
+        Dim poz As New Fakturka.cPozycja(baza)
+        poz.NrDok = baza.Wartosc("max(id)", "dok", "") : poz.Nazwa = "Usługa WDT" : poz.Jm = "szt" : poz.Ilosc = 1
+        poz.Netto_waluta = 100 : poz.Brutto_waluta = 123 : poz.Netto = 400 : poz.Brutto = 492 : poz.Vatw = 0.23D : poz.NazwaVat = "23%"
+        poz.Nowy(0, 0, 0)
         Dim kwdt As New Fakturka.cDok(baza)
         kwdt.Nazwa = "KWDT/H/" & Now.Ticks
         kwdt.Typ = Typ(baza, "KWDT")
@@ -275,7 +280,7 @@ Public Class ObslugaTests
         kwdt.Wyst = Now.Date : kwdt.Sprz = Now.Date : kwdt.Termin = Now.Date : kwdt.Zdnia = Now.Date : kwdt.Otrzymano = Now.Date
         kwdt.Skorygowany = CLng(baza.Wartosc("max(id)", "dok", ""))
         kwdt.Kurs = 4 : kwdt.Waluta = "EUR"
-        kwdt.Brutto = -400 : kwdt.Zaplacono = -200
+        kwdt.Brutto = -404 : kwdt.Zaplacono = -200
         kwdt.Nowy()
         Dim html As New Fakturka.cHtml(baza, CLng(baza.Wartosc("max(id)", "dok", "")), glo)
         Dim plik As String = IO.Path.Combine(IO.Path.GetTempPath(), "ObslugaTests" & Now.Ticks & ".html")
@@ -296,8 +301,10 @@ Public Class ObslugaTests
         Komunikaty(Sub() html.Drukuj())
         zegar.Stop()
         Dim tekst As String = IO.File.ReadAllText(plik)
-        Assert.Contains("(czterysta złotych", tekst)
-        Assert.Contains("Pozostało do zwrotu: 50,00 EUR (200,00 zł)", tekst)
+        Assert.Contains("sto jeden EUR zero", tekst)
+        Assert.Contains("(czterysta cztery złote", tekst)
+        Assert.Contains("Pozostało do zwrotu: 51,00 EUR (204,00 zł)", tekst)
+        Assert.Matches(">23%</td>\s*<td[^>]*>-92,00</td>\s*<td[^>]*>-123,00</td>", tekst)
         baza.zamknijBaze()
     End Sub
 
