@@ -204,10 +204,12 @@ Public Class wydrukPrzelewunaPaczke
             mUlica = k.Ulica
             mUlicaOd = k.UlicaOd
             ' Checking rbOdbiorca raises rbkontrahent_CheckedChanged, which refills the boxes from
-            ' the cached fields, so the cache must be filled first. Without an alternative
+            ' the cached fields, so the cache must be filled first. When rbOdbiorca is already
+            ' checked no event comes, so the handler is called here. Without an alternative
             ' recipient name the radio buttons keep their current state.
             If mAdresatOd = "" Then
             Else
+                If rbOdbiorca.Checked Then rbkontrahent_CheckedChanged(rbkontrahent, EventArgs.Empty)
                 rbOdbiorca.Checked = True
                 rbkontrahent.Checked = False
             End If

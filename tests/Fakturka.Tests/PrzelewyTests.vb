@@ -302,4 +302,30 @@ Public Class PrzelewyTests
         b.zamknijBaze()
     End Sub
 
+    ''' <summary>
+    ''' The parcel form's Odbiorca, picked while the alternative recipient is already chosen, fills
+    ''' the address boxes with that contractor's alternative address and second name.
+    ''' </summary>
+    <Fact>
+    Public Sub OdbiorcaPaczkiZAdresemAlternatywnym()
+        Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
+        Dim b As Fakturka.cBaza = Wspolne.Baza()
+        Dim k As New Fakturka.cKontrahent(b)
+        k.Nazwa = "Kontrahent Paczki" : k.Indeks = "KPACZ" : k.Ulica = "Główna 1" : k.KodPoczt = "00-001" : k.Miejscowosc = "Warszawa"
+        k.Odbiorca = "Magazyn Paczki" : k.Odbiorca2 = "Dział przyjęć" : k.UlicaOd = "Boczna 2" : k.KodPocztowyOd = "30-002" : k.MiejscowoscOd = "Kraków"
+        k.Nowy()
+        Dim id As Long = CLng(b.Wartosc("max(id)", "klienci", ""))
+        Dim paczka As New Fakturka.wydrukPrzelewunaPaczke(b, Nothing, glo)
+        paczka.Show()
+        paczka.rbOdbiorca.Checked = True
+        Okna.Obsluz(Of Fakturka.frmListKontrahentow)(Sub(l)
+                                                          Wspolne.Wybierz(l.Tabelka, id)
+                                                          l.btUzyj.PerformClick()
+                                                      End Sub)
+        Wspolne.Zdarzenie(paczka, "btOdbiorca_Click")
+        Assert.Equal("Magazyn Paczki|Dział przyjęć|Boczna 2|30-002|Kraków", String.Join("|", paczka.txtAdresat.Text, paczka.txtAdresat2.Text, paczka.txtAdresat_ul.Text, paczka.txtAdresat_kod.Text, paczka.txtAdresat_miasto.Text))
+        paczka.Close()
+        b.zamknijBaze()
+    End Sub
+
 End Class
