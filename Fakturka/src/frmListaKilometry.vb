@@ -229,8 +229,7 @@ Public Class frmListaKilometry
         Dim tekst As String = frmListaTowarow.EscapeLike(lbSzukaj.Text)
         ' Apostrophes are doubled so typed text stays inside the quoted literal of the RowFilter
         ' expression. For example, O'Brien becomes 'O''Brien%'. LIKE wildcards and brackets
-        ' match literally. Rows match when dzien or cel
-        ' starts with the typed text.
+        ' match literally. Rows match when dzien or cel starts with the typed text.
         Me.myDataSet.Tables("Customers").DefaultView.RowFilter = "Convert(dzien, 'System.String') like '" & tekst & "%' or cel like '" & tekst & "%'"
 
 
