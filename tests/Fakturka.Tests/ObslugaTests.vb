@@ -285,19 +285,7 @@ Public Class ObslugaTests
         Dim html As New Fakturka.cHtml(baza, CLng(baza.Wartosc("max(id)", "dok", "")), glo)
         Dim plik As String = IO.Path.Combine(IO.Path.GetTempPath(), "ObslugaTests" & Now.Ticks & ".html")
         ' The file dialog Drukuj opens is answered with plik, as a user types it.
-        Dim cechy As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
-        Dim zegar As New Timer With {.Interval = 150}
-        AddHandler zegar.Tick,
-            Sub()
-                Dim dialog As SaveFileDialog = Wspolne.Pole(Of SaveFileDialog)(html, "Zapis")
-                Dim okno As Form = If(dialog Is Nothing, Nothing, TryCast(GetType(CommonDialog).GetField("form", cechy).GetValue(dialog), Form))
-                If okno IsNot Nothing AndAlso okno.Visible Then
-                    zegar.Stop()
-                    DirectCast(GetType(FileDialog).GetField("fileNameComboBox", cechy).GetValue(dialog), ComboBox).Text = plik
-                    DirectCast(GetType(FileDialog).GetField("openSaveButton", cechy).GetValue(dialog), Button).PerformClick()
-                End If
-            End Sub
-        zegar.Start()
+        Dim zegar As Timer = Okna.WybierzPlik(Function() Wspolne.Pole(Of SaveFileDialog)(html, "Zapis"), plik)
         Komunikaty(Sub() html.Drukuj())
         zegar.Stop()
         Dim tekst As String = IO.File.ReadAllText(plik)

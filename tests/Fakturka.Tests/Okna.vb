@@ -24,6 +24,27 @@ Friend Module Okna
         Return zegar
     End Function
 
+    ''' <summary>
+    ''' Chooses plik in the file dialog the program opens next, as a user types it. dialog is read
+    ''' on each tick, as a program may create its dialog only when it opens it.
+    ''' </summary>
+    Friend Function WybierzPlik(ByVal dialog As Func(Of FileDialog), ByVal plik As String) As Timer
+        Dim zegar As New Timer With {.Interval = 150}
+        Dim cechy As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        AddHandler zegar.Tick,
+            Sub()
+                Dim d As FileDialog = dialog()
+                Dim okno As Form = If(d Is Nothing, Nothing, TryCast(GetType(CommonDialog).GetField("form", cechy).GetValue(d), Form))
+                If okno IsNot Nothing AndAlso okno.Visible Then
+                    zegar.Stop()
+                    DirectCast(GetType(FileDialog).GetField("fileNameComboBox", cechy).GetValue(d), ComboBox).Text = plik
+                    DirectCast(GetType(FileDialog).GetField("openSaveButton", cechy).GetValue(d), Button).PerformClick()
+                End If
+            End Sub
+        zegar.Start()
+        Return zegar
+    End Function
+
     ''' <summary>Answers the toolkit's own modal dialogs (page setup, print) with wynik until stopped.</summary>
     Friend Function Odpowiadaj(ByVal wynik As DialogResult) As Timer
         Dim zegar As New Timer With {.Interval = 300}

@@ -26,23 +26,6 @@ Public Class OperacjeTests
         Return zegar
     End Function
 
-    ''' <summary>Chooses plik in the file dialog the program opens next, as a user types it.</summary>
-    Private Shared Function WybierzPlik(ByVal dialog As FileDialog, ByVal plik As String) As Timer
-        Dim zegar As New Timer With {.Interval = 150}
-        Dim cechy As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
-        AddHandler zegar.Tick,
-            Sub()
-                Dim okno As Form = TryCast(GetType(CommonDialog).GetField("form", cechy).GetValue(dialog), Form)
-                If okno IsNot Nothing AndAlso okno.Visible Then
-                    zegar.Stop()
-                    DirectCast(GetType(FileDialog).GetField("fileNameComboBox", cechy).GetValue(dialog), ComboBox).Text = plik
-                    DirectCast(GetType(FileDialog).GetField("openSaveButton", cechy).GetValue(dialog), Button).PerformClick()
-                End If
-            End Sub
-        zegar.Start()
-        Return zegar
-    End Function
-
     ''' <summary>Whether the customers' list window, opened from the menu, shows the customer.</summary>
     Private Shared Function NaLiscieKontrahentow(ByVal indeks As String) As Boolean
         Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
@@ -93,7 +76,7 @@ Public Class OperacjeTests
     Private Shared Sub Synchronizuj(ByVal menu As MenuItem, ByVal plik As String, ByVal teksty As List(Of String))
         Dim glo As Fakturka.frmGlo = Wspolne.Glowne()
         Dim z As Timer = Komunikaty(teksty)
-        WybierzPlik(glo.openMDB, plik)
+        Okna.WybierzPlik(Function() glo.openMDB, plik)
         menu.PerformClick()
         z.Stop()
     End Sub
@@ -179,7 +162,7 @@ Public Class OperacjeTests
         Application.DoEvents()
         Fakturka.mDanePodstawowe.mParametry.Zapisz("archiwum", zip, 0)
         Okna.Obsluz(Of Fakturka.frmArchiwum)(Sub(f)
-                                                 WybierzPlik(f.OpenPlik, zip)
+                                                 Okna.WybierzPlik(Function() f.OpenPlik, zip)
                                                  f.btPrzywroc.PerformClick()
                                                  f.Close()
                                                  f.Dispose()
